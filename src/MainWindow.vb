@@ -1,0 +1,43 @@
+Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Ipg
+Imports Microsoft.Extensions.DependencyInjection
+
+''' <summary>
+''' The main window: one menu entry per top-level screen, grouped as the folders are. Each entry
+''' creates its screen with the program's service provider and shows it.
+''' </summary>
+Public Class MainWindow
+    Inherits Form
+
+    Private ReadOnly _Services As IServiceProvider
+    Private ReadOnly _Menu As New MenuStrip
+
+    Public Sub New(services As IServiceProvider)
+        _Services = services
+        Text = "Lordaren"
+        Size = New Size(800, 500)
+        MainMenuStrip = _Menu
+        Controls.Add(_Menu)
+
+        Dim elevage As ToolStripMenuItem = Groupe(_Menu.Items, "Elevage")
+        Dim ipg As ToolStripMenuItem = Groupe(elevage.DropDownItems, "IPG")
+        Entree(ipg, "ExportEco68", "Extraction du fichier CSV ECO68", Function(s) New ExportEco68(s))
+    End Sub
+
+    ''' <summary>The program's services, built once at start.</summary>
+    Public Shared Function BuildServices() As IServiceProvider
+        Return New ServiceCollection().BuildServiceProvider()
+    End Function
+
+    Private Shared Function Groupe(items As ToolStripItemCollection, text As String) As ToolStripMenuItem
+        Dim item As New ToolStripMenuItem(text)
+        items.Add(item)
+        Return item
+    End Function
+
+    Private Sub Entree(parent As ToolStripMenuItem, name As String, text As String, create As Func(Of IServiceProvider, Form))
+        Dim item As New ToolStripMenuItem(text) With {.Name = name}
+        AddHandler item.Click, Sub() create(_Services).Show(Me)
+        parent.DropDownItems.Add(item)
+    End Sub
+
+End Class

@@ -1,0 +1,156 @@
+' Stand-in for the GallaTor framework's data layer (GallaTor.Data, the vendor's, not served by any
+' registry): the events a data worker reports while it runs a query, and the data worker base with
+' transactions. The original ran on SQL Server; this one runs the same calls on MariaDB through
+' MySqlConnector, copying the SqlParameter objects it receives into MySqlParameter.
+Imports Microsoft.Data.SqlClient
+Imports MySqlConnector
+
+Namespace GallaTor.Data
+
+    ''' <summary>Base of the events a data worker reports to its caller.</summary>
+    Public Class DataProcessingEventArgs
+        Inherits EventArgs
+
+        Public Sub New(commandText As String)
+            Me.CommandText = commandText
+        End Sub
+
+        Public ReadOnly Property CommandText As String
+    End Class
+
+    ''' <summary>The query is about to run.</summary>
+    Public Class BeginExecQueryEventArgs
+        Inherits DataProcessingEventArgs
+
+        Public Sub New(commandText As String)
+            MyBase.New(commandText)
+        End Sub
+    End Class
+
+    ''' <summary>The query has run; its rows are about to be read.</summary>
+    Public Class EndExecQueryEventArgs
+        Inherits DataProcessingEventArgs
+
+        Public Sub New(commandText As String)
+            MyBase.New(commandText)
+        End Sub
+    End Class
+
+    ''' <summary>The rows are about to be loaded.</summary>
+    Public Class BeginLoadDataEventArgs
+        Inherits DataProcessingEventArgs
+
+        Public Sub New(commandText As String)
+            MyBase.New(commandText)
+        End Sub
+    End Class
+
+    ''' <summary>The rows are loaded.</summary>
+    Public Class EndLoadDataEventArgs
+        Inherits DataProcessingEventArgs
+
+        Public Sub New(commandText As String, count As Integer)
+            MyBase.New(commandText)
+            Me.Count = count
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+    End Class
+
+    ''' <summary>A store that can run its work in one transaction.</summary>
+    Public Interface IDatabaseTransaction
+        ReadOnly Property IsTransactionRunning As Boolean
+        Function BeginTransaction() As Guid
+        Sub CommitTransaction(uid As Guid)
+        Sub RollbackTransaction(uid As Guid)
+    End Interface
+
+End Namespace
+
+Namespace GallaTor.Data.SqlServer
+
+    ''' <summary>
+    ''' Runs commands on one connection, opened on first use and closed on Dispose. While a
+    ''' transaction runs, every command joins it.
+    ''' </summary>
+    Public Class SqlDataWorker
+        Implements IDisposable, IDatabaseTransaction
+
+        Private ReadOnly _ConnectionString As String
+        Private _Connection As MySqlConnection
+        Private _Transaction As MySqlTransaction
+        Private _TransactionUid As Guid
+
+        Public Sub New(connectionString As String)
+            _ConnectionString = connectionString
+        End Sub
+
+        Protected ReadOnly Property Connection As MySqlConnection
+            Get
+                If _Connection Is Nothing Then
+                    _Connection = New MySqlConnection(_ConnectionString)
+                    _Connection.Open()
+                End If
+                Return _Connection
+            End Get
+        End Property
+
+        ''' <summary>Runs a query and gives its rows, reporting each step to <paramref name="handler"/>.</summary>
+        Public Function GetDataTable(handler As EventHandler(Of DataProcessingEventArgs), commandType As CommandType,
+                                     commandText As String, ParamArray parameters As SqlParameter()) As DataTable
+            Using cmd As MySqlCommand = CreateCommand(commandType, commandText, parameters)
+                handler?.Invoke(Me, New BeginExecQueryEventArgs(commandText))
+                Using reader As MySqlDataReader = cmd.ExecuteReader()
+                    handler?.Invoke(Me, New EndExecQueryEventArgs(commandText))
+                    handler?.Invoke(Me, New BeginLoadDataEventArgs(commandText))
+                    Dim dt As New DataTable
+                    dt.Load(reader)
+                    handler?.Invoke(Me, New EndLoadDataEventArgs(commandText, dt.Rows.Count))
+                    Return dt
+                End Using
+            End Using
+        End Function
+
+        Private Function CreateCommand(commandType As CommandType, commandText As String, parameters As SqlParameter()) As MySqlCommand
+            Dim cmd As New MySqlCommand(commandText, Connection, _Transaction) With {.CommandType = commandType}
+            For Each p As SqlParameter In If(parameters, New SqlParameter() {})
+                Dim name As String = p.ParameterName.TrimStart("@"c)
+                cmd.Parameters.Add(New MySqlParameter("@" & name, If(p.Value, DBNull.Value)) With {.Direction = p.Direction})
+            Next
+            Return cmd
+        End Function
+
+        Public ReadOnly Property IsTransactionRunning As Boolean Implements IDatabaseTransaction.IsTransactionRunning
+            Get
+                Return _Transaction IsNot Nothing
+            End Get
+        End Property
+
+        Public Function BeginTransaction() As Guid Implements IDatabaseTransaction.BeginTransaction
+            _Transaction = Connection.BeginTransaction()
+            _TransactionUid = Guid.NewGuid
+            Return _TransactionUid
+        End Function
+
+        Public Sub CommitTransaction(uid As Guid) Implements IDatabaseTransaction.CommitTransaction
+            If _Transaction Is Nothing OrElse uid <> _TransactionUid Then Return
+            _Transaction.Commit()
+            _Transaction = Nothing
+        End Sub
+
+        Public Sub RollbackTransaction(uid As Guid) Implements IDatabaseTransaction.RollbackTransaction
+            If _Transaction Is Nothing OrElse uid <> _TransactionUid Then Return
+            _Transaction.Rollback()
+            _Transaction = Nothing
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _Transaction?.Dispose()
+            _Transaction = Nothing
+            _Connection?.Dispose()
+            _Connection = Nothing
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,48 @@
+Imports System.Configuration
+Imports GallaTor.UI.Core
+Imports MySqlConnector
+
+''' <summary>Test helpers: screens opened from the main window's menu, and rows put in the database.</summary>
+Public Module Ecran
+
+    ''' <summary>Opens the main window, clicks the menu entry <paramref name="entree"/> and gives the screen it shows.</summary>
+    Public Function Ouvrir(Of T As Form)(entree As String) As T
+        Dim main As New MainWindow(MainWindow.BuildServices())
+        main.Show()
+        MenuItem(main.MainMenuStrip.Items, entree).PerformClick()
+        Application.DoEvents()
+        Return main.OwnedForms.OfType(Of T)().Single()
+    End Function
+
+    Private Function MenuItem(items As ToolStripItemCollection, name As String) As ToolStripMenuItem
+        For Each item As ToolStripMenuItem In items
+            If item.Name = name Then Return item
+            Dim found = MenuItem(item.DropDownItems, name)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The control named <paramref name="name"/> on <paramref name="form"/>.</summary>
+    Public Function Ctl(Of T As Control)(form As Form, name As String) As T
+        Return DirectCast(form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    ''' <summary>Records the messages shown from now on, instead of showing them.</summary>
+    Public Function Messages() As List(Of String)
+        Dim l As New List(Of String)
+        UserMessage.Enregistrement = l
+        Return l
+    End Function
+
+    ''' <summary>Runs SQL on the database named by the connection string <paramref name="base"/>.</summary>
+    Public Sub Sql(base As String, text As String)
+        Using cn As New MySqlConnection(ConfigurationManager.ConnectionStrings(base).ConnectionString)
+            cn.Open()
+            Using cmd As New MySqlCommand(text, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+End Module
