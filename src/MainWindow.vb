@@ -20,7 +20,17 @@ Public Class MainWindow
 
         Dim elevage As ToolStripMenuItem = Groupe(_Menu.Items, "Elevage")
         Dim ipg As ToolStripMenuItem = Groupe(elevage.DropDownItems, "IPG")
+        Dim statistiques As ToolStripMenuItem = Groupe(elevage.DropDownItems, "Statistiques")
+        Dim controleLaitier As ToolStripMenuItem = Groupe(elevage.DropDownItems, "Contrôle laitier")
+        Dim facturation As ToolStripMenuItem = Groupe(_Menu.Items, "Facturation")
+        Dim gestionCotisation As ToolStripMenuItem = Groupe(facturation.DropDownItems, "Gestion cotisation")
+        Dim compteTiers As ToolStripMenuItem = Groupe(facturation.DropDownItems, "Compte tiers")
+        Dim compta As ToolStripMenuItem = Groupe(facturation.DropDownItems, "Compta")
+        Dim extractions As ToolStripMenuItem = Groupe(facturation.DropDownItems, "Extractions")
+
         Entree(ipg, "ExportEco68", "Extraction du fichier CSV ECO68", Function(s) New ExportEco68(s))
+
+        RetirerGroupesVides(_Menu.Items)
     End Sub
 
     ''' <summary>The program's services, built once at start.</summary>
@@ -33,6 +43,14 @@ Public Class MainWindow
         items.Add(item)
         Return item
     End Function
+
+    ''' <summary>Removes the groups that hold no entry.</summary>
+    Private Shared Sub RetirerGroupesVides(items As ToolStripItemCollection)
+        For Each item As ToolStripMenuItem In items.OfType(Of ToolStripMenuItem)().ToList()
+            If item.HasDropDownItems Then RetirerGroupesVides(item.DropDownItems)
+            If Not item.HasDropDownItems AndAlso String.IsNullOrEmpty(item.Name) Then items.Remove(item)
+        Next
+    End Sub
 
     Private Sub Entree(parent As ToolStripMenuItem, name As String, text As String, create As Func(Of IServiceProvider, Form))
         Dim item As New ToolStripMenuItem(text) With {.Name = name}

@@ -14,11 +14,89 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
         Private ReadOnly _StatusLabel As New ToolStripStatusLabel With {.Spring = True, .TextAlign = ContentAlignment.MiddleLeft}
         Private ReadOnly _ProgressBar As New ToolStripProgressBar With {.Visible = False}
 
+        Private ReadOnly _Banniere As New Panel With {.Dock = DockStyle.Top, .Height = 48, .Visible = False}
+        Private ReadOnly _BanniereTitre As New Label With {.Dock = DockStyle.Top, .Height = 22}
+        Private ReadOnly _BanniereTexte As New Label With {.Dock = DockStyle.Fill}
+        Private ReadOnly _BanniereImage As New PictureBox With {.Dock = DockStyle.Left, .Width = 48}
+
+        ''' <summary>Raised once the form is loaded and shown.</summary>
+        Public Event FormLoaded As EventHandler
+
         Public Sub New(services As IServiceProvider)
             Me.Services = services
             _StatusStrip.Items.AddRange(New ToolStripItem() {_StatusLabel, _ProgressBar})
+            _BanniereTitre.Font = New Font(_BanniereTitre.Font, FontStyle.Bold)
+            _Banniere.Controls.AddRange(New Control() {_BanniereTexte, _BanniereTitre, _BanniereImage})
+            Controls.Add(_Banniere)
             Controls.Add(_StatusStrip)
         End Sub
+
+        Protected Overrides Sub OnShown(e As EventArgs)
+            MyBase.OnShown(e)
+            RaiseEvent FormLoaded(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>Shows the form as a dialog of <paramref name="owner"/>, placed as asked.</summary>
+        Public Overloads Function ShowDialog(position As GallaTor.Winforms.Core.InitialFormPosition, owner As IWin32Window) As DialogResult
+            StartPosition = If(position = GallaTor.Winforms.Core.InitialFormPosition.CentreEcran OrElse
+                               position = GallaTor.Winforms.Core.InitialFormPosition.ScreenCenter,
+                               FormStartPosition.CenterScreen, FormStartPosition.CenterParent)
+            Return ShowDialog(owner)
+        End Function
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            AdditionnalDispose(disposing)
+            MyBase.Dispose(disposing)
+        End Sub
+
+        ''' <summary>Lets a form free its own resources when it is disposed.</summary>
+        Protected Overridable Sub AdditionnalDispose(disposing As Boolean)
+        End Sub
+
+        Public Property ShowBanniere As Boolean
+            Get
+                Return _Banniere.Visible
+            End Get
+            Set(value As Boolean)
+                _Banniere.Visible = value
+            End Set
+        End Property
+
+        Public Property BanniereTitre As String
+            Get
+                Return _BanniereTitre.Text
+            End Get
+            Set(value As String)
+                _BanniereTitre.Text = value
+            End Set
+        End Property
+
+        Public Property BanniereTexte As String
+            Get
+                Return _BanniereTexte.Text
+            End Get
+            Set(value As String)
+                _BanniereTexte.Text = value
+            End Set
+        End Property
+
+        Public Property BanniereImage As Image
+            Get
+                Return _BanniereImage.Image
+            End Get
+            Set(value As Image)
+                _BanniereImage.Image = value
+            End Set
+        End Property
+
+        Public Property ShowSizeGrip As Boolean
+            Get
+                Return _StatusStrip.SizingGrip
+            End Get
+            Set(value As Boolean)
+                _StatusStrip.SizingGrip = value
+            End Set
+        End Property
 
         ''' <summary>The program's service provider, handed to every screen.</summary>
         Protected ReadOnly Property Services As IServiceProvider
@@ -41,6 +119,28 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
 
         Protected Sub StatusClearInfo()
             _StatusLabel.Text = String.Empty
+        End Sub
+
+        ''' <summary>Clears the status text and the progress bar.</summary>
+        Protected Sub ResetAllStatusInfo()
+            StatusClearInfo()
+            ProgressBarReset()
+        End Sub
+
+        Protected Sub CursorSetHourglass()
+            Cursor = Cursors.WaitCursor
+        End Sub
+
+        Protected Sub CursorSetDefaut()
+            Cursor = Cursors.Default
+        End Sub
+
+        ''' <summary>Asks the form to count (and show) its elements: raises OnCompteElements.</summary>
+        Protected Sub CompteElements()
+            OnCompteElements(EventArgs.Empty)
+        End Sub
+
+        Protected Overridable Sub OnCompteElements(e As EventArgs)
         End Sub
 
         Protected Sub ProgressBarInitialize(max As Integer)
@@ -67,6 +167,8 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
         Protected Sub HandleBaseFormEvents(sender As Object, e As DataProcessingEventArgs)
             If TypeOf e Is BeginExecQueryEventArgs Then
                 BeginExecQueryAction(DirectCast(e, BeginExecQueryEventArgs))
+            ElseIf TypeOf e Is EndExecQueryEventArgs Then
+                EndExecQueryAction(DirectCast(e, EndExecQueryEventArgs))
             ElseIf TypeOf e Is BeginLoadDataEventArgs Then
                 BeginLoadDataAction(DirectCast(e, BeginLoadDataEventArgs))
             ElseIf TypeOf e Is EndLoadDataEventArgs Then
@@ -76,6 +178,9 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
 
         Protected Overridable Sub BeginExecQueryAction(e As BeginExecQueryEventArgs)
             Cursor = Cursors.WaitCursor
+        End Sub
+
+        Protected Overridable Sub EndExecQueryAction(e As EndExecQueryEventArgs)
         End Sub
 
         Protected Overridable Sub BeginLoadDataAction(e As BeginLoadDataEventArgs)

@@ -7,9 +7,20 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
     Public Enum BackStyleType
         Disabled
         Transparent
+        Transparente = Transparent
         Flat
         OnDialog
         Opaque
+        OpaqueWhenFocused
+        Alternate
+        Arrondi
+        BackDivBackStyle
+        Control
+        ControlParentBackcolor
+        Grid
+        Inherit
+        UseParent
+        UserControlInheritedStyle
     End Enum
 
     ''' <summary>A caption and an input control side by side.</summary>
@@ -18,6 +29,16 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Implements ISupportInitialize
 
         Private ReadOnly _Label As New Label With {.Dock = DockStyle.Left, .AutoSize = True, .TextAlign = ContentAlignment.MiddleLeft}
+
+        ''' <summary>Titre is the caption under another name.</summary>
+        Public Property Titre As String
+            Get
+                Return LabelText
+            End Get
+            Set(value As String)
+                LabelText = value
+            End Set
+        End Property
 
         Protected Sub New(input As Control)
             input.Dock = DockStyle.Fill
@@ -35,6 +56,15 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         End Property
 
         Public Property BackStyleType As BackStyleType
+
+        Public Property ShowLabel As Boolean
+            Get
+                Return _Label.Visible
+            End Get
+            Set(value As Boolean)
+                _Label.Visible = value
+            End Set
+        End Property
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
@@ -164,6 +194,467 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             End Set
         End Property
 
+    End Class
+
+    ''' <summary>A caption and a text box; events of the text box are raised by the control.</summary>
+    Public Class LabeledTextBox
+        Inherits LabeledControl
+
+        Private ReadOnly _TextBox As TextBox
+
+        Public Sub New()
+            Me.New(New TextBox)
+        End Sub
+
+        Private Sub New(textBox As TextBox)
+            MyBase.New(textBox)
+            _TextBox = textBox
+            AddHandler _TextBox.TextChanged, Sub(s, e) OnTextChanged(e)
+            AddHandler _TextBox.KeyDown, Sub(s, e) OnKeyDown(e)
+            AddHandler _TextBox.LostFocus, Sub(s, e) OnLostFocus(e)
+        End Sub
+
+        <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
+        Public Overrides Property Text As String
+            Get
+                Return _TextBox.Text
+            End Get
+            Set(value As String)
+                _TextBox.Text = value
+            End Set
+        End Property
+
+        Public Property MaxLength As Integer
+            Get
+                Return _TextBox.MaxLength
+            End Get
+            Set(value As Integer)
+                _TextBox.MaxLength = value
+            End Set
+        End Property
+
+        Public Property [ReadOnly] As Boolean
+            Get
+                Return _TextBox.ReadOnly
+            End Get
+            Set(value As Boolean)
+                _TextBox.ReadOnly = value
+            End Set
+        End Property
+
+        Public Property Multiline As Boolean
+            Get
+                Return _TextBox.Multiline
+            End Get
+            Set(value As Boolean)
+                _TextBox.Multiline = value
+            End Set
+        End Property
+
+        Public Property TextAlign As HorizontalAlignment
+            Get
+                Return _TextBox.TextAlign
+            End Get
+            Set(value As HorizontalAlignment)
+                _TextBox.TextAlign = value
+            End Set
+        End Property
+
+        Public Property CharacterCasing As CharacterCasing
+            Get
+                Return _TextBox.CharacterCasing
+            End Get
+            Set(value As CharacterCasing)
+                _TextBox.CharacterCasing = value
+            End Set
+        End Property
+
+        Public Property TextBackColor As Color
+            Get
+                Return _TextBox.BackColor
+            End Get
+            Set(value As Color)
+                If Not value.IsEmpty Then _TextBox.BackColor = value
+            End Set
+        End Property
+
+        Public Property TextEnabled As Boolean
+            Get
+                Return _TextBox.Enabled
+            End Get
+            Set(value As Boolean)
+                _TextBox.Enabled = value
+            End Set
+        End Property
+
+        Public Overrides ReadOnly Property Focused As Boolean
+            Get
+                Return _TextBox.Focused
+            End Get
+        End Property
+
+        Public Shadows Function Focus() As Boolean
+            Return _TextBox.Focus()
+        End Function
+
+    End Class
+
+    ''' <summary>A text box for a decimal number between MinimumValue and MaximumValue.</summary>
+    Public Class DecimalTextBox
+        Inherits TextBox
+        Implements ISupportInitialize
+
+        Private _Value As Decimal
+
+        Public Event ValueChanged As EventHandler
+
+        Public Sub New()
+            TextAlign = HorizontalAlignment.Right
+        End Sub
+
+        Public Property MinimumValue As Decimal = Decimal.MinValue
+        Public Property MaximumValue As Decimal = Decimal.MaxValue
+        Public Property MaximumDecimales As Integer = 2
+        Public Property ShowZero As Boolean = True
+        Public Property TextColor As Color
+        Public Property ContentBackColor As Color
+        Public Property ErrorTextColor As Color
+        Public Property ErrorContentBackColor As Color
+
+        Public Property Value As Decimal
+            Get
+                Return _Value
+            End Get
+            Set(value As Decimal)
+                value = Math.Round(Math.Max(MinimumValue, Math.Min(MaximumValue, value)), MaximumDecimales)
+                Dim changed As Boolean = (value <> _Value)
+                _Value = value
+                Text = If(value = 0D AndAlso Not ShowZero, String.Empty, value.ToString("N" & MaximumDecimales))
+                If changed Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Protected Overrides Sub OnValidating(e As CancelEventArgs)
+            Dim d As Decimal
+            If String.IsNullOrWhiteSpace(Text) Then
+                Value = 0D
+            ElseIf Decimal.TryParse(Text.Replace(" ", ""), d) Then
+                Value = d
+            Else
+                Value = _Value
+            End If
+            MyBase.OnValidating(e)
+        End Sub
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    ''' <summary>A caption and a decimal text box.</summary>
+    Public Class LabeledDecimalTextBox
+        Inherits LabeledControl
+
+        Private ReadOnly _Box As DecimalTextBox
+
+        Public Event ValueChanged As EventHandler
+
+        Public Sub New()
+            Me.New(New DecimalTextBox)
+        End Sub
+
+        Private Sub New(box As DecimalTextBox)
+            MyBase.New(box)
+            _Box = box
+            AddHandler _Box.ValueChanged, Sub(s, e) RaiseEvent ValueChanged(Me, e)
+        End Sub
+
+        Public Property Value As Decimal
+            Get
+                Return _Box.Value
+            End Get
+            Set(value As Decimal)
+                _Box.Value = value
+            End Set
+        End Property
+
+        Public Property MinimumValue As Decimal
+            Get
+                Return _Box.MinimumValue
+            End Get
+            Set(value As Decimal)
+                _Box.MinimumValue = value
+            End Set
+        End Property
+
+        Public Property MaximumValue As Decimal
+            Get
+                Return _Box.MaximumValue
+            End Get
+            Set(value As Decimal)
+                _Box.MaximumValue = value
+            End Set
+        End Property
+
+        Public Property MaximumDecimales As Integer
+            Get
+                Return _Box.MaximumDecimales
+            End Get
+            Set(value As Integer)
+                _Box.MaximumDecimales = value
+            End Set
+        End Property
+
+        Public Property ShowZero As Boolean
+            Get
+                Return _Box.ShowZero
+            End Get
+            Set(value As Boolean)
+                _Box.ShowZero = value
+            End Set
+        End Property
+
+        Public Property MaxLength As Integer
+            Get
+                Return _Box.MaxLength
+            End Get
+            Set(value As Integer)
+                _Box.MaxLength = value
+            End Set
+        End Property
+
+        Public Property TextEnabled As Boolean
+            Get
+                Return _Box.Enabled
+            End Get
+            Set(value As Boolean)
+                _Box.Enabled = value
+            End Set
+        End Property
+
+        Public Property TextColor As Color
+        Public Property ContentBackColor As Color
+        Public Property ErrorTextColor As Color
+        Public Property ErrorContentBackColor As Color
+    End Class
+
+    ''' <summary>A caption and a drop-down list of combo items (see GallaTor.UI.Core.IComboItem).</summary>
+    Public Class LabeledComboBox
+        Inherits LabeledControl
+
+        Private ReadOnly _Combo As ComboBox
+
+        Public Event ValueChanged As EventHandler
+
+        Public Sub New()
+            Me.New(New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList})
+        End Sub
+
+        Private Sub New(combo As ComboBox)
+            MyBase.New(combo)
+            _Combo = combo
+            AddHandler _Combo.SelectedIndexChanged, Sub(s, e) RaiseEvent ValueChanged(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>Fills the list with <paramref name="items"/> and selects the item whose id or model is <paramref name="selected"/>.</summary>
+        Public Sub Initialize(items As IEnumerable, Optional selected As Object = Nothing)
+            _Combo.Items.Clear()
+            For Each item As GallaTor.UI.Core.IComboItem In items
+                _Combo.Items.Add(item)
+            Next
+            If selected IsNot Nothing Then
+                SelectedValue = selected
+            ElseIf _Combo.Items.Count > 0 Then
+                _Combo.SelectedIndex = 0
+            End If
+        End Sub
+
+        Public Sub Clear()
+            _Combo.Items.Clear()
+            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _Combo.Items.Count
+            End Get
+        End Property
+
+        Public Sub SelectFirstItem()
+            If _Combo.Items.Count > 0 Then _Combo.SelectedIndex = 0
+        End Sub
+
+        Public ReadOnly Property SelectedItem As GallaTor.UI.Core.IComboItem
+            Get
+                Return TryCast(_Combo.SelectedItem, GallaTor.UI.Core.IComboItem)
+            End Get
+        End Property
+
+        Public ReadOnly Property SelectedModel As Object
+            Get
+                Return SelectedItem?.Model
+            End Get
+        End Property
+
+        Public Function GiveSelectedModel(Of T)() As T
+            Return If(SelectedModel Is Nothing, Nothing, CType(SelectedModel, T))
+        End Function
+
+        ''' <summary>The id of the item chosen; setting it chooses the item with that id (or that model).</summary>
+        Public Property SelectedValue As Object
+            Get
+                Return SelectedItem?.IdValue
+            End Get
+            Set(value As Object)
+                For i As Integer = 0 To _Combo.Items.Count - 1
+                    Dim item = DirectCast(_Combo.Items(i), GallaTor.UI.Core.IComboItem)
+                    If Object.Equals(item.IdValue, value) OrElse Object.Equals(item.Model, value) Then
+                        _Combo.SelectedIndex = i
+                        Return
+                    End If
+                Next
+                _Combo.SelectedIndex = -1
+            End Set
+        End Property
+
+        Public Property ListeEnabled As Boolean
+            Get
+                Return _Combo.Enabled
+            End Get
+            Set(value As Boolean)
+                _Combo.Enabled = value
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>A caption and a list of years; Annee is the year chosen (Nothing when none).</summary>
+    Public Class AnneeSelector
+        Inherits LabeledControl
+
+        Private ReadOnly _Combo As ComboBox
+
+        Public Event AnneeChanged As EventHandler
+
+        Public Sub New()
+            Me.New(New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList})
+        End Sub
+
+        Private Sub New(combo As ComboBox)
+            MyBase.New(combo)
+            _Combo = combo
+            AddHandler _Combo.SelectedIndexChanged, Sub(s, e) RaiseEvent AnneeChanged(Me, EventArgs.Empty)
+            FillAnnees(Date.Today.Year - 10)
+        End Sub
+
+        ''' <summary>Lists the years from <paramref name="premiere"/> to next year, the current one chosen.</summary>
+        Public Sub FillAnnees(premiere As Integer)
+            FillAnnees(premiere, Date.Today.Year + 1)
+        End Sub
+
+        ''' <summary>Lists the years from <paramref name="premiere"/> to <paramref name="derniere"/>, the current one (or the last) chosen.</summary>
+        Public Sub FillAnnees(premiere As Integer, derniere As Integer)
+            _Combo.Items.Clear()
+            For a As Integer = derniere To premiere Step -1
+                _Combo.Items.Add(a)
+            Next
+            Dim courante As Integer = Math.Min(Date.Today.Year, derniere)
+            _Combo.SelectedItem = If(_Combo.Items.Contains(courante), CObj(courante), If(_Combo.Items.Count > 0, _Combo.Items(0), Nothing))
+        End Sub
+
+        ''' <summary>Lists the years from <paramref name="premiere"/> to the current one, or to next year when <paramref name="anneeSuivante"/>.</summary>
+        Public Sub FillAnnees(premiere As Integer, anneeSuivante As Boolean)
+            FillAnnees(premiere, Date.Today.Year + If(anneeSuivante, 1, 0))
+        End Sub
+
+        Public Property Annee As GallaTor.Objets.References.Annee
+            Get
+                If _Combo.SelectedItem Is Nothing Then Return Nothing
+                Return New GallaTor.Objets.References.Annee(CInt(_Combo.SelectedItem))
+            End Get
+            Set(value As GallaTor.Objets.References.Annee)
+                If value Is Nothing Then
+                    _Combo.SelectedIndex = -1
+                Else
+                    If Not _Combo.Items.Contains(value.AnneeNumber) Then _Combo.Items.Add(value.AnneeNumber)
+                    _Combo.SelectedItem = value.AnneeNumber
+                End If
+            End Set
+        End Property
+
+        Public Property ListeEnabled As Boolean
+            Get
+                Return _Combo.Enabled
+            End Get
+            Set(value As Boolean)
+                _Combo.Enabled = value
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>Two links that ask to tick all or none of the rows of a list.</summary>
+    Public Class MultiSelect
+        Inherits UserControl
+
+        Private ReadOnly _Tous As New LinkLabel With {.Text = "Tout sélectionner", .AutoSize = True, .Dock = DockStyle.Left}
+        Private ReadOnly _Aucun As New LinkLabel With {.Text = "Tout désélectionner", .AutoSize = True, .Dock = DockStyle.Left}
+
+        Public Event SelectAll As EventHandler
+        Public Event SelectNone As EventHandler
+
+        Public Sub New()
+            Controls.Add(_Aucun)
+            Controls.Add(_Tous)
+            AddHandler _Tous.LinkClicked, Sub(s, e) PerformSelectAll()
+            AddHandler _Aucun.LinkClicked, Sub(s, e) PerformSelectNone()
+        End Sub
+
+        Public Sub PerformSelectAll()
+            RaiseEvent SelectAll(Me, EventArgs.Empty)
+        End Sub
+
+        Public Sub PerformSelectNone()
+            RaiseEvent SelectNone(Me, EventArgs.Empty)
+        End Sub
+
+        Public Property LinkedElementsCount As Integer
+    End Class
+
+    ''' <summary>The framework's grid: a Windows Forms DataGridView with its menu settings.</summary>
+    Public Class DataGridView
+        Inherits System.Windows.Forms.DataGridView
+
+        Public Property DisableContextMenu As Boolean
+        Public Property DisableTopLeftMenu As Boolean
+        Public Property HideOuterBorders As Boolean
+    End Class
+
+    ''' <summary>A column that shows an image for its value.</summary>
+    Public Class DataGridViewIconColumn
+        Inherits DataGridViewImageColumn
+    End Class
+
+    ''' <summary>A text column for decimal numbers.</summary>
+    Public Class DataGridViewDecimalTextBoxColumn
+        Inherits DataGridViewTextBoxColumn
+
+        Public Property MinimumValue As Decimal
+        Public Property MaximumValue As Decimal
+        Public Property MaximumDecimales As Integer
+    End Class
+
+    ''' <summary>A group box with a caption, whose panel holds the controls.</summary>
+    Public Class GroupBoxPanel
+        Inherits Krypton.Toolkit.KryptonGroupBox
+
+        Public Property BackStyleType As BackStyleType
+        Public Property CaptionStyle As Krypton.Toolkit.LabelStyle
+    End Class
+
+    ''' <summary>Base of the framework's user controls.</summary>
+    Public Class KryptonUserControl
+        Inherits UserControl
     End Class
 
 End Namespace

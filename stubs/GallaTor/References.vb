@@ -9,6 +9,10 @@ Namespace GallaTor.Objets.References
             AnneeNumber = d.Year
         End Sub
 
+        Public Sub New(annee As Integer)
+            AnneeNumber = annee
+        End Sub
+
         Public ReadOnly Property AnneeNumber As Integer
 
         Public ReadOnly Property PremierJanvier As Date
@@ -18,5 +22,15 @@ Namespace GallaTor.Objets.References
         End Property
 
     End Class
+
+    Public Module AnneeExtensions
+
+        ''' <summary>The year in the type the business objects take (one type here).</summary>
+        <System.Runtime.CompilerServices.Extension>
+        Public Function ToOldAnnee(annee As Annee) As Annee
+            Return annee
+        End Function
+
+    End Module
 
 End Namespace

@@ -24,12 +24,52 @@ Namespace Krypton.Toolkit
         TitleControl
         TitlePanel
         GroupBoxCaption
+        GroupBoxCaptionPanel
+        TitleInverted
         ToolTip
         SuperTip
         KeyTip
         Custom1
         Custom2
         Custom3
+    End Enum
+
+    Public Enum PaletteRelativeAlign
+        Inherit
+        Near
+        Center
+        Far
+    End Enum
+
+    Public Enum SeparatorStyle
+        LowProfile
+        HighProfile
+        HighInternalProfile
+    End Enum
+
+    Public Enum PaletteBackStyle
+        PanelClient
+        PanelAlternate
+        GroupPanel
+        GroupPanelAlternate
+        GroupClientLowProfile
+    End Enum
+
+    Public Enum PaletteColorStyle
+        Inherit
+        Solid
+        Linear
+    End Enum
+
+    Public Enum ButtonStyle
+        Standalone
+        BreadCrumb
+    End Enum
+
+    Public Enum PaletteButtonSpecStyle
+        Generic
+        ArrowUp
+        ArrowDown
     End Enum
 
     ''' <summary>Border settings of a palette state (kept, not drawn).</summary>
@@ -47,10 +87,37 @@ Namespace Krypton.Toolkit
         Public Property Color2 As Color
     End Class
 
-    ''' <summary>A palette state: the border and back settings a designer sets.</summary>
+    ''' <summary>Text settings of a palette state (kept, not drawn).</summary>
+    Public Class PaletteText
+        Public Property TextH As PaletteRelativeAlign
+        Public Property TextV As PaletteRelativeAlign
+        Public Property Font As Font
+        Public Property Color1 As Color
+        Public Property ColorStyle As PaletteColorStyle
+    End Class
+
+    ''' <summary>Image settings of a palette state (kept, not drawn).</summary>
+    Public Class PaletteImage
+        Public Property ImageH As PaletteRelativeAlign
+        Public Property ImageV As PaletteRelativeAlign
+    End Class
+
+    ''' <summary>Content settings of a palette state (kept, not drawn).</summary>
+    Public Class PaletteContent
+        Public ReadOnly Property ShortText As New PaletteText
+        Public ReadOnly Property LongText As New PaletteText
+        Public ReadOnly Property Image As New PaletteImage
+        Public Property TextH As PaletteRelativeAlign
+    End Class
+
+    ''' <summary>A palette state: the border, back and content settings a designer sets.</summary>
     Public Class PaletteState
         Public ReadOnly Property Border As New PaletteBorder
         Public ReadOnly Property Back As New PaletteBack
+        Public ReadOnly Property Content As New PaletteContent
+        Public ReadOnly Property ShortText As New PaletteText
+        Public Property Font As Font
+        Public Property ColorStyle As PaletteColorStyle
     End Class
 
     ''' <summary>Text and image of a Krypton control, mapped onto the plain control.</summary>
@@ -88,6 +155,17 @@ Namespace Krypton.Toolkit
         End Property
 
         Public Property DropDownArrowColor As Color
+        ''' <summary>The caption of a group box.</summary>
+        Public Property Heading As String
+            Get
+                Return _Owner.Text
+            End Get
+            Set(value As String)
+                _Owner.Text = value
+            End Set
+        End Property
+
+        Public Property Description As String
     End Class
 
     Public Class KryptonButton
@@ -160,6 +238,264 @@ Namespace Krypton.Toolkit
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
+    End Class
+
+    Public Class KryptonCheckBox
+        Inherits CheckBox
+
+        Public Sub New()
+            Values = New ContentValues(Me)
+            AutoSize = True
+        End Sub
+
+        Public ReadOnly Property Values As ContentValues
+        Public ReadOnly Property StateCommon As New PaletteState
+        Public Property LabelStyle As LabelStyle
+    End Class
+
+    Public Class KryptonRadioButton
+        Inherits RadioButton
+
+        Public Sub New()
+            Values = New ContentValues(Me)
+            AutoSize = True
+        End Sub
+
+        Public ReadOnly Property Values As ContentValues
+        Public ReadOnly Property StateCommon As New PaletteState
+        Public Property LabelStyle As LabelStyle
+    End Class
+
+    Public Class KryptonLinkLabel
+        Inherits LinkLabel
+
+        Public Sub New()
+            Values = New ContentValues(Me)
+            AutoSize = True
+        End Sub
+
+        Public ReadOnly Property Values As ContentValues
+        Public ReadOnly Property StateCommon As New PaletteState
+        Public Property LabelStyle As LabelStyle
+    End Class
+
+    ''' <summary>A label whose text wraps on several lines.</summary>
+    Public Class KryptonWrapLabel
+        Inherits Label
+
+        Public ReadOnly Property StateCommon As New PaletteState
+        Public Property LabelStyle As LabelStyle
+    End Class
+
+    Public Class KryptonTextBox
+        Inherits TextBox
+
+        Public ReadOnly Property StateCommon As New PaletteState
+    End Class
+
+    Public Class KryptonNumericUpDown
+        Inherits NumericUpDown
+
+        Public ReadOnly Property StateCommon As New PaletteState
+    End Class
+
+    Public Class KryptonListBox
+        Inherits ListBox
+
+        Public ReadOnly Property StateCommon As New PaletteState
+    End Class
+
+    Public Class KryptonPanel
+        Inherits Panel
+        Implements ISupportInitialize
+
+        Public ReadOnly Property StateCommon As New PaletteState
+        Public Property PanelBackStyle As PaletteBackStyle
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    ''' <summary>A separating line (a thin panel).</summary>
+    Public Class KryptonBorderEdge
+        Inherits Panel
+
+        Public Sub New()
+            BackColor = SystemColors.ControlDark
+            Size = New Size(50, 1)
+        End Sub
+
+        Public ReadOnly Property StateCommon As New PaletteState
+        Public Property Orientation As Orientation
+    End Class
+
+    ''' <summary>A group box whose client panel holds the controls.</summary>
+    Public Class KryptonGroupBox
+        Inherits GroupBox
+        Implements ISupportInitialize
+
+        Public Sub New()
+            Values = New ContentValues(Me)
+            Panel = New KryptonGroupPanel With {.Dock = DockStyle.Fill}
+            Controls.Add(Panel)
+        End Sub
+
+        Public ReadOnly Property Values As ContentValues
+        Public ReadOnly Property Panel As KryptonGroupPanel
+        Public ReadOnly Property StateCommon As New PaletteState
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    ''' <summary>The header values of a header group: the heading is shown in its title bar.</summary>
+    Public Class HeaderValues
+        Private ReadOnly _Title As Label
+
+        Public Sub New(title As Label)
+            _Title = title
+        End Sub
+
+        Public Property Heading As String
+            Get
+                Return _Title.Text
+            End Get
+            Set(value As String)
+                _Title.Text = value
+            End Set
+        End Property
+
+        Public Property Description As String
+        Public Property Image As Image
+    End Class
+
+    ''' <summary>A button shown in a header group's title bar.</summary>
+    Public Class ButtonSpecHeaderGroup
+        Inherits Component
+
+        Friend ReadOnly Button As New Button With {.Dock = DockStyle.Right, .AutoSize = True}
+
+        Public Event Click As EventHandler
+
+        Public Sub New()
+            AddHandler Button.Click, Sub(s, e) PerformClick()
+        End Sub
+
+        Public Sub PerformClick()
+            If Button.Enabled Then
+                RaiseEvent Click(Me, EventArgs.Empty)
+                KryptonCommand?.PerformExecute()
+            End If
+        End Sub
+
+        Public Property Text As String
+            Get
+                Return Button.Text
+            End Get
+            Set(value As String)
+                Button.Text = value
+            End Set
+        End Property
+
+        Public Property Image As Image
+            Get
+                Return Button.Image
+            End Get
+            Set(value As Image)
+                Button.Image = value
+            End Set
+        End Property
+
+        Public Property Type As PaletteButtonSpecStyle
+        Public Property UniqueName As String
+        Public Property KryptonCommand As KryptonCommand
+    End Class
+
+    Public Class ButtonSpecCollection
+        Inherits List(Of ButtonSpecHeaderGroup)
+
+        Friend Added As Action(Of ButtonSpecHeaderGroup)
+
+        Public Shadows Sub Add(item As ButtonSpecHeaderGroup)
+            MyBase.Add(item)
+            Added?.Invoke(item)
+        End Sub
+
+        Public Shadows Sub AddRange(items As ButtonSpecHeaderGroup())
+            For Each spec As ButtonSpecHeaderGroup In items
+                Add(spec)
+            Next
+        End Sub
+    End Class
+
+    ''' <summary>A panel with a title bar (heading and buttons) above its client panel.</summary>
+    Public Class KryptonHeaderGroup
+        Inherits Panel
+        Implements ISupportInitialize
+
+        Private ReadOnly _Header As New Panel With {.Dock = DockStyle.Top, .Height = 24}
+        Private ReadOnly _Title As New Label With {.Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleLeft}
+
+        Public Sub New()
+            Panel = New KryptonGroupPanel With {.Dock = DockStyle.Fill}
+            ValuesPrimary = New HeaderValues(_Title)
+            ValuesSecondary = New HeaderValues(New Label)
+            _Header.Controls.Add(_Title)
+            Controls.Add(Panel)
+            Controls.Add(_Header)
+            ButtonSpecs.Added = Sub(b) _Header.Controls.Add(b.Button)
+        End Sub
+
+        Public ReadOnly Property Panel As KryptonGroupPanel
+        Public ReadOnly Property ValuesPrimary As HeaderValues
+        Public ReadOnly Property ValuesSecondary As HeaderValues
+        Public ReadOnly Property ButtonSpecs As New ButtonSpecCollection
+        Public ReadOnly Property StateCommon As New PaletteState
+        Public Property HeaderVisibleSecondary As Boolean
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    ''' <summary>A command: an action with a text and an image, executed by the controls tied to it.</summary>
+    Public Class KryptonCommand
+        Inherits Component
+
+        Public Event Execute As EventHandler
+
+        Public Property Text As String
+        Public Property ImageSmall As Image
+        Public Property Enabled As Boolean = True
+
+        Public Sub PerformExecute()
+            If Enabled Then RaiseEvent Execute(Me, EventArgs.Empty)
+        End Sub
+    End Class
+
+    Public Class KryptonSplitContainer
+        Inherits SplitContainer
+        Implements ISupportInitialize
+
+        Public ReadOnly Property StateCommon As New PaletteState
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    Public Class KryptonDataGridViewButtonColumn
+        Inherits DataGridViewButtonColumn
     End Class
 
 End Namespace
