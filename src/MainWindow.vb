@@ -1,4 +1,5 @@
 Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Ipg
+Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Statistiques
 Imports Microsoft.Extensions.DependencyInjection
 
 ''' <summary>
@@ -29,6 +30,7 @@ Public Class MainWindow
         Dim extractions As ToolStripMenuItem = Groupe(facturation.DropDownItems, "Extractions")
 
         Entree(ipg, "ExportEco68", "Extraction du fichier CSV ECO68", Function(s) New ExportEco68(s))
+        Entree(statistiques, "VisuStatsHorsDelai", "Mouvements hors délai", Function(s) New VisuStatsHorsDelai(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub

@@ -21,3 +21,15 @@ INSERT INTO Presence (NumCheptel, NumBovin, DateEntree, CauseEntree, DateSortie,
     ('FR68001001', 'FR6800100101', '2022-01-15', 'A', NULL, NULL),
     ('FR68001001', 'FR6800100102', '2022-05-03', 'N', '2023-04-02', 'B'),
     ('FR68002002', 'FR6800200201', '2020-10-01', 'A', NULL, NULL);
+
+-- Statistiques: notification dates (two late movements), sires' breeds, a herd in Ardèche.
+USE ede;
+
+UPDATE Presence SET DateNotifEntree = DATE_ADD(DateEntree, INTERVAL 3 DAY),
+                    DateNotifSortie = DATE_ADD(DateSortie, INTERVAL 2 DAY);
+UPDATE Presence SET DateNotifEntree = DATE_ADD(DateEntree, INTERVAL 15 DAY)
+    WHERE NumBovin = 'FR6800100101' AND CauseEntree = 'A';
+UPDATE Presence SET DateNotifSortie = DATE_ADD(DateSortie, INTERVAL 12 DAY)
+    WHERE NumBovin = 'FR6800100102';
+
+INSERT INTO Filiation (NumBovin, RacePere) VALUES ('FR6800100101', '56'), ('FR6800100102', '38');

@@ -75,3 +75,118 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- EDE, Statistiques: the causes of movements, the dates the movements were notified (late
+-- declarations) and the breed type of each animal's sire.
+-- ---------------------------------------------------------------------------------------------
+USE ede;
+
+CREATE TABLE CauseEntree (
+    Code    CHAR(1)     NOT NULL PRIMARY KEY,
+    Libelle VARCHAR(50) NOT NULL
+);
+
+CREATE TABLE CauseSortie (
+    Code    CHAR(1)     NOT NULL PRIMARY KEY,
+    Libelle VARCHAR(50) NOT NULL
+);
+
+INSERT INTO CauseEntree (Code, Libelle) VALUES
+    ('N', 'Naissance'), ('A', 'Achat'), ('P', 'Prêt ou pension'), ('I', 'Importation');
+INSERT INTO CauseSortie (Code, Libelle) VALUES
+    ('B', 'Boucherie'), ('C', 'Auto-consommation'), ('E', 'Exportation'), ('H', 'Prêt ou pension'),
+    ('M', 'Mort'), ('V', 'Vente');
+
+ALTER TABLE Presence ADD DateNotifEntree DATE NULL, ADD DateNotifSortie DATE NULL;
+
+CREATE TABLE Filiation (
+    NumBovin VARCHAR(14) NOT NULL PRIMARY KEY REFERENCES Bovin (NumBovin),
+    RacePere VARCHAR(4)  NULL
+);
+
+-- ---------------------------------------------------------------------------------------------
+-- Statistiques: herd counts by category (modes, categories, the counts computed and the animals
+-- counted in each) and the UBE figures imported from GEREMIE.
+-- ---------------------------------------------------------------------------------------------
+USE lordaren;
+
+-- AvecPensions: animals entered in pension (entry cause P) are counted too.
+CREATE TABLE ModeExtractionEffectif (
+    IdModeExtraction      VARCHAR(10) NOT NULL PRIMARY KEY,
+    LibelleModeExtraction VARCHAR(60) NOT NULL,
+    AvecPensions          TINYINT(1)  NOT NULL
+);
+
+INSERT INTO ModeExtractionEffectif VALUES
+    ('STD', 'Bovins du cheptel (hors pensions)', 0),
+    ('PENSION', 'Bovins du cheptel et en pension', 1);
+
+-- An animal falls in the first category (by Ordre) of its sex (or of both when Sexe is null) whose
+-- age range, in whole months at the count's date, holds its age: AgeMinMois <= age < AgeMaxMois.
+CREATE TABLE CategorieEffectif (
+    CodeCategorie VARCHAR(4)  NOT NULL PRIMARY KEY,
+    NomLong       VARCHAR(60) NOT NULL,
+    Sexe          CHAR(1)     NULL,
+    AgeMinMois    INT         NOT NULL,
+    AgeMaxMois    INT         NULL,
+    Ordre         INT         NOT NULL
+);
+
+INSERT INTO CategorieEffectif VALUES
+    ('VE', 'Veaux de moins de 6 mois', NULL, 0, 6, 1),
+    ('F1', 'Femelles de 6 à 12 mois', 'F', 6, 12, 2),
+    ('F2', 'Génisses de 12 à 24 mois', 'F', 12, 24, 3),
+    ('VA', 'Vaches de 24 mois et plus', 'F', 24, NULL, 4),
+    ('M1', 'Mâles de 6 à 12 mois', 'M', 6, 12, 5),
+    ('M2', 'Mâles de 12 mois et plus', 'M', 12, NULL, 6);
+
+CREATE TABLE Effectif (
+    IdEffectif       INT         NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    NumCheptel       VARCHAR(12) NOT NULL,
+    DateEffectif     DATE        NOT NULL,
+    IdModeExtraction VARCHAR(10) NOT NULL REFERENCES ModeExtractionEffectif (IdModeExtraction),
+    DateExtraction   DATETIME    NOT NULL,
+    NombreBovins     INT         NOT NULL,
+    UNIQUE (NumCheptel, DateEffectif, IdModeExtraction)
+);
+
+-- The animals counted, as they were when the count was computed.
+CREATE TABLE EffectifBovin (
+    IdEffectif    INT         NOT NULL REFERENCES Effectif (IdEffectif),
+    NumBovin      VARCHAR(14) NOT NULL,
+    CodeCategorie VARCHAR(4)  NOT NULL,
+    Sexe          CHAR(1)     NOT NULL,
+    DateNaissance DATE        NOT NULL,
+    RacePere      VARCHAR(4)  NULL,
+    RaceMere      VARCHAR(4)  NULL,
+    Race          VARCHAR(4)  NOT NULL,
+    CauseEntree   CHAR(1)     NOT NULL,
+    PRIMARY KEY (IdEffectif, NumBovin)
+);
+
+-- UBE figures of a herd for a year, as GEREMIE computed them.
+CREATE TABLE MIL_UBE (
+    Annee                      INT           NOT NULL,
+    Departement                INT           NOT NULL,
+    NumeroCheptel              VARCHAR(8)    NOT NULL,
+    CotisationBovine           DECIMAL(12,2) NOT NULL,
+    CotisationOvine            DECIMAL(12,2) NOT NULL,
+    CotisationCaprine          DECIMAL(12,2) NOT NULL,
+    NombreJoursVache           INT           NOT NULL,
+    NombreJoursGenisse         INT           NOT NULL,
+    NombreJoursMale            INT           NOT NULL,
+    UbeVache                   DECIMAL(12,2) NOT NULL,
+    UbeAutresBovins            DECIMAL(12,2) NOT NULL,
+    NombreOvinsLait            INT           NOT NULL,
+    NombreOvinsViande          INT           NOT NULL,
+    NombreOvinsEngraissement   INT           NOT NULL,
+    UbeOvinsReproducteurs      DECIMAL(12,2) NOT NULL,
+    UbeOvinsEngraissement      DECIMAL(12,2) NOT NULL,
+    NombreCaprinsLait          INT           NOT NULL,
+    NombreCaprinsViande        INT           NOT NULL,
+    NombreCaprinsEngraissement INT           NOT NULL,
+    UbeCaprinsReproducteurs    DECIMAL(12,2) NOT NULL,
+    UbeCaprinsEngraissement    DECIMAL(12,2) NOT NULL,
+    PRIMARY KEY (Annee, Departement, NumeroCheptel)
+);

@@ -171,6 +171,8 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
                 EndExecQueryAction(DirectCast(e, EndExecQueryEventArgs))
             ElseIf TypeOf e Is BeginLoadDataEventArgs Then
                 BeginLoadDataAction(DirectCast(e, BeginLoadDataEventArgs))
+            ElseIf TypeOf e Is DataLoadingEventArgs Then
+                DataLoadingAction(DirectCast(e, DataLoadingEventArgs))
             ElseIf TypeOf e Is EndLoadDataEventArgs Then
                 EndLoadDataAction(DirectCast(e, EndLoadDataEventArgs))
             End If
@@ -184,6 +186,9 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
         End Sub
 
         Protected Overridable Sub BeginLoadDataAction(e As BeginLoadDataEventArgs)
+        End Sub
+
+        Protected Overridable Sub DataLoadingAction(e As DataLoadingEventArgs)
         End Sub
 
         Protected Overridable Sub EndLoadDataAction(e As EndLoadDataEventArgs)

@@ -19,6 +19,11 @@ Namespace GallaTor.UI.Core
             Me.Model = model
         End Sub
 
+        ''' <summary>An item whose model is its id.</summary>
+        Public Sub New(id As TValue, description As TText)
+            Me.New(id, description, id)
+        End Sub
+
         Public ReadOnly Property Id As TValue
         Public ReadOnly Property Description As TText
         Public ReadOnly Property Model As Object Implements IComboItem.Model

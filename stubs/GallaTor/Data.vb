@@ -45,6 +45,18 @@ Namespace GallaTor.Data
         End Sub
     End Class
 
+    ''' <summary>One more row has been loaded.</summary>
+    Public Class DataLoadingEventArgs
+        Inherits DataProcessingEventArgs
+
+        Public Sub New(commandText As String, index As Integer)
+            MyBase.New(commandText)
+            Me.Index = index
+        End Sub
+
+        Public ReadOnly Property Index As Integer
+    End Class
+
     ''' <summary>The rows are loaded.</summary>
     Public Class EndLoadDataEventArgs
         Inherits DataProcessingEventArgs
@@ -108,6 +120,13 @@ Namespace GallaTor.Data.SqlServer
                     handler?.Invoke(Me, New EndLoadDataEventArgs(commandText, dt.Rows.Count))
                     Return dt
                 End Using
+            End Using
+        End Function
+
+        ''' <summary>Runs a command that gives no rows and returns the count of rows it changed.</summary>
+        Public Function ExecuteNonQuery(commandType As CommandType, commandText As String, ParamArray parameters As SqlParameter()) As Integer
+            Using cmd As MySqlCommand = CreateCommand(commandType, commandText, parameters)
+                Return cmd.ExecuteNonQuery()
             End Using
         End Function
 

@@ -12,6 +12,28 @@ Namespace GallaTor.Extensions
             Return Strings.Right(s, length)
         End Function
 
+        ''' <summary>String.Format with the invariant culture.</summary>
+        <Extension>
+        Public Function ToFormatInvariant(format As String, ParamArray args As Object()) As String
+            Return String.Format(Globalization.CultureInfo.InvariantCulture, format, args)
+        End Function
+
+    End Module
+
+    Public Module NumberExtensions
+
+        ''' <summary>The value rounded to the nearest whole number (halves away from zero).</summary>
+        <Extension>
+        Public Function Arrondi(value As Decimal) As Integer
+            Return CInt(Math.Round(value, MidpointRounding.AwayFromZero))
+        End Function
+
+        ''' <summary>The number with its thousands separated ("1 234").</summary>
+        <Extension>
+        Public Function ToNumberString(value As Integer) As String
+            Return value.ToString("N0")
+        End Function
+
     End Module
 
 End Namespace
