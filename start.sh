@@ -5,6 +5,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build src/Lordaren.vbproj -c Release -v q -nologo
 src/Database/db.sh --sample
+[ -d ~/OpCom ] || cp -r stubs/opcom ~/OpCom
 stubs/printer.sh
 export MONO_IOMAP=all
 run=(mono src/bin/Release/net48/Lordaren.exe)

@@ -30,6 +30,7 @@ Public Class MainWindow
         Dim extractions As ToolStripMenuItem = Groupe(facturation.DropDownItems, "Extractions")
 
         Entree(ipg, "ExportEco68", "Extraction du fichier CSV ECO68", Function(s) New ExportEco68(s))
+        Entree(ipg, "OpComVersVse", "Fichier VSE des opérateurs commerciaux", Function(s) New OpComVersVse(s))
         Entree(statistiques, "VisuStatsHorsDelai", "Mouvements hors délai", Function(s) New VisuStatsHorsDelai(s))
 
         RetirerGroupesVides(_Menu.Items)

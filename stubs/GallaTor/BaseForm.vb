@@ -154,6 +154,13 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
             _ProgressBar.Value = Math.Max(_ProgressBar.Minimum, Math.Min(value, _ProgressBar.Maximum))
         End Sub
 
+        ''' <summary>True while the progress bar is shown.</summary>
+        Protected ReadOnly Property ProgressBarInitialized As Boolean
+            Get
+                Return _ProgressBar.Visible
+            End Get
+        End Property
+
         Protected Sub ProgressBarReset()
             _ProgressBar.Value = 0
             _ProgressBar.Visible = False

@@ -91,8 +91,12 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             _TextBox = textBox
             _Button = New Button With {.Text = "...", .Dock = DockStyle.Right, .Width = 26}
             AddHandler _Button.Click, AddressOf Choisir
+            AddHandler _TextBox.TextChanged, Sub(s, e) RaiseEvent FileChanged(Me, EventArgs.Empty)
             Controls.Add(_Button)
         End Sub
+
+        ''' <summary>Raised when the path shown changes.</summary>
+        Public Event FileChanged As EventHandler
 
         Public Property InitialDirectory As String
         Public Property Filter As String
@@ -124,9 +128,93 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             End Get
         End Property
 
+        ''' <summary>True when the path names an existing file.</summary>
+        Public ReadOnly Property FichierIsValid As Boolean
+            Get
+                Return Fichier IsNot Nothing AndAlso Fichier.Exists
+            End Get
+        End Property
+
+        Public Property TextEnabled As Boolean
+            Get
+                Return _TextBox.Enabled
+            End Get
+            Set(value As Boolean)
+                _TextBox.Enabled = value
+                _Button.Enabled = value
+            End Set
+        End Property
+
+        Public Sub ClearValue()
+            NomFichier = String.Empty
+        End Sub
+
         Private Sub Choisir(sender As Object, e As EventArgs)
             Using dlg As New OpenFileDialog With {.InitialDirectory = InitialDirectory, .Filter = Filter, .CheckFileExists = False, .FileName = NomFichier}
                 If dlg.ShowDialog(FindForm()) = DialogResult.OK Then NomFichier = dlg.FileName
+            End Using
+        End Sub
+
+    End Class
+
+    ''' <summary>A folder path typed or chosen with a folder dialog.</summary>
+    Public Class LabeledSelectFolderTextBox
+        Inherits LabeledControl
+
+        Private Shared ReadOnly _FileSystem As IFileSystem = New FileSystem()
+        Private ReadOnly _TextBox As TextBox
+        Private ReadOnly _Button As Button
+
+        Public Sub New()
+            Me.New(New TextBox)
+        End Sub
+
+        Private Sub New(textBox As TextBox)
+            MyBase.New(textBox)
+            _TextBox = textBox
+            _Button = New Button With {.Text = "...", .Dock = DockStyle.Right, .Width = 26}
+            AddHandler _Button.Click, AddressOf Choisir
+            Controls.Add(_Button)
+        End Sub
+
+        ''' <summary>The path shown.</summary>
+        Public Property NomRepertoire As String
+            Get
+                Return _TextBox.Text
+            End Get
+            Set(value As String)
+                _TextBox.Text = value
+            End Set
+        End Property
+
+        ''' <summary>The folder chosen, or Nothing when no path is given.</summary>
+        Public ReadOnly Property Repertoire As IDirectoryInfo
+            Get
+                If String.IsNullOrWhiteSpace(NomRepertoire) Then Return Nothing
+                Return _FileSystem.DirectoryInfo.New(NomRepertoire)
+            End Get
+        End Property
+
+        ''' <summary>True when the path names an existing folder.</summary>
+        Public ReadOnly Property RepertoireIsValid As Boolean
+            Get
+                Return Repertoire IsNot Nothing AndAlso Repertoire.Exists
+            End Get
+        End Property
+
+        Public Property TextEnabled As Boolean
+            Get
+                Return _TextBox.Enabled
+            End Get
+            Set(value As Boolean)
+                _TextBox.Enabled = value
+                _Button.Enabled = value
+            End Set
+        End Property
+
+        Private Sub Choisir(sender As Object, e As EventArgs)
+            Using dlg As New FolderBrowserDialog With {.SelectedPath = NomRepertoire}
+                If dlg.ShowDialog(FindForm()) = DialogResult.OK Then NomRepertoire = dlg.SelectedPath
             End Using
         End Sub
 
@@ -596,6 +684,7 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
     ''' <summary>Two links that ask to tick all or none of the rows of a list.</summary>
     Public Class MultiSelect
         Inherits UserControl
+        Implements ISupportInitialize
 
         Private ReadOnly _Tous As New LinkLabel With {.Text = "Tout sélectionner", .AutoSize = True, .Dock = DockStyle.Left}
         Private ReadOnly _Aucun As New LinkLabel With {.Text = "Tout désélectionner", .AutoSize = True, .Dock = DockStyle.Left}
@@ -619,6 +708,12 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         End Sub
 
         Public Property LinkedElementsCount As Integer
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
     End Class
 
     ''' <summary>The framework's grid: a Windows Forms DataGridView with its menu settings.</summary>

@@ -36,4 +36,14 @@ Namespace GallaTor.Extensions
 
     End Module
 
+    Public Module DateExtensions
+
+        ''' <summary>The date written with the custom format <paramref name="format"/>, whatever the culture.</summary>
+        <Extension>
+        Public Function ToCustomString(d As Date, format As String) As String
+            Return d.ToString(format, Globalization.CultureInfo.InvariantCulture)
+        End Function
+
+    End Module
+
 End Namespace

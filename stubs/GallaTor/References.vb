@@ -23,6 +23,53 @@ Namespace GallaTor.Objets.References
 
     End Class
 
+    ''' <summary>An ISO 8601 week: it starts on a Monday, and week 1 holds the year's first Thursday.</summary>
+    Public Class Semaine
+
+        ''' <summary>Week <paramref name="numero"/> of <paramref name="annee"/>; refuses a week the year does not have.</summary>
+        Public Sub New(annee As Integer, numero As Integer)
+            If numero < 1 OrElse numero > NombreSemaines(annee) Then Throw New ArgumentOutOfRangeException(NameOf(numero))
+            NumeroAnnee = annee
+            NumeroSemaine = numero
+        End Sub
+
+        Public ReadOnly Property NumeroAnnee As Integer
+        Public ReadOnly Property NumeroSemaine As Integer
+
+        ''' <summary>The week written as ISO 8601 does, e.g. 2026-W05.</summary>
+        Public ReadOnly Property NotationISO As String
+            Get
+                Return String.Format("{0:0000}-W{1:00}", NumeroAnnee, NumeroSemaine)
+            End Get
+        End Property
+
+        ''' <summary>The Monday the week starts on.</summary>
+        Public ReadOnly Property Lundi As Date
+            Get
+                Return PremierLundi(NumeroAnnee).AddDays(7 * (NumeroSemaine - 1))
+            End Get
+        End Property
+
+        ''' <summary>52 or 53.</summary>
+        Public Shared Function NombreSemaines(annee As Integer) As Integer
+            Return (PremierLundi(annee + 1) - PremierLundi(annee)).Days \ 7
+        End Function
+
+        Public Shared Function GetAllWeekOfYear(annee As Annee) As IEnumerable(Of Semaine)
+            Return Enumerable.Range(1, NombreSemaines(annee.AnneeNumber)).Select(Function(n) New Semaine(annee.AnneeNumber, n))
+        End Function
+
+        Private Shared Function PremierLundi(annee As Integer) As Date
+            Dim quatreJanvier As New Date(annee, 1, 4)
+            Return quatreJanvier.AddDays(-((CInt(quatreJanvier.DayOfWeek) + 6) Mod 7))
+        End Function
+
+        Public Overrides Function ToString() As String
+            Return NotationISO
+        End Function
+
+    End Class
+
     Public Module AnneeExtensions
 
         ''' <summary>The year in the type the business objects take (one type here).</summary>

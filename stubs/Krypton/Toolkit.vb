@@ -485,7 +485,28 @@ Namespace Krypton.Toolkit
         Inherits SplitContainer
         Implements ISupportInitialize
 
+        Public Sub New()
+            MyBase.Panel1.Controls.Add(Panel1)
+            MyBase.Panel2.Controls.Add(Panel2)
+        End Sub
+
         Public ReadOnly Property StateCommon As New PaletteState
+        Public Property SeparatorStyle As SeparatorStyle
+
+        ''' <summary>The panels the controls go in, each filling one side of the splitter.</summary>
+        Public Shadows ReadOnly Property Panel1 As New KryptonSplitterPanel With {.Dock = DockStyle.Fill}
+        Public Shadows ReadOnly Property Panel2 As New KryptonSplitterPanel With {.Dock = DockStyle.Fill}
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    Public Class KryptonSplitterPanel
+        Inherits Panel
+        Implements ISupportInitialize
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
@@ -496,6 +517,8 @@ Namespace Krypton.Toolkit
 
     Public Class KryptonDataGridViewButtonColumn
         Inherits DataGridViewButtonColumn
+
+        Public Property ButtonStyle As ButtonStyle
     End Class
 
 End Namespace
