@@ -79,18 +79,12 @@ Namespace Elevage.Objets.OpCom
         Friend Async Function LireMouvementsAsync(decalageSemaine As Integer) As Task(Of List(Of MvtOpCom))
             Dim premierJour As Date = Semaine.Lundi.AddDays(decalageSemaine)
             Dim mouvements As New List(Of MvtOpCom)
-            Using lecteur As StreamReader = Fichier.OpenText()
-                Dim ligne As String = Await lecteur.ReadLineAsync()
-                ligne = Await lecteur.ReadLineAsync()
-                While ligne IsNot Nothing
-                    If ligne.Trim().Length > 0 Then
-                        Dim mvt As MvtOpCom = MvtOpCom.FromCsv(ligne, TypeMouvement)
-                        If mvt Is Nothing OrElse mvt.DateMouvement < premierJour OrElse mvt.DateMouvement >= premierJour.AddDays(7) Then Return Nothing
-                        mouvements.Add(mvt)
-                    End If
-                    ligne = Await lecteur.ReadLineAsync()
-                End While
-            End Using
+            Dim lignes As String() = Await Task.Run(Function() Fichier.FileSystem.File.ReadAllLines(Fichier.FullName))
+            For Each ligne As String In lignes.Skip(1).Where(Function(l) l.Trim().Length > 0)
+                Dim mvt As MvtOpCom = MvtOpCom.FromCsv(ligne, TypeMouvement)
+                If mvt Is Nothing OrElse mvt.DateMouvement < premierJour OrElse mvt.DateMouvement >= premierJour.AddDays(7) Then Return Nothing
+                mouvements.Add(mvt)
+            Next
             Return mouvements
         End Function
 

@@ -39,18 +39,20 @@ Namespace Elevage.Objets.OpCom
         ''' mode a file counts only in a folder named by a week number inside a folder named by a year,
         ''' which give the file its week.
         ''' </summary>
-        Public Shared Async Function LoadAsync(dossier As IDirectoryInfo, patternEntree As String, patternSortie As String,
-                                               mode As FindFilesOpComMode, progress As IProgress(Of ProgressInfo)) As Task(Of FichierOpComCollection)
-            Dim trouves As List(Of FichierOpCom) = Await Task.Run(
-                Function() Chercher(dossier, patternEntree, TypeMouvementOpCom.Entree, mode).
-                           Concat(Chercher(dossier, patternSortie, TypeMouvementOpCom.Sortie, mode)).
-                           OrderBy(Function(f) f.Semaine.NotationISO).ThenBy(Function(f) f.TypeMouvement).ThenBy(Function(f) f.Fichier.FullName).ToList())
-            Dim result As FichierOpComCollection = NewInstance()
-            For Each f As FichierOpCom In trouves
-                result.Add(f)
-                progress?.Report(New ProgressInfo(result.Count, trouves.Count, f.Fichier.Name))
-            Next
-            Return result
+        Public Shared Function LoadAsync(dossier As IDirectoryInfo, patternEntree As String, patternSortie As String,
+                                         mode As FindFilesOpComMode, progress As IProgress(Of ProgressInfo)) As Task(Of FichierOpComCollection)
+            Return Task.Run(
+                Function()
+                    Dim trouves As List(Of FichierOpCom) = Chercher(dossier, patternEntree, TypeMouvementOpCom.Entree, mode).
+                        Concat(Chercher(dossier, patternSortie, TypeMouvementOpCom.Sortie, mode)).
+                        OrderBy(Function(f) f.Semaine.NotationISO).ThenBy(Function(f) f.TypeMouvement).ThenBy(Function(f) f.Fichier.FullName).ToList()
+                    Dim result As FichierOpComCollection = NewInstance()
+                    For Each f As FichierOpCom In trouves
+                        result.Add(f)
+                        progress?.Report(New ProgressInfo(result.Count, trouves.Count, f.Fichier.Name))
+                    Next
+                    Return result
+                End Function)
         End Function
 
         Private Shared Iterator Function Chercher(dossier As IDirectoryInfo, pattern As String, typeMouvement As TypeMouvementOpCom, mode As FindFilesOpComMode) As IEnumerable(Of FichierOpCom)
