@@ -1,5 +1,6 @@
 Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Ipg
 Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Statistiques
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Compta
 Imports Microsoft.Extensions.DependencyInjection
 
 ''' <summary>
@@ -32,6 +33,7 @@ Public Class MainWindow
         Entree(ipg, "ExportEco68", "Extraction du fichier CSV ECO68", Function(s) New ExportEco68(s))
         Entree(ipg, "OpComVersVse", "Fichier VSE des opérateurs commerciaux", Function(s) New OpComVersVse(s))
         Entree(statistiques, "VisuStatsHorsDelai", "Mouvements hors délai", Function(s) New VisuStatsHorsDelai(s))
+        Entree(compta, "GestBordereauxAtm", "Bordereaux de reversement A.T.M", Function(s) New GestBordereauxAtm(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub

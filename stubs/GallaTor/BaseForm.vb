@@ -99,7 +99,7 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
         End Property
 
         ''' <summary>The program's service provider, handed to every screen.</summary>
-        Protected ReadOnly Property Services As IServiceProvider
+        Protected Friend ReadOnly Property Services As IServiceProvider
 
         Public Property ShowStatusStrip As Boolean
             Get
@@ -112,7 +112,7 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
 
 #Region " Status and progress "
 
-        Protected Sub StatusSetInfo(icon As FormIcons, format As String, ParamArray args As Object())
+        Protected Friend Sub StatusSetInfo(icon As FormIcons, format As String, ParamArray args As Object())
             _StatusLabel.Text = If(args IsNot Nothing AndAlso args.Length > 0, String.Format(format, args), format)
             _StatusStrip.Refresh()
         End Sub
@@ -122,7 +122,7 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
         End Sub
 
         ''' <summary>Clears the status text and the progress bar.</summary>
-        Protected Sub ResetAllStatusInfo()
+        Protected Friend Sub ResetAllStatusInfo()
             StatusClearInfo()
             ProgressBarReset()
         End Sub
@@ -204,6 +204,27 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
 
 #End Region
 
+        ''' <summary>Adds to <paramref name="dGrid"/> a text column bound to <paramref name="dataPropertyName"/>.</summary>
+        Public Shared Sub CreateColumn(dGrid As System.Windows.Forms.DataGridView, dataPropertyName As String, headerText As String, width As Integer,
+                                       frozen As Boolean, [readOnly] As Boolean, format As String, alignment As DataGridViewContentAlignment, sortable As Boolean)
+            dGrid.AutoGenerateColumns = False
+            Dim col As New DataGridViewTextBoxColumn With {.Name = dataPropertyName, .DataPropertyName = dataPropertyName, .HeaderText = headerText,
+                .Width = width, .ReadOnly = [readOnly], .SortMode = If(sortable, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)}
+            col.DefaultCellStyle.Format = format
+            col.DefaultCellStyle.Alignment = alignment
+            dGrid.Columns.Add(col)
+            col.Frozen = frozen
+        End Sub
+
+    End Class
+
+    ''' <summary>The framework's plain form: a BaseForm.</summary>
+    Public Class SimpleBaseForm
+        Inherits BaseForm
+
+        Public Sub New(services As IServiceProvider)
+            MyBase.New(services)
+        End Sub
     End Class
 
 End Namespace

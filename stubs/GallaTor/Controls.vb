@@ -758,6 +758,41 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
     ''' <summary>Base of the framework's user controls.</summary>
     Public Class KryptonUserControl
         Inherits UserControl
+
+        Private ReadOnly Property ParentBaseForm As Global.GallaTor.Winforms.KryptonToolkit.Forms.BaseForm
+            Get
+                Return TryCast(ParentForm, Global.GallaTor.Winforms.KryptonToolkit.Forms.BaseForm)
+            End Get
+        End Property
+
+        ''' <summary>The services of the form that holds the control.</summary>
+        Protected ReadOnly Property Services As IServiceProvider
+            Get
+                Return ParentBaseForm?.Services
+            End Get
+        End Property
+
+        Protected ReadOnly Property IsDesignerHosted As Boolean
+            Get
+                Return DesignMode
+            End Get
+        End Property
+
+        Protected Sub ParentCursorSetHourglass()
+            If ParentForm IsNot Nothing Then ParentForm.Cursor = Cursors.WaitCursor
+        End Sub
+
+        Protected Sub ParentCursorSetDefaut()
+            If ParentForm IsNot Nothing Then ParentForm.Cursor = Cursors.Default
+        End Sub
+
+        Protected Sub ParentStatusSetInfo(icon As Global.GallaTor.UI.Core.FormIcons, text As String)
+            ParentBaseForm?.StatusSetInfo(icon, text)
+        End Sub
+
+        Protected Sub ParentResetAllStatusInfo()
+            ParentBaseForm?.ResetAllStatusInfo()
+        End Sub
     End Class
 
 End Namespace

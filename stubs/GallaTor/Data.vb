@@ -83,7 +83,8 @@ Namespace GallaTor.Data.SqlServer
 
     ''' <summary>
     ''' Runs commands on one connection, opened on first use and closed on Dispose. While a
-    ''' transaction runs, every command joins it.
+    ''' transaction runs, every command joins it, and so do the commands of the other workers on the
+    ''' same connection string (the transaction is ambient until it ends).
     ''' </summary>
     Public Class SqlDataWorker
         Implements IDisposable, IDatabaseTransaction
@@ -92,13 +93,24 @@ Namespace GallaTor.Data.SqlServer
         Private _Connection As MySqlConnection
         Private _Transaction As MySqlTransaction
         Private _TransactionUid As Guid
+        Private Shared ReadOnly _Ambiant As New Dictionary(Of String, SqlDataWorker)
 
         Public Sub New(connectionString As String)
             _ConnectionString = connectionString
         End Sub
 
+        ''' <summary>The other worker whose transaction runs on the same connection string, if any.</summary>
+        Private ReadOnly Property Ambiant As SqlDataWorker
+            Get
+                Dim w As SqlDataWorker = Nothing
+                If _Transaction Is Nothing AndAlso _Ambiant.TryGetValue(_ConnectionString, w) AndAlso w IsNot Me Then Return w
+                Return Nothing
+            End Get
+        End Property
+
         Protected ReadOnly Property Connection As MySqlConnection
             Get
+                If Ambiant IsNot Nothing Then Return Ambiant.Connection
                 If _Connection Is Nothing Then
                     _Connection = New MySqlConnection(_ConnectionString)
                     _Connection.Open()
@@ -131,12 +143,19 @@ Namespace GallaTor.Data.SqlServer
         End Function
 
         Private Function CreateCommand(commandType As CommandType, commandText As String, parameters As SqlParameter()) As MySqlCommand
-            Dim cmd As New MySqlCommand(commandText, Connection, _Transaction) With {.CommandType = commandType}
+            Dim cmd As New MySqlCommand(commandText, Connection, If(_Transaction, Ambiant?._Transaction)) With {.CommandType = commandType}
             For Each p As SqlParameter In If(parameters, New SqlParameter() {})
                 Dim name As String = p.ParameterName.TrimStart("@"c)
                 cmd.Parameters.Add(New MySqlParameter("@" & name, If(p.Value, DBNull.Value)) With {.Direction = p.Direction})
             Next
             Return cmd
+        End Function
+
+        ''' <summary>Runs a command and gives the first column of its first row.</summary>
+        Public Function ExecuteScalar(commandType As CommandType, commandText As String, ParamArray parameters As SqlParameter()) As Object
+            Using cmd As MySqlCommand = CreateCommand(commandType, commandText, parameters)
+                Return cmd.ExecuteScalar()
+            End Using
         End Function
 
         Public ReadOnly Property IsTransactionRunning As Boolean Implements IDatabaseTransaction.IsTransactionRunning
@@ -148,24 +167,31 @@ Namespace GallaTor.Data.SqlServer
         Public Function BeginTransaction() As Guid Implements IDatabaseTransaction.BeginTransaction
             _Transaction = Connection.BeginTransaction()
             _TransactionUid = Guid.NewGuid
+            _Ambiant(_ConnectionString) = Me
             Return _TransactionUid
         End Function
 
         Public Sub CommitTransaction(uid As Guid) Implements IDatabaseTransaction.CommitTransaction
             If _Transaction Is Nothing OrElse uid <> _TransactionUid Then Return
             _Transaction.Commit()
-            _Transaction = Nothing
+            FinTransaction()
         End Sub
 
         Public Sub RollbackTransaction(uid As Guid) Implements IDatabaseTransaction.RollbackTransaction
             If _Transaction Is Nothing OrElse uid <> _TransactionUid Then Return
             _Transaction.Rollback()
+            FinTransaction()
+        End Sub
+
+        Private Sub FinTransaction()
+            _Transaction?.Dispose()
             _Transaction = Nothing
+            Dim w As SqlDataWorker = Nothing
+            If _Ambiant.TryGetValue(_ConnectionString, w) AndAlso w Is Me Then _Ambiant.Remove(_ConnectionString)
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            _Transaction?.Dispose()
-            _Transaction = Nothing
+            FinTransaction()
             _Connection?.Dispose()
             _Connection = Nothing
         End Sub

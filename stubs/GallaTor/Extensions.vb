@@ -34,6 +34,11 @@ Namespace GallaTor.Extensions
             Return value.ToString("N0")
         End Function
 
+        <Extension>
+        Public Function ToNumberInvariantString(value As Integer) As String
+            Return value.ToString(Globalization.CultureInfo.InvariantCulture)
+        End Function
+
     End Module
 
     Public Module DateExtensions

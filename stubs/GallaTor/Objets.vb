@@ -1,6 +1,7 @@
 ' Stand-in for the GallaTor framework's object bases (GallaTor.Objets and GallaTor.Objets.Core, the
 ' vendor's, not served by any registry): the progress a long task reports, and the objects and
-' collections whose items a user ticks in a grid.
+' collections whose items a user ticks in a grid, and the object enums (names spelled two ways by the
+' screens are one value).
 Namespace GallaTor.Objets
 
     ''' <summary>Where a long task stands: step <see cref="Position"/> of <see cref="Maximum"/>, on <see cref="Message"/>.</summary>
@@ -16,6 +17,13 @@ Namespace GallaTor.Objets
         Public ReadOnly Property Maximum As Integer
         Public ReadOnly Property Message As String
     End Class
+
+    ''' <summary>A three-state filter: Null means "any".</summary>
+    Public Enum TriState
+        Null
+        [False]
+        [True]
+    End Enum
 
 End Namespace
 
@@ -67,5 +75,26 @@ Namespace GallaTor.Objets.Core
             Next
         End Sub
     End Class
+
+    ''' <summary>The state of an edit panel.</summary>
+    Public Enum ModeMajObjet
+        Aucun
+        Reset = Aucun
+        Creation
+        Create = Creation
+        Modification
+        Update = Modification
+    End Enum
+
+    ''' <summary>What was done to an object, as told to the lists that show it.</summary>
+    Public Enum ActionRealiseSurObjet
+        None
+        Creation
+        Create = Creation
+        MiseAJour
+        Update = MiseAJour
+        Suppression
+        Delete = Suppression
+    End Enum
 
 End Namespace

@@ -13,7 +13,19 @@ Namespace GallaTor.Objets.References
             AnneeNumber = annee
         End Sub
 
+        ''' <summary>A year written with 2 or 4 digits ("26" is 2026).</summary>
+        Public Sub New(code As String)
+            Dim n As Integer = Integer.Parse(code.Trim(), Globalization.CultureInfo.InvariantCulture)
+            AnneeNumber = If(n < 100, 2000 + n, n)
+        End Sub
+
         Public ReadOnly Property AnneeNumber As Integer
+
+        Public ReadOnly Property Notation2Chiffres As String
+            Get
+                Return (AnneeNumber Mod 100).ToString("00", Globalization.CultureInfo.InvariantCulture)
+            End Get
+        End Property
 
         Public ReadOnly Property PremierJanvier As Date
             Get
