@@ -33,3 +33,24 @@ UPDATE Presence SET DateNotifSortie = DATE_ADD(DateSortie, INTERVAL 12 DAY)
     WHERE NumBovin = 'FR6800100102';
 
 INSERT INTO Filiation (NumBovin, RacePere) VALUES ('FR6800100101', '56'), ('FR6800100102', '38');
+
+-- Compta: two organismes, a billing request, four pieces with their CVO (two payment slips, two
+-- invoices) to remit to the ATM this year.
+USE lordaren;
+
+INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('GDS68', 'GDS du Haut-Rhin'), ('ATMRU', 'ATM Ruminants');
+
+INSERT INTO DemandeFacturation (CodeOrganisme, AnneeComptable, NumeroDemande, Objet, TypeFacture) VALUES
+    ('GDS68', YEAR(CURDATE()), 1, 'Cotisations bovines', 'Cotisation');
+
+INSERT INTO BilanCvo (TypePiece, CodeOrganisme, AnneeComptable, DatePiece, LibellePiece, Campagne, IdDemandeFacturation, NumeroTiers, NomTiers) VALUES
+    ('B', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 20), 'Bordereau 001', YEAR(CURDATE()), NULL, 'FR68001001', 'GAEC DU HAUT RHIN'),
+    ('B', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 45), 'Bordereau 002', YEAR(CURDATE()), NULL, 'FR68002002', 'EARL DES PRES'),
+    ('F', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 30), 'Facture 00012', YEAR(CURDATE()), 1, 'FR68001001', 'GAEC DU HAUT RHIN'),
+    ('F', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 60), 'Facture 00013', YEAR(CURDATE()), 1, 'FR68002002', 'EARL DES PRES');
+
+INSERT INTO BilanCvoLigne (IdBilanCvo, Espece, NombrePieces, Ube, MontantHT, MontantTVA) VALUES
+    (1, 'Bovin', 3, 12.50, 45.00, 9.00), (1, 'Ovin', 1, 0.80, 6.00, 1.20),
+    (2, 'Bovin', 2, 8.00, 30.00, 6.00),
+    (3, 'Caprin', 1, 1.50, 10.00, 2.00),
+    (4, 'Bovin', 1, 4.00, 15.00, 3.00);

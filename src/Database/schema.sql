@@ -190,3 +190,93 @@ CREATE TABLE MIL_UBE (
     UbeCaprinsEngraissement    DECIMAL(12,2) NOT NULL,
     PRIMARY KEY (Annee, Departement, NumeroCheptel)
 );
+
+-- ---------------------------------------------------------------------------------------------
+-- Compta: ATM remittance slips and debt-transfer slips. The organismes, the billing requests, the
+-- CVO balance of each accounting piece (payment slip "B" or invoice/title "F") by species, and the
+-- CVO part of each fee, with the slip that holds each one.
+-- ---------------------------------------------------------------------------------------------
+USE lordaren;
+
+CREATE TABLE IF NOT EXISTS Organisme (
+    IdOrganisme  VARCHAR(10)  NOT NULL PRIMARY KEY,
+    LibelleCourt VARCHAR(100) NOT NULL
+);
+
+CREATE TABLE DemandeFacturation (
+    IdDemandeFacturation INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    CodeOrganisme        VARCHAR(10)  NOT NULL,
+    AnneeComptable       INT          NOT NULL,
+    NumeroDemande        INT          NOT NULL,
+    Objet                VARCHAR(100) NOT NULL,
+    TypeFacture          VARCHAR(50)  NOT NULL
+);
+
+CREATE TABLE BordereauAtm (
+    IdBordereauAtm    INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    CodeOrganisme     VARCHAR(10)  NOT NULL,
+    AnneeComptable    INT          NOT NULL,
+    NumeroOrdre       INT          NOT NULL,
+    Description       VARCHAR(500) NULL,
+    DateCreation      DATE         NOT NULL,
+    DateClotureCompte DATE         NULL,
+    DateValidation    DATE         NULL
+);
+
+CREATE TABLE BilanCvo (
+    IdBilanCvo           INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    TypePiece            CHAR(1)      NOT NULL,
+    CodeOrganisme        VARCHAR(10)  NOT NULL,
+    AnneeComptable       INT          NOT NULL,
+    DatePiece            DATE         NOT NULL,
+    LibellePiece         VARCHAR(100) NOT NULL,
+    Campagne             INT          NOT NULL,
+    IdDemandeFacturation INT          NULL,
+    NumeroTiers          VARCHAR(12)  NULL,
+    NomTiers             VARCHAR(100) NULL,
+    IdBordereauAtm       INT          NULL
+);
+
+-- Espece: Bovin, Ovin, Caprin, ForfaitOC, OvinCaprin, Equin or Volaille.
+CREATE TABLE BilanCvoLigne (
+    IdBilanCvo   INT           NOT NULL,
+    Espece       VARCHAR(12)   NOT NULL,
+    NombrePieces INT           NOT NULL,
+    Ube          DECIMAL(12,2) NOT NULL,
+    MontantHT    DECIMAL(12,2) NOT NULL,
+    MontantTVA   DECIMAL(12,2) NOT NULL,
+    PRIMARY KEY (IdBilanCvo, Espece)
+);
+
+CREATE TABLE BordereauTransDetteAtm (
+    IdBordereauTransDetteAtm INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    CodeOrganisme            VARCHAR(10)  NOT NULL,
+    AnneeComptable           INT          NOT NULL,
+    Campagne                 INT          NOT NULL,
+    NumeroOrdre              INT          NOT NULL,
+    Description              VARCHAR(500) NULL,
+    DateCreation             DATE         NOT NULL,
+    DateValidation           DATE         NULL
+);
+
+CREATE TABLE BordereauTransDetteAtmEnvoi (
+    IdEnvoi                  INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdBordereauTransDetteAtm INT          NOT NULL,
+    DateEnvoi                DATE         NOT NULL,
+    Utilisateur              VARCHAR(50)  NOT NULL
+);
+
+CREATE TABLE BilanCvoCotisation (
+    IdCotisation             INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdTypeCotisation         INT           NOT NULL,
+    CodeOrganisme            VARCHAR(10)   NOT NULL,
+    NumeroOrdre              INT           NOT NULL,
+    NumeroTiers              VARCHAR(12)   NOT NULL,
+    Destinataire             VARCHAR(100)  NOT NULL,
+    Commune                  VARCHAR(100)  NOT NULL,
+    HasTitre                 BOOLEAN       NOT NULL,
+    CvoUbe                   DECIMAL(12,2) NOT NULL,
+    CvoHT                    DECIMAL(12,2) NOT NULL,
+    CvoTVA                   DECIMAL(12,2) NOT NULL,
+    IdBordereauTransDetteAtm INT           NULL
+);

@@ -271,6 +271,15 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             End Set
         End Property
 
+        Public Property [ReadOnly] As Boolean
+            Get
+                Return Not _Picker.Enabled
+            End Get
+            Set(value As Boolean)
+                _Picker.Enabled = Not value
+            End Set
+        End Property
+
         ''' <summary>The date chosen, or Date.MinValue when none is.</summary>
         Public Property Value As Date
             Get
@@ -758,6 +767,13 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
     ''' <summary>Base of the framework's user controls.</summary>
     Public Class KryptonUserControl
         Inherits UserControl
+        Implements ISupportInitialize
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
 
         Private ReadOnly Property ParentBaseForm As Global.GallaTor.Winforms.KryptonToolkit.Forms.BaseForm
             Get

@@ -35,6 +35,29 @@ Public Module Ecran
         Return l
     End Function
 
+    ''' <summary>Runs <paramref name="action"/> on the next <typeparamref name="T"/> dialog once it is shown (a modal dialog blocks its caller).</summary>
+    Public Sub QuandOuvert(Of T As Form)(action As Action(Of T))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                                   If f Is Nothing Then Return
+                                   timer.Dispose()
+                                   action(f)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>Gives the first value of the first row that <paramref name="text"/> selects (Nothing when none).</summary>
+    Public Function Valeur(base As String, text As String) As Object
+        Using cn As New MySqlConnection(ConfigurationManager.ConnectionStrings(base).ConnectionString)
+            cn.Open()
+            Using cmd As New MySqlCommand(text, cn)
+                Dim v As Object = cmd.ExecuteScalar()
+                Return If(IsDBNull(v), Nothing, v)
+            End Using
+        End Using
+    End Function
+
     ''' <summary>Runs SQL on the database named by the connection string <paramref name="base"/>.</summary>
     Public Sub Sql(base As String, text As String)
         Using cn As New MySqlConnection(ConfigurationManager.ConnectionStrings(base).ConnectionString)

@@ -41,8 +41,11 @@ Namespace Facturation.Editions
 
         Private Function DessinerPage(e As PrintPageEventArgs, premiere As Integer, page As Integer) As Integer
             Dim g As Graphics = e.Graphics
-            Dim zone As Rectangle = e.MarginBounds
-            Using fTitre As New Font("Arial", 14, FontStyle.Bold), fTexte As New Font("Arial", 9), fGras As New Font("Arial", 9, FontStyle.Bold)
+            ' Drawn in points: the margins (in hundredths of an inch) are converted.
+            g.PageUnit = GraphicsUnit.Point
+            Dim m As Rectangle = e.MarginBounds
+            Dim zone As New Rectangle(CInt(m.X * 0.72), CInt(m.Y * 0.72), CInt(m.Width * 0.72), CInt(m.Height * 0.72))
+            Using fTitre As New Font("Arial", 12, FontStyle.Bold), fTexte As New Font("Arial", 9), fGras As New Font("Arial", 9, FontStyle.Bold)
                 Dim y As Single = zone.Top
                 g.DrawString(Titre, fTitre, Brushes.Black, zone.Left, y)
                 y += fTitre.GetHeight(g) + 6
@@ -52,30 +55,32 @@ Namespace Facturation.Editions
                 Next
                 y += 8
                 Dim h As Single = fTexte.GetHeight(g) + 2
-                DessinerLigne(g, Colonnes.Select(Function(c) c.Libelle).ToArray(), fGras, zone.Left, y)
+                DessinerLigne(g, Colonnes.Select(Function(c) c.Libelle).ToArray(), fGras, zone.Left, y, zone.Width)
                 y += h
                 g.DrawLine(Pens.Black, zone.Left, y, zone.Right, y)
                 Dim i As Integer = premiere
                 While i < Lignes.Count AndAlso y + 2 * h < zone.Bottom
-                    DessinerLigne(g, Lignes(i), fTexte, zone.Left, y)
+                    DessinerLigne(g, Lignes(i), fTexte, zone.Left, y, zone.Width)
                     y += h
                     i += 1
                 End While
                 If i >= Lignes.Count AndAlso Total IsNot Nothing Then
                     g.DrawLine(Pens.Black, zone.Left, y, zone.Right, y)
-                    DessinerLigne(g, Total, fGras, zone.Left, y + 2)
+                    DessinerLigne(g, Total, fGras, zone.Left, y + 2, zone.Width)
                 End If
                 g.DrawString("Page " & page, fTexte, Brushes.Black, zone.Right - 60, zone.Bottom)
                 Return i
             End Using
         End Function
 
-        Private Sub DessinerLigne(g As Graphics, valeurs As String(), police As Font, x As Single, y As Single)
+        ''' <summary>Draws one row; the columns share the width of the page in proportion to their widths.</summary>
+        Private Sub DessinerLigne(g As Graphics, valeurs As String(), police As Font, x As Single, y As Single, largeurPage As Single)
+            Dim echelle As Single = largeurPage / Colonnes.Sum(Function(c) c.Largeur)
             For c As Integer = 0 To Math.Min(valeurs.Length, Colonnes.Count) - 1
                 Dim col = Colonnes(c)
-                Dim format As New StringFormat With {.Alignment = If(col.ADroite, StringAlignment.Far, StringAlignment.Near), .Trimming = StringTrimming.EllipsisCharacter, .FormatFlags = StringFormatFlags.NoWrap}
-                g.DrawString(valeurs(c), police, Brushes.Black, New RectangleF(x, y, col.Largeur - 4, police.GetHeight(g) + 2), format)
-                x += col.Largeur
+                Dim format As New StringFormat With {.Alignment = If(col.ADroite, StringAlignment.Far, StringAlignment.Near), .Trimming = StringTrimming.EllipsisCharacter}
+                g.DrawString(valeurs(c), police, Brushes.Black, New RectangleF(x, y, col.Largeur * echelle - 4, 2 * police.GetHeight(g)), format)
+                x += col.Largeur * echelle
             Next
         End Sub
 

@@ -1,4 +1,5 @@
 Imports GallaTor.Data
+Imports GallaTor.Extensions
 Imports GallaTor.Objets.Core
 Imports GallaTor.Objets.References
 Imports GallaTor.UI.Core

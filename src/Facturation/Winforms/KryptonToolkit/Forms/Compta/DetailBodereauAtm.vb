@@ -23,7 +23,7 @@ Public NotInheritable Class DetailBodereauAtm
     Private _BAllowClosing As Boolean
 
     Public Sub Init(bord As BordereauAtm, mode As ModeConstitutionBordAtm)
-        Call ArgumentNullException.ThrowIfNull(bord, NameOf(bord))
+        If bord Is Nothing Then Throw New ArgumentNullException(NameOf(bord))
 
         ' Loading stays off until FormLoaded, so filling the year selector and the filter combo
         ' below does not load the grids yet. Only the FormLoaded handler does the full load.
