@@ -68,8 +68,14 @@ Namespace GallaTor.UI.Specialized
     Public Class StringComboItem
         Inherits GallaTor.UI.Core.ComboItem(Of String, String)
 
-        Public Sub New(id As String, description As String, Optional model As Object = Nothing)
-            MyBase.New(id, description, If(model, id))
+        ''' <summary>An item whose model is its id.</summary>
+        Public Sub New(id As String, description As String)
+            MyBase.New(id, description, id)
+        End Sub
+
+        ''' <summary>An item of model <paramref name="model"/>; an item given Nothing has no model.</summary>
+        Public Sub New(id As String, description As String, model As Object)
+            MyBase.New(id, description, model)
         End Sub
     End Class
 
@@ -80,7 +86,11 @@ Namespace GallaTor.UI.Specialized
             MyBase.New(False)
         End Sub
 
-        Public Overloads Sub Add(id As String, description As String, Optional model As Object = Nothing)
+        Public Overloads Sub Add(id As String, description As String)
+            Add(New StringComboItem(id, description))
+        End Sub
+
+        Public Overloads Sub Add(id As String, description As String, model As Object)
             Add(New StringComboItem(id, description, model))
         End Sub
     End Class

@@ -18,16 +18,16 @@ Namespace GallaTor.Objets
         Public ReadOnly Property Message As String
     End Class
 
-    ''' <summary>A three-state filter: Null means "any".</summary>
-    Public Enum TriState
-        Null
-        [False]
-        [True]
-    End Enum
-
 End Namespace
 
 Namespace GallaTor.Objets.Core
+
+    ''' <summary>A filter on a yes/no value: only yes, only no, or either (Null).</summary>
+    Public Enum TriState
+        [False]
+        [True]
+        Null
+    End Enum
 
     ''' <summary>An object a user ticks in a list; it is ticked when created.</summary>
     Public MustInherit Class SelectableObject

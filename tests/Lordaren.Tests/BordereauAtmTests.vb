@@ -1,3 +1,4 @@
+Imports GallaTor.UI.Core
 Imports GallaTor.Winforms.KryptonToolkit.Controls
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Compta
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Editions
@@ -10,11 +11,12 @@ Public Class BordereauAtmTests
     Private Shared Sub Pieces()
         Sql("Lordaren", "DELETE FROM BilanCvoLigne; DELETE FROM BilanCvo; DELETE FROM BordereauAtm; DELETE FROM DemandeFacturation; DELETE FROM Organisme;
             INSERT INTO Organisme VALUES ('GDS68', 'GDS du Haut-Rhin');
-            INSERT INTO DemandeFacturation VALUES (7, 'GDS68', " & Annee & ", 1, 'Cotisations', 'Cotisation');
+            INSERT INTO DemandeFacturation VALUES (7, 'GDS68', " & Annee & ", 1, 'Cotisations', 'Cotisation'), (8, 'GDS68', " & Annee & ", 2, 'Analyses', 'Prestation');
             INSERT INTO BilanCvo (IdBilanCvo, TypePiece, CodeOrganisme, AnneeComptable, DatePiece, LibellePiece, Campagne, IdDemandeFacturation, NumeroTiers, NomTiers) VALUES
               (1, 'B', 'GDS68', " & Annee & ", '" & Annee & "-01-10', 'Bordereau 001', " & Annee & ", NULL, 'FR68001001', 'GAEC A'),
               (2, 'B', 'GDS68', " & Annee & ", '" & Annee & "-01-20', 'Bordereau 002', " & Annee & ", NULL, 'FR68002002', 'EARL B'),
               (3, 'F', 'GDS68', " & Annee & ", '" & Annee & "-01-15', 'Facture 00012', " & Annee & ", 7, 'FR68001001', 'GAEC A'),
+              (5, 'F', 'GDS68', " & Annee & ", '" & Annee & "-01-16', 'Facture 00013', " & Annee & ", 8, 'FR68002002', 'EARL B'),
               (4, 'B', 'GDS68', " & Annee - 1 & ", '" & Annee - 1 & "-03-01', 'Bordereau ancien', " & Annee - 1 & ", NULL, 'FR68001001', 'GAEC A');
             INSERT INTO BilanCvoLigne VALUES (1, 'Bovin', 3, 12.5, 45, 9), (1, 'Ovin', 1, 0.8, 6, 1.2), (2, 'Bovin', 2, 8, 30, 6), (3, 'Caprin', 1, 1.5, 10, 2), (4, 'Bovin', 1, 1, 1, 0);")
     End Sub
@@ -40,6 +42,10 @@ Public Class BordereauAtmTests
         QuandOuvert(composer)
         Cliquer(f, "Btn_Creer")
     End Sub
+
+    Private Shared Function Lignes(f As Form, grille As String) As String()
+        Return Ctl(Of DataGridView)(f, grille).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("LibellePiece").Value)).ToArray()
+    End Function
 
     <Fact>
     Public Sub CreerComposerValiderImprimerSupprimer_FromTheMenu()
@@ -90,6 +96,93 @@ Public Class BordereauAtmTests
             Assert.Equal(0, Ctl(Of DataGridView)(f, "dGrid_Bordereaux").Rows.Count)
         End Using
         Assert.Empty(msgs)
+    End Sub
+
+    <Fact>
+    Public Sub CompositionTitres_FiltersByBillingRequest_AndLeavingWithoutSavingAsksFirst()
+        Pieces()
+        Dim msgs = Messages()
+        Using f = Ecran()
+            Dim questions As Integer
+            Creer(f, "Titres", Sub(d)
+                                   UserMessage.ReponseEnregistree = UserMessageResponse.No
+                                   Cliquer(d, "btnAjouterTout")
+                                   Cliquer(d, "Btn_Annuler")
+                                   questions = msgs.Count
+                                   Assert.True(d.Visible)
+                                   UserMessage.ReponseEnregistree = UserMessageResponse.Yes
+                                   Cliquer(d, "Btn_Annuler")
+                               End Sub)
+            Assert.Equal(1, questions)
+            Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM BilanCvo WHERE IdBordereauAtm IS NOT NULL"))
+
+            Dim filtre As String() = Nothing, dispo As String() = Nothing
+            QuandOuvert(Of DetailBodereauAtm)(Sub(d)
+                                                  Dim cmb = Ctl(Of LabeledComboBox)(d, "cmbFilterDemFact")
+                                                  filtre = {cmb.Visible.ToString(), cmb.Count.ToString()}
+                                                  cmb.SelectedValue = "8"
+                                                  dispo = Lignes(d, "dGrid_ElementsDispo")
+                                                  Cliquer(d, "Btn_AjouterLot")
+                                                  Cliquer(d, "Btn_Enregistrer")
+                                              End Sub)
+            Cliquer(f, "btnCompositionTitres")
+            Assert.Equal({"True", "3"}, filtre)
+            Assert.Equal({"Facture 00013"}, dispo)
+            Assert.Equal("1", Ctl(Of LabeledTextBox)(f, "txtNbTitres").Text)
+            Assert.Equal(5, Valeur("Lordaren", "SELECT IdBilanCvo FROM BilanCvo WHERE IdBordereauAtm IS NOT NULL"))
+        End Using
+        Assert.Equal({"Quitter sans sauvegarder les modifications ?|Etes-vous sûr de vouloir quitter cette fenêtre sans sauvegarder les modifications de la composition de ce bordereau de reversement ?",
+                      "Quitter sans sauvegarder les modifications ?|Etes-vous sûr de vouloir quitter cette fenêtre sans sauvegarder les modifications de la composition de ce bordereau de reversement ?"}, msgs)
+    End Sub
+
+    <Fact>
+    Public Sub Modifier_SavesDescriptionAndClosingDate_WhichBoundsTheSlipsOffered()
+        Pieces()
+        Sql("Lordaren", "INSERT INTO BordereauAtm VALUES (9, 'GDS68', " & Annee & ", 4, 'Avant', '" & Annee & "-02-01', NULL, NULL)")
+        Dim msgs = Messages()
+        Using f = Ecran()
+            Dim grille = Ctl(Of DataGridView)(f, "dGrid_Bordereaux")
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grille, {EventArgs.Empty})
+            Dim txt = Ctl(Of LabeledTextBox)(f, "txtDescription")
+            txt.Text = "Après"
+            txt.DataBindings("Text").WriteValue()
+            Dim cloture = Ctl(Of LabeledDateSelector)(f, "txtDtCloture")
+            cloture.Value = New Date(Annee, 1, 15)
+            cloture.DataBindings("Value").WriteValue()
+            Cliquer(f, "Btn_Modifier")
+            Assert.False(Ctl(Of Control)(f, "grpBoxCaracteristique").Visible)
+            Assert.Equal("Après", Valeur("Lordaren", "SELECT Description FROM BordereauAtm WHERE IdBordereauAtm = 9"))
+            Assert.Equal(New Date(Annee, 1, 15), Valeur("Lordaren", "SELECT DateClotureCompte FROM BordereauAtm WHERE IdBordereauAtm = 9"))
+
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grille, {EventArgs.Empty})
+            Dim dispo As String() = Nothing
+            QuandOuvert(Of DetailBodereauAtm)(Sub(d)
+                                                  dispo = Lignes(d, "dGrid_ElementsDispo")
+                                                  Cliquer(d, "Btn_Annuler")
+                                              End Sub)
+            Cliquer(f, "btnCompositionBord")
+            Assert.Equal({"Bordereau 001"}, dispo)
+        End Using
+        Assert.Single(msgs)
+    End Sub
+
+    <Fact>
+    Public Sub Enregistrer_WhenAnotherSlipTookAPiece_SavesNothingAndStaysOpen()
+        Pieces()
+        Dim msgs = Messages()
+        Using f = Ecran()
+            Dim ouvert As Boolean
+            Creer(f, "Conflit", Sub(d)
+                                    Cliquer(d, "btnAjouterTout")
+                                    Sql("Lordaren", "UPDATE BilanCvo SET IdBordereauAtm = 999 WHERE IdBilanCvo = 2")
+                                    Cliquer(d, "Btn_Enregistrer")
+                                    ouvert = d.Visible
+                                    Cliquer(d, "Btn_Annuler")
+                                End Sub)
+            Assert.True(ouvert)
+            Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM BilanCvo WHERE IdBordereauAtm IS NOT NULL AND IdBordereauAtm <> 999"))
+        End Using
+        Assert.Equal("Composition impossible|La pièce Bordereau 002 est rattachée à un autre bordereau de reversement.", msgs(0))
     End Sub
 
 End Class
