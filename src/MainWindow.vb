@@ -1,6 +1,7 @@
 Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Ipg
 Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Statistiques
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Compta
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
 Imports Microsoft.Extensions.DependencyInjection
 
 ''' <summary>
@@ -34,6 +35,8 @@ Public Class MainWindow
         Entree(ipg, "OpComVersVse", "Fichier VSE des opérateurs commerciaux", Function(s) New OpComVersVse(s))
         Entree(statistiques, "VisuStatsHorsDelai", "Mouvements hors délai", Function(s) New VisuStatsHorsDelai(s))
         Entree(compta, "GestBordereauxAtm", "Bordereaux de reversement A.T.M", Function(s) New GestBordereauxAtm(s))
+        Entree(compteTiers, "SuiviImpayeTiersCL", "Contrôle laitier", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.ControleLaitier))
+        Entree(compteTiers, "SuiviImpayeTiersIpg", "IPG / flag passeport", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.IpgFlagPasseport))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub
@@ -41,6 +44,13 @@ Public Class MainWindow
     ''' <summary>The program's services, built once at start.</summary>
     Public Shared Function BuildServices() As IServiceProvider
         Return New ServiceCollection().BuildServiceProvider()
+    End Function
+
+    ''' <summary>The unpaid accounts screen in <paramref name="mode"/>, with the program's form loader.</summary>
+    Private Shared Function SuiviImpayes(s As IServiceProvider, mode As ModeSuiviImpayeTiers) As Form
+        Dim f As New SuiviImpayeTiers(s, s.GetService(Of BaseMajFormLoader)())
+        f.Init(mode)
+        Return f
     End Function
 
     Private Shared Function Groupe(items As ToolStripItemCollection, text As String) As ToolStripMenuItem

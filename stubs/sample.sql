@@ -54,3 +54,45 @@ INSERT INTO BilanCvoLigne (IdBilanCvo, Espece, NombrePieces, Ube, MontantHT, Mon
     (2, 'Bovin', 2, 8.00, 30.00, 6.00),
     (3, 'Caprin', 1, 1.50, 10.00, 2.00),
     (4, 'Bovin', 1, 4.00, 15.00, 3.00);
+-- Compte tiers: accountings, organismes, holders with unpaid invoices (CL, IPG, CPB), an order.
+USE lordaren;
+
+INSERT INTO Comptabilite (IdComptabilite, Libelle, EstComptautise, EstComptabiliteCAAlsace) VALUES
+    ('CAA', 'Chambre d''agriculture d''Alsace', 1, 1),
+    ('EDE', 'EDE du Bas-Rhin', 1, 0);
+
+INSERT INTO ComptabiliteSync (IdComptabilite, Logiciel, DateSync, Utilisateur) VALUES
+    ('CAA', 'MUSE', '2026-11-02 09:15:00', 'J. MEYER'),
+    ('CAA', 'MUSE', '2026-12-01 14:30:00', 'S. KLEIN');
+
+INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES
+    ('CAIAE', 'CAIA'), ('CARAE', 'CARA'), ('CRAEL', 'CRA'), ('EDE67', 'CA67'), ('GDS67', 'GDS67');
+INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Adresse, CodePostal, Commune, Pays, Telephone, CodeOctagri,
+                   LienHttpOctagri, NomAgentCL, EstFlaguePasseport, EstActifBovins, EstActifOvins, EstActifCaprins) VALUES
+    (1, 'FR67001001', 'GAEC DU RIED', '3 rue des Prés', '67600', 'SELESTAT', 'FRANCE', '03 88 00 00 01', 'E000100001',
+     'https://www.octagri.fr/exploitation/E000100001', 'M. SCHMITT', 1, 1, 0, 0),
+    (2, 'FR67002002', 'EARL DES VOSGES', '12 route du Col', '67130', 'SCHIRMECK', 'FRANCE', NULL, 'E000200002',
+     'https://www.octagri.fr/exploitation/E000200002', NULL, 0, 1, 1, 0),
+    (3, 'FR67003003', 'FERME DU KOCHERSBERG', '1 place de l''Eglise', '67370', 'TRUCHTERSHEIM', 'FRANCE', NULL, 'E000300003',
+     'https://www.octagri.fr/exploitation/E000300003', 'Mme WEBER', 0, 0, 1, 1);
+
+INSERT INTO Commande (IdCommande, IdTiers, NumeroCommande, DateCommande, Libelle) VALUES
+    (1, 2, 'CDE-2026-0042', '2026-03-10', 'Boucles d''identification bovines');
+INSERT INTO CommandeLigne (IdCommande, Article, Quantite, PrixUnitaire) VALUES
+    (1, 'Paire de boucles bovines électroniques', 20, 3.10),
+    (1, 'Frais de port', 1, 8.00);
+
+INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal,
+                     TotalPaye, DateDernierPaiement, Annule, NumeroTitre, DateTitre, AnneeMoisCL, IdCommande) VALUES
+    (1, 1, 'CAIAE', 'IPG', 1201, 2025, 'Identification bovine', 'Titrée', 480.00, 100.00, '2026-02-12', 0, 'T25-0881', '2025-10-15', NULL, NULL),
+    (2, 1, 'CRAEL', 'CL', 1202, 2025, 'Contrôle laitier', 'Titrée', 250.50, 0, NULL, 0, 'T25-0912', '2025-11-20', '2025-10', NULL),
+    (3, 2, 'EDE67', 'IPG', 1301, 2026, 'Commande de boucles', 'Titrée', 70.00, 0, NULL, 0, 'T26-0107', '2026-04-02', NULL, 1),
+    (4, 2, 'GDS67', 'CPB', 1302, 2025, 'Analyses sanitaires', 'Titrée', 120.00, 20.00, '2026-01-05', 0, 'T25-0950', '2025-12-01', NULL, NULL),
+    (5, 3, 'CARAE', 'CL', 1401, 2025, 'Contrôle laitier', 'Titrée', 310.00, 0, NULL, 0, 'T25-0700', '2025-06-30', '2025-05', NULL),
+    (6, 3, 'CAIAE', 'IPG', 1402, 2025, 'Identification ovine', 'Annulée', 90.00, 0, NULL, 1, 'T25-0701', '2025-06-30', NULL, NULL);
+INSERT INTO FactureLigne (IdFacture, Libelle, Quantite, PrixUnitaire) VALUES
+    (1, 'Notification des mouvements bovins', 120, 4.00),
+    (2, 'Pesées de contrôle laitier', 10, 25.05),
+    (3, 'Commande CDE-2026-0042', 1, 70.00),
+    (4, 'Analyses de sang', 8, 15.00),
+    (5, 'Pesées de contrôle laitier', 10, 31.00);

@@ -189,6 +189,94 @@ CREATE TABLE MIL_UBE (
     UbeCaprinsReproducteurs    DECIMAL(12,2) NOT NULL,
     UbeCaprinsEngraissement    DECIMAL(12,2) NOT NULL,
     PRIMARY KEY (Annee, Departement, NumeroCheptel)
+-- Compte tiers (unpaid accounts): accountings and their sync log, holders (tiers), their invoices
+-- (of the organismes, see Compta below) with lines, and the orders that invoices bill.
+-- ---------------------------------------------------------------------------------------------
+USE lordaren;
+
+CREATE TABLE Comptabilite (
+    IdComptabilite          VARCHAR(10)  NOT NULL PRIMARY KEY,
+    Libelle                 VARCHAR(100) NOT NULL,
+    EstComptautise          TINYINT(1)   NOT NULL DEFAULT 1,
+    EstComptabiliteCAAlsace TINYINT(1)   NOT NULL DEFAULT 0
+);
+
+-- One file that an accounting software (Logiciel, e.g. MUSE) sent and that a user integrated.
+CREATE TABLE ComptabiliteSync (
+    IdSync         INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdComptabilite VARCHAR(10)  NOT NULL REFERENCES Comptabilite (IdComptabilite),
+    Logiciel       VARCHAR(20)  NOT NULL,
+    DateSync       DATETIME     NOT NULL,
+    Utilisateur    VARCHAR(50)  NOT NULL
+);
+
+-- A holder: TypeTiers 1 breeder, 2 service group; NomAgentCL is set for herds in milk recording.
+CREATE TABLE Tiers (
+    IdTiers               INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    NumeroTiers           VARCHAR(12)  NOT NULL UNIQUE,
+    TypeTiers             INT          NOT NULL DEFAULT 1,
+    Denomination          VARCHAR(100) NOT NULL,
+    Adresse               VARCHAR(100) NULL,
+    CodePostal            VARCHAR(10)  NULL,
+    Commune               VARCHAR(60)  NULL,
+    Pays                  VARCHAR(40)  NULL,
+    Telephone             VARCHAR(20)  NULL,
+    Fax                   VARCHAR(20)  NULL,
+    CodeOctagri           VARCHAR(12)  NULL,
+    LienHttpOctagri       VARCHAR(200) NULL,
+    NomAgentCL            VARCHAR(60)  NULL,
+    EstFlaguePasseport    TINYINT(1)   NOT NULL DEFAULT 0,
+    EstActifBovins        TINYINT(1)   NOT NULL DEFAULT 0,
+    EstActifOvins         TINYINT(1)   NOT NULL DEFAULT 0,
+    EstActifCaprins       TINYINT(1)   NOT NULL DEFAULT 0,
+    EstActifPorcins       TINYINT(1)   NOT NULL DEFAULT 0,
+    EstActifVolailleLapin TINYINT(1)   NOT NULL DEFAULT 0
+);
+
+CREATE TABLE Commande (
+    IdCommande     INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdTiers        INT          NOT NULL REFERENCES Tiers (IdTiers),
+    NumeroCommande VARCHAR(20)  NOT NULL,
+    DateCommande   DATE         NOT NULL,
+    Libelle        VARCHAR(100) NOT NULL
+);
+
+CREATE TABLE CommandeLigne (
+    IdLigne      INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdCommande   INT           NOT NULL REFERENCES Commande (IdCommande),
+    Article      VARCHAR(100)  NOT NULL,
+    Quantite     DECIMAL(10,2) NOT NULL,
+    PrixUnitaire DECIMAL(10,2) NOT NULL
+);
+
+-- An invoice; TypeFacture CL, IPG, CPB...; the title (NumeroTitre, DateTitre) is the demand for
+-- payment; IdCommande / IdCotisation name what it bills, when it bills an order or a cotisation.
+CREATE TABLE Facture (
+    IdFacture           INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdTiers             INT           NOT NULL REFERENCES Tiers (IdTiers),
+    IdOrganisme         VARCHAR(10)   NOT NULL,
+    TypeFacture         VARCHAR(5)    NOT NULL,
+    NumeroOrdre         INT           NOT NULL,
+    Annee               INT           NOT NULL,
+    TypePrestation      VARCHAR(60)   NOT NULL,
+    Statut              VARCHAR(20)   NOT NULL,
+    MontantTotal        DECIMAL(12,2) NOT NULL,
+    TotalPaye           DECIMAL(12,2) NOT NULL DEFAULT 0,
+    DateDernierPaiement DATE          NULL,
+    Annule              TINYINT(1)    NOT NULL DEFAULT 0,
+    NumeroTitre         VARCHAR(20)   NULL,
+    DateTitre           DATE          NULL,
+    AnneeMoisCL         VARCHAR(7)    NULL,
+    IdCommande          INT           NULL REFERENCES Commande (IdCommande),
+    IdCotisation        INT           NULL
+);
+
+CREATE TABLE FactureLigne (
+    IdLigne      INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdFacture    INT           NOT NULL REFERENCES Facture (IdFacture),
+    Libelle      VARCHAR(100)  NOT NULL,
+    Quantite     DECIMAL(10,2) NOT NULL,
+    PrixUnitaire DECIMAL(10,2) NOT NULL
 );
 
 -- ---------------------------------------------------------------------------------------------

@@ -7,8 +7,14 @@ Imports GallaTor.UI.Core
 
 Namespace GallaTor.Winforms.KryptonToolkit.Forms
 
+    ''' <summary>What a caller sees of a framework form through an interface: its placed modal display.</summary>
+    Public Interface IBaseForm
+        Function ShowDialog(position As GallaTor.Winforms.Core.InitialFormPosition, owner As IWin32Window) As DialogResult
+    End Interface
+
     Public Class BaseForm
         Inherits Form
+        Implements IBaseForm
 
         Private ReadOnly _StatusStrip As New StatusStrip With {.Dock = DockStyle.Bottom}
         Private ReadOnly _StatusLabel As New ToolStripStatusLabel With {.Spring = True, .TextAlign = ContentAlignment.MiddleLeft}
@@ -37,7 +43,7 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
         End Sub
 
         ''' <summary>Shows the form as a dialog of <paramref name="owner"/>, placed as asked.</summary>
-        Public Overloads Function ShowDialog(position As GallaTor.Winforms.Core.InitialFormPosition, owner As IWin32Window) As DialogResult
+        Public Overloads Function ShowDialog(position As GallaTor.Winforms.Core.InitialFormPosition, owner As IWin32Window) As DialogResult Implements IBaseForm.ShowDialog
             StartPosition = If(position = GallaTor.Winforms.Core.InitialFormPosition.CentreEcran OrElse
                                position = GallaTor.Winforms.Core.InitialFormPosition.ScreenCenter,
                                FormStartPosition.CenterScreen, FormStartPosition.CenterParent)

@@ -745,6 +745,37 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
     ''' <summary>A column that shows an image for its value.</summary>
     Public Class DataGridViewIconColumn
         Inherits DataGridViewImageColumn
+
+        ''' <summary>Shows each value as the image that <paramref name="iconSet"/> gives for it.</summary>
+        Public Sub DefineIconSet(iconSet As DataGridViewIconSet)
+            CellTemplate = New DataGridViewIconCell With {.IconSet = iconSet}
+        End Sub
+    End Class
+
+    ''' <summary>The images that an icon column shows for the values of its cells.</summary>
+    Public MustInherit Class DataGridViewIconSet
+        ''' <summary>The image for <paramref name="value"/>, or Nothing for none.</summary>
+        Public MustOverride Function GetIcon(value As Object) As Image
+    End Class
+
+    ''' <summary>A cell of an icon column: its value is drawn as the icon set's image.</summary>
+    Public Class DataGridViewIconCell
+        Inherits DataGridViewImageCell
+
+        Public Property IconSet As DataGridViewIconSet
+
+        Public Overrides Function Clone() As Object
+            Dim c = DirectCast(MyBase.Clone(), DataGridViewIconCell)
+            c.IconSet = IconSet
+            Return c
+        End Function
+
+        Protected Overrides Function GetFormattedValue(value As Object, rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle,
+                                                       valueTypeConverter As TypeConverter, formattedValueTypeConverter As TypeConverter,
+                                                       context As DataGridViewDataErrorContexts) As Object
+            If IconSet Is Nothing OrElse TypeOf value Is Image Then Return MyBase.GetFormattedValue(value, rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context)
+            Return If(IconSet.GetIcon(value), New Bitmap(1, 1))
+        End Function
     End Class
 
     ''' <summary>A text column for decimal numbers.</summary>

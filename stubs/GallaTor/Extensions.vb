@@ -12,6 +12,12 @@ Namespace GallaTor.Extensions
             Return Strings.Right(s, length)
         End Function
 
+        ''' <summary>String.Format with the current culture.</summary>
+        <Extension>
+        Public Function ToFormat(format As String, ParamArray args As Object()) As String
+            Return String.Format(Globalization.CultureInfo.CurrentCulture, format, args)
+        End Function
+
         ''' <summary>String.Format with the invariant culture.</summary>
         <Extension>
         Public Function ToFormatInvariant(format As String, ParamArray args As Object()) As String

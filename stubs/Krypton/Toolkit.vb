@@ -55,6 +55,11 @@ Namespace Krypton.Toolkit
         GroupClientLowProfile
     End Enum
 
+    Public Enum PaletteBorderStyle
+        ControlClient
+        GroupPanel
+    End Enum
+
     Public Enum PaletteColorStyle
         Inherit
         Solid
@@ -93,6 +98,7 @@ Namespace Krypton.Toolkit
         Public Property TextV As PaletteRelativeAlign
         Public Property Font As Font
         Public Property Color1 As Color
+        Public Property Color2 As Color
         Public Property ColorStyle As PaletteColorStyle
     End Class
 
@@ -232,6 +238,8 @@ Namespace Krypton.Toolkit
 
         Public ReadOnly Property Panel As KryptonGroupPanel
         Public ReadOnly Property StateCommon As New PaletteState
+        Public Property GroupBackStyle As PaletteBackStyle
+        Public Property GroupBorderStyle As PaletteBorderStyle
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
@@ -266,17 +274,22 @@ Namespace Krypton.Toolkit
         Public Property LabelStyle As LabelStyle
     End Class
 
+    ''' <summary>A label shown as a link: a click raises LinkClicked.</summary>
     Public Class KryptonLinkLabel
-        Inherits LinkLabel
+        Inherits KryptonLabel
+
+        Public Event LinkClicked As EventHandler
 
         Public Sub New()
-            Values = New ContentValues(Me)
-            AutoSize = True
+            ForeColor = Color.Blue
+            Font = New Font(Font, FontStyle.Underline)
+            Cursor = Cursors.Hand
         End Sub
 
-        Public ReadOnly Property Values As ContentValues
-        Public ReadOnly Property StateCommon As New PaletteState
-        Public Property LabelStyle As LabelStyle
+        Protected Overrides Sub OnClick(e As EventArgs)
+            MyBase.OnClick(e)
+            RaiseEvent LinkClicked(Me, e)
+        End Sub
     End Class
 
     ''' <summary>A label whose text wraps on several lines.</summary>

@@ -24,6 +24,15 @@ Namespace InterServices.Objets
     Public Class OrganismeCollection
         Inherits List(Of Organisme)
 
+        Public Shared Function NewInstance() As OrganismeCollection
+            Return New OrganismeCollection
+        End Function
+
+        ''' <summary>Whether the organisme of code <paramref name="idOrganisme"/> is in the list.</summary>
+        Public Function Contient(idOrganisme As String) As Boolean
+            Return Me.Any(Function(o) o IsNot Nothing AndAlso o.IdOrganisme = idOrganisme)
+        End Function
+
         Public Shared Function Load() As OrganismeCollection
             Dim result As New OrganismeCollection
             Using w = NewInterServicesDataWorker.NewInstance

@@ -1,3 +1,6 @@
+Imports Lordaren.Core.Data
+Imports Lordaren.Core.Entities
+
 Namespace InterServices.Objets
 
     ''' <summary>What a tiers selector may look for.</summary>
@@ -7,10 +10,14 @@ Namespace InterServices.Objets
     End Enum
 
     ''' <summary>A party the organisation deals with (a herd, a breeder...), known by its number.</summary>
-    Public MustInherit Class Tiers
+    Public Class Tiers
 
         ''' <summary>The party's number as it is stored.</summary>
-        Protected MustOverride ReadOnly Property Numero As String
+        Protected Overridable ReadOnly Property Numero As String
+            Get
+                Return NumeroTiers?.Numero
+            End Get
+        End Property
 
         ''' <summary>The number written in groups: "FR68001001" gives "FR 68 001 001".</summary>
         Public ReadOnly Property FormattedNumeroTiers As String
@@ -20,6 +27,77 @@ Namespace InterServices.Objets
             End Get
         End Property
 
+        Public Property IdTiers As Integer
+        Public Property NumeroTiers As NumeroTiers
+        Public Property InfoCheptel As InfoCheptel
+        Public Property Denomination As String
+        Public Property Adresse As String
+        Public Property CodePostal As String
+        Public Property Commune As String
+        Public Property Pays As String
+        Public Property Telephone As String
+        Public Property Fax As String
+        Public Property CodeOctagri As String
+        Public Property LienHttpOctagri As String
+        Public Property NomAgentCL As String
+        Public Property EstActifBovins As Boolean
+        Public Property EstActifOvins As Boolean
+        Public Property EstActifCaprins As Boolean
+        Public Property EstActifPorcins As Boolean
+        Public Property EstActifVolailleLapin As Boolean
+
+        ''' <summary>Name, address, country, phone and fax, one per line.</summary>
+        Public ReadOnly Property AdresseCompleteAvecPaysTelFaxFormatted As String
+            Get
+                Dim lignes As New List(Of String) From {Denomination, Adresse, (CodePostal & " " & Commune).Trim(), Pays}
+                If Not String.IsNullOrEmpty(Telephone) Then lignes.Add("Tél. : " & Telephone)
+                If Not String.IsNullOrEmpty(Fax) Then lignes.Add("Fax : " & Fax)
+                Return String.Join(Environment.NewLine, lignes.Where(Function(l) Not String.IsNullOrEmpty(l)))
+            End Get
+        End Property
+
+        ''' <summary>A holder read from a row of the Tiers table.</summary>
+        Friend Shared Function FromRow(r As DataRow) As Tiers
+            Return New Tiers With {
+                .IdTiers = Valeur(Of Integer)(r, "IdTiers"),
+                .NumeroTiers = New NumeroTiers(Valeur(Of String)(r, "NumeroTiers"), CType(Valeur(Of Integer)(r, "TypeTiers"), TypeTiersEnum)),
+                .InfoCheptel = New InfoCheptel With {.EstFlaguePasseport = Valeur(Of Boolean)(r, "EstFlaguePasseport")},
+                .Denomination = Valeur(Of String)(r, "Denomination"),
+                .Adresse = Valeur(Of String)(r, "Adresse"),
+                .CodePostal = Valeur(Of String)(r, "CodePostal"),
+                .Commune = Valeur(Of String)(r, "Commune"),
+                .Pays = Valeur(Of String)(r, "Pays"),
+                .Telephone = Valeur(Of String)(r, "Telephone"),
+                .Fax = Valeur(Of String)(r, "Fax"),
+                .CodeOctagri = Valeur(Of String)(r, "CodeOctagri"),
+                .LienHttpOctagri = Valeur(Of String)(r, "LienHttpOctagri"),
+                .NomAgentCL = Valeur(Of String)(r, "NomAgentCL"),
+                .EstActifBovins = Valeur(Of Boolean)(r, "EstActifBovins"),
+                .EstActifOvins = Valeur(Of Boolean)(r, "EstActifOvins"),
+                .EstActifCaprins = Valeur(Of Boolean)(r, "EstActifCaprins"),
+                .EstActifPorcins = Valeur(Of Boolean)(r, "EstActifPorcins"),
+                .EstActifVolailleLapin = Valeur(Of Boolean)(r, "EstActifVolailleLapin")}
+        End Function
+
     End Class
+
+    ''' <summary>A holder's number and kind.</summary>
+    Public Class NumeroTiers
+
+        Public Sub New(numero As String, typeTiers As TypeTiersEnum)
+            Me.Numero = numero
+            Me.TypeTiers = typeTiers
+        End Sub
+
+        Public ReadOnly Property Numero As String
+        Public ReadOnly Property TypeTiers As TypeTiersEnum
+    End Class
+
+    ''' <summary>What is known of a holder's herd.</summary>
+    Public Class InfoCheptel
+        ''' <summary>The herd's passports are flagged (held back) for unpaid invoices.</summary>
+        Public Property EstFlaguePasseport As Boolean
+    End Class
+
 
 End Namespace

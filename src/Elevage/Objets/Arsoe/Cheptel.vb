@@ -9,7 +9,6 @@ Namespace Elevage.Objets.Arsoe
         Inherits InterServices.Objets.Tiers
 
         Public Property NumeroCheptel As String
-        Public Property Denomination As String
 
         Protected Overrides ReadOnly Property Numero As String
             Get

@@ -57,7 +57,7 @@ Public NotInheritable Class DetailImpayeTiers
         ByVal suivi As SuiviImpaye,
         ByVal mode As ModeSuiviImpayeTiers
                    )
-        ArgumentNullException.ThrowIfNull(suivi, NameOf(suivi))
+        If suivi Is Nothing Then Throw New ArgumentNullException(NameOf(suivi))
 
         _Suivi = suivi
         _Factures = suivi.Factures

@@ -274,7 +274,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
             Call CompteElements()
         End Sub
 
-        Private Sub ctlComptabilite_ComptabiliteChanged(sender As Object, e As EventArgs)
+        Private Sub ctlComptabilite_ComptabiliteChanged(sender As Object, e As EventArgs) Handles ctlComptabilite.ComptabiliteChanged
             MajInfoRestes()
         End Sub
 

@@ -1,0 +1,9 @@
+Namespace Core.Entities
+
+    ''' <summary>The kinds of holders (tiers).</summary>
+    Public Enum TypeTiersEnum
+        Eleveur = 1
+        GroupementPrestation = 2
+    End Enum
+
+End Namespace

@@ -1,0 +1,131 @@
+Imports System.Drawing.Printing
+Imports Lordaren.Facturation.Objets
+Imports Lordaren.InterServices.Objets
+
+Namespace Facturation.Editions.Etats
+
+    ''' <summary>The models of the unpaid-invoice statement.</summary>
+    Public Enum ModeleListeFactureImpaye
+        ''' <summary>For the milk recording: each holder's CL sector, and the CL month of each invoice.</summary>
+        ControleLaitier = 1
+        ''' <summary>For the IPG and the CPB: whether each holder's passports are flagged.</summary>
+        IpgFlagPasseport
+        IpgPassport = IpgFlagPasseport
+    End Enum
+
+    ''' <summary>
+    ''' The unpaid-invoice statement: for each holder, on a page of its own, the holder's address and
+    ''' its unpaid invoices billed by the organismes chosen, with the total still due.
+    ''' </summary>
+    Public Class EtatFactureImpaye
+        Inherits PrintDocument
+
+        Private ReadOnly _Titre As String
+        Private ReadOnly _LibelleOrganismes As String
+        Private ReadOnly _Modele As ModeleListeFactureImpaye
+        Private ReadOnly _Tiers As New List(Of KeyValuePair(Of Tiers, List(Of Facture)))
+        Private _IndexTiers As Integer
+        Private _IndexFacture As Integer
+
+        ''' <param name="titre">The statement's title.</param>
+        ''' <param name="libelleOrganismes">The organismes chosen, as shown.</param>
+        ''' <param name="organismes">Only the invoices of these organismes are shown (all when empty).</param>
+        Public Sub New(titre As String, libelleOrganismes As String, organismes As OrganismeCollection, modele As ModeleListeFactureImpaye)
+            _Titre = titre
+            _LibelleOrganismes = libelleOrganismes
+            _Modele = modele
+            Me.Organismes = organismes
+            DocumentName = titre
+        End Sub
+
+        Public ReadOnly Property Organismes As OrganismeCollection
+
+        ''' <summary>Adds a holder with the unpaid invoices of <paramref name="factures"/> billed by the organismes; a holder left with none is not printed.</summary>
+        Public Sub Ajouter(tiers As Tiers, factures As IEnumerable(Of Facture))
+            Dim impayees = factures.Where(Function(f) f.EstImpayee AndAlso
+                                              (Organismes Is Nothing OrElse Organismes.Count = 0 OrElse Organismes.Contient(f.IdOrganisme))).ToList()
+            If impayees.Count > 0 Then _Tiers.Add(New KeyValuePair(Of Tiers, List(Of Facture))(tiers, impayees))
+        End Sub
+
+        ''' <summary>The number of holders to print.</summary>
+        Public ReadOnly Property NombreTiers As Integer
+            Get
+                Return _Tiers.Count
+            End Get
+        End Property
+
+        Protected Overrides Sub OnBeginPrint(e As PrintEventArgs)
+            MyBase.OnBeginPrint(e)
+            _IndexTiers = 0
+            _IndexFacture = 0
+        End Sub
+
+        Protected Overrides Sub OnPrintPage(e As PrintPageEventArgs)
+            MyBase.OnPrintPage(e)
+            Dim g As Graphics = e.Graphics
+            Dim zone As Rectangle = e.MarginBounds
+            Dim y As Single = zone.Top
+            Using fTitre As New Font("Arial", 14, FontStyle.Bold), fGras As New Font("Arial", 9, FontStyle.Bold), fTexte As New Font("Arial", 9)
+                g.DrawString(_Titre, fTitre, Brushes.Black, zone.Left, y)
+                y += fTitre.GetHeight(g) + 2
+                g.DrawString("Organismes : " & _LibelleOrganismes & "   -   Edité le " & Date.Today.ToShortDateString(), fTexte, Brushes.Black, zone.Left, y)
+                y += fTexte.GetHeight(g) * 2
+
+                If _Tiers.Count = 0 Then
+                    g.DrawString("Aucune facture impayée.", fTexte, Brushes.Black, zone.Left, y)
+                    e.HasMorePages = False
+                    Return
+                End If
+
+                Dim tiers As Tiers = _Tiers(_IndexTiers).Key
+                Dim factures As List(Of Facture) = _Tiers(_IndexTiers).Value
+                g.DrawString(tiers.FormattedNumeroTiers & "  " & tiers.Denomination, fGras, Brushes.Black, zone.Left, y)
+                y += fGras.GetHeight(g)
+                g.DrawString(tiers.AdresseCompleteAvecPaysTelFaxFormatted, fTexte, Brushes.Black, zone.Left, y)
+                y += fTexte.GetHeight(g) * 5
+                If _Modele = ModeleListeFactureImpaye.ControleLaitier Then
+                    g.DrawString("Secteur C.L : " & tiers.NomAgentCL, fTexte, Brushes.Black, zone.Left, y)
+                ElseIf tiers.InfoCheptel IsNot Nothing AndAlso tiers.InfoCheptel.EstFlaguePasseport Then
+                    g.DrawString("Cheptel flagué I.P.G (passeports retenus)", fGras, Brushes.DarkRed, zone.Left, y)
+                End If
+                y += fTexte.GetHeight(g) * 2
+
+                Dim colonnes As New List(Of String) From {"Org.", "N° ordre", "Année", "Prestation", "N° titre", "Date titre"}
+                If _Modele = ModeleListeFactureImpaye.ControleLaitier Then colonnes.Add("Mois CL")
+                colonnes.AddRange({"Total TTC", "Payé", "Reste dû"})
+                Dim largeur As Single = zone.Width / colonnes.Count
+                Dim ligne = Sub(valeurs As IList(Of String), police As Font)
+                                For i As Integer = 0 To valeurs.Count - 1
+                                    g.DrawString(valeurs(i), police, Brushes.Black, New RectangleF(zone.Left + i * largeur, y, largeur, police.GetHeight(g)))
+                                Next
+                                y += police.GetHeight(g) + 2
+                            End Sub
+                ligne(colonnes, fGras)
+                g.DrawLine(Pens.Black, zone.Left, y, zone.Right, y)
+                y += 2
+
+                While _IndexFacture < factures.Count AndAlso y + fTexte.GetHeight(g) * 3 < zone.Bottom
+                    Dim f As Facture = factures(_IndexFacture)
+                    Dim valeurs As New List(Of String) From {f.LibelleOrganismeNomCourt, f.LibelleNumeroOrdre, f.LibelleAnnee, f.LibelleTypePrestation, f.LibelleNumeroTitre, f.LibelleDateTitre}
+                    If _Modele = ModeleListeFactureImpaye.ControleLaitier Then valeurs.Add(f.LibelleAnneeMoisCL)
+                    valeurs.AddRange({f.MontantTotal.ToString("C2"), f.TotalPaye.ToString("C2"), f.RestePayer.ToString("C2")})
+                    ligne(valeurs, fTexte)
+                    _IndexFacture += 1
+                End While
+
+                If _IndexFacture < factures.Count Then
+                    e.HasMorePages = True
+                    Return
+                End If
+                g.DrawLine(Pens.Black, zone.Left, y, zone.Right, y)
+                y += 4
+                g.DrawString("Total impayé : " & factures.Sum(Function(f) f.RestePayer).ToString("C2") & " TTC", fGras, Brushes.Black, zone.Left, y)
+                _IndexTiers += 1
+                _IndexFacture = 0
+                e.HasMorePages = _IndexTiers < _Tiers.Count
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace

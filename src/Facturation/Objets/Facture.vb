@@ -1,0 +1,208 @@
+Imports Lordaren.Core.Data
+Imports Lordaren.InterServices.Objets
+Imports Microsoft.Data.SqlClient
+
+Namespace Facturation.Objets
+
+    ''' <summary>
+    ''' An invoice of an organisme to a holder: its amounts, the title (the public accountant's
+    ''' demand for payment) and what it bills: an order, a complement of cotisation, or its own lines.
+    ''' </summary>
+    Public Class Facture
+
+        Public Property IdFacture As Integer
+        Public Property IdTiers As Integer
+        Public Property IdOrganisme As String
+        Public Property LibelleOrganismeNomCourt As String
+        Public Property TypeFacture As String
+        Public Property NumeroOrdre As Integer
+        Public Property Annee As Integer
+        Public Property TypePrestation As String
+        Public Property Statut As String
+        Public Property MontantTotal As Decimal
+        Public Property TotalPaye As Decimal
+        Public Property Annule As Boolean
+        Public Property NumeroTitre As String
+        Public Property DateTitre As Date
+        Public Property AnneeMoisCL As String
+        Public Property IdCommande As Integer
+        Public Property IdCotisation As Integer
+
+        Private _Lignes As List(Of FactureLigne)
+        Private _Commande As Commande
+
+        Public ReadOnly Property RestePayer As Decimal
+            Get
+                Return MontantTotal - TotalPaye
+            End Get
+        End Property
+
+        ''' <summary>Not cancelled and not fully paid.</summary>
+        Public ReadOnly Property EstImpayee As Boolean
+            Get
+                Return Not Annule AndAlso RestePayer > 0D
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleNumeroOrdre As String
+            Get
+                Return NumeroOrdre.ToString("000000")
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleAnnee As String
+            Get
+                Return Annee.ToString()
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleTypePrestation As String
+            Get
+                Return TypePrestation
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleStatutCourt As String
+            Get
+                Return Statut
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleNumeroTitre As String
+            Get
+                Return If(NumeroTitre, String.Empty)
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleDateTitre As String
+            Get
+                Return If(DateTitre = Date.MinValue, String.Empty, DateTitre.ToShortDateString())
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleAnneeMoisCL As String
+            Get
+                Return If(AnneeMoisCL, String.Empty)
+            End Get
+        End Property
+
+        Public ReadOnly Property HasCommande As Boolean
+            Get
+                Return IdCommande <> 0
+            End Get
+        End Property
+
+        ''' <summary>The order that the invoice bills (loaded on first use), or Nothing.</summary>
+        Public ReadOnly Property Commande As Commande
+            Get
+                If _Commande Is Nothing AndAlso HasCommande Then _Commande = Commande.GetCommande(IdCommande)
+                Return _Commande
+            End Get
+        End Property
+
+        Public ReadOnly Property HasComplementCotisation As Boolean
+            Get
+                Return IdCotisation <> 0
+            End Get
+        End Property
+
+        ''' <summary>The cotisation that the invoice bills a complement of, or Nothing.</summary>
+        Public ReadOnly Property ComplementCotisation As Cotisation
+            Get
+                Return If(HasComplementCotisation, New Cotisation With {.IdCotisation = IdCotisation}, Nothing)
+            End Get
+        End Property
+
+        ''' <summary>The invoice's lines (loaded on first use).</summary>
+        Public ReadOnly Property Lignes As List(Of FactureLigne)
+            Get
+                If _Lignes Is Nothing Then
+                    Using w = NewLordarenDataWorker.NewInstance
+                        Dim dt As DataTable = w.GetDataTable(Nothing, CommandType.Text,
+                            "SELECT Libelle, Quantite, PrixUnitaire FROM FactureLigne WHERE IdFacture = @Id ORDER BY IdLigne",
+                            New SqlParameter("@Id", IdFacture))
+                        _Lignes = dt.Rows.Cast(Of DataRow).Select(Function(r) New FactureLigne With {
+                            .Libelle = Valeur(Of String)(r, "Libelle"),
+                            .Quantite = Valeur(Of Decimal)(r, "Quantite"),
+                            .PrixUnitaire = Valeur(Of Decimal)(r, "PrixUnitaire")}).ToList()
+                    End Using
+                End If
+                Return _Lignes
+            End Get
+        End Property
+
+        Friend Shared Function FromRow(r As DataRow) As Facture
+            Return New Facture With {
+                .IdFacture = Valeur(Of Integer)(r, "IdFacture"),
+                .IdTiers = Valeur(Of Integer)(r, "IdTiers"),
+                .IdOrganisme = Valeur(Of String)(r, "IdOrganisme"),
+                .LibelleOrganismeNomCourt = Valeur(Of String)(r, "LibelleOrganisme"),
+                .TypeFacture = Valeur(Of String)(r, "TypeFacture"),
+                .NumeroOrdre = Valeur(Of Integer)(r, "NumeroOrdre"),
+                .Annee = Valeur(Of Integer)(r, "Annee"),
+                .TypePrestation = Valeur(Of String)(r, "TypePrestation"),
+                .Statut = Valeur(Of String)(r, "Statut"),
+                .MontantTotal = Valeur(Of Decimal)(r, "MontantTotal"),
+                .TotalPaye = Valeur(Of Decimal)(r, "TotalPaye"),
+                .Annule = Valeur(Of Boolean)(r, "Annule"),
+                .NumeroTitre = Valeur(Of String)(r, "NumeroTitre"),
+                .DateTitre = Valeur(Of Date)(r, "DateTitre"),
+                .AnneeMoisCL = Valeur(Of String)(r, "AnneeMoisCL"),
+                .IdCommande = Valeur(Of Integer)(r, "IdCommande"),
+                .IdCotisation = Valeur(Of Integer)(r, "IdCotisation")}
+        End Function
+
+    End Class
+
+    ''' <summary>A line of an invoice.</summary>
+    Public Class FactureLigne
+        Public Property Libelle As String
+        Public Property Quantite As Decimal
+        Public Property PrixUnitaire As Decimal
+
+        Public ReadOnly Property Montant As Decimal
+            Get
+                Return Quantite * PrixUnitaire
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>A list of invoices.</summary>
+    Public Class FactureCollection
+        Inherits BindingList(Of Facture)
+
+        ''' <summary>
+        ''' The unpaid invoices: not cancelled, not fully paid, titled on or before @DtMax; only those of
+        ''' the IPG and the CPB when @Ipg is 1.
+        ''' </summary>
+        Friend Const CritereImpaye As String =
+            "f.Annule = 0 AND f.MontantTotal > f.TotalPaye AND f.DateTitre <= @DtMax AND (@Ipg = 0 OR f.TypeFacture IN ('IPG', 'CPB'))"
+
+        Private Const Requete As String =
+            "SELECT f.*, o.LibelleCourt AS LibelleOrganisme FROM Facture f LEFT JOIN Organisme o ON o.IdOrganisme = f.IdOrganisme "
+
+        ''' <summary>Every invoice of <paramref name="tiers"/>, the latest first.</summary>
+        Public Shared Function Load(tiers As Tiers) As FactureCollection
+            Return Charger(Requete & "WHERE f.IdTiers = @IdTiers ORDER BY f.Annee DESC, f.NumeroOrdre DESC",
+                           New SqlParameter("@IdTiers", tiers.IdTiers))
+        End Function
+
+        ''' <summary>The unpaid invoices of the holder <paramref name="idTiers"/> (see CritereImpaye).</summary>
+        Friend Shared Function LoadImpayes(idTiers As Integer, dtMax As Date, ipg As Boolean) As FactureCollection
+            Return Charger(Requete & "WHERE f.IdTiers = @IdTiers AND " & CritereImpaye & " ORDER BY f.DateTitre, f.NumeroOrdre",
+                           New SqlParameter("@IdTiers", idTiers), New SqlParameter("@DtMax", dtMax), New SqlParameter("@Ipg", If(ipg, 1, 0)))
+        End Function
+
+        Private Shared Function Charger(sql As String, ParamArray parameters As SqlParameter()) As FactureCollection
+            Dim result As New FactureCollection
+            Using w = NewLordarenDataWorker.NewInstance
+                For Each r As DataRow In w.GetDataTable(Nothing, CommandType.Text, sql, parameters).Rows
+                    result.Add(Facture.FromRow(r))
+                Next
+            End Using
+            Return result
+        End Function
+
+    End Class
+
+End Namespace

@@ -1,0 +1,67 @@
+Imports GallaTor.Winforms.KryptonToolkit.Controls
+Imports GallaTor.Winforms.KryptonToolkit.Forms
+Imports Lordaren.Facturation.Objets
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
+
+Namespace Facturation.Winforms.KryptonToolkit.Forms
+
+    ''' <summary>An invoice: its fields and its lines; nothing can be changed when LectureSeule.</summary>
+    Public NotInheritable Class MajFacture
+        Inherits BaseForm
+        Implements IMajFactureForm
+
+        Private ReadOnly _Champs As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 150, .Padding = New Padding(6)}
+        Private ReadOnly dGridLignes As New GallaTor.Winforms.KryptonToolkit.Controls.DataGridView With {.Name = "dGridLignes", .Dock = DockStyle.Fill, .AllowUserToAddRows = False}
+        Private WithEvents btnFermer As New Button With {.Name = "btnFermer", .Text = "Fermer", .Dock = DockStyle.Bottom}
+        Private _LectureSeule As Boolean
+
+        Public Sub New(services As IServiceProvider)
+            MyBase.New(services)
+            Size = New Size(720, 440)
+            Controls.Add(dGridLignes)
+            Controls.Add(_Champs)
+            Controls.Add(btnFermer)
+            dGridLignes.BringToFront()
+        End Sub
+
+        ''' <summary>Shows <paramref name="fact"/>.</summary>
+        Public Sub Init(fact As Facture) Implements IMajFactureForm.Init
+            Text = "Facture " & fact.LibelleNumeroOrdre
+            Champ("txtOrganisme", "Organisme", fact.LibelleOrganismeNomCourt)
+            Champ("txtNumeroOrdre", "N° d'ordre", fact.LibelleNumeroOrdre)
+            Champ("txtAnnee", "Année", fact.LibelleAnnee)
+            Champ("txtPrestation", "Prestation", fact.LibelleTypePrestation)
+            Champ("txtStatut", "Statut", fact.LibelleStatutCourt)
+            Champ("txtNumeroTitre", "N° titre", fact.LibelleNumeroTitre)
+            Champ("txtDateTitre", "Date titre", fact.LibelleDateTitre)
+            Champ("txtMontantTotal", "Total TTC", fact.MontantTotal.ToString("C2"))
+            Champ("txtTotalPaye", "Payé", fact.TotalPaye.ToString("C2"))
+            Champ("txtRestePayer", "Reste à payer", fact.RestePayer.ToString("C2"))
+            dGridLignes.DataSource = fact.Lignes
+        End Sub
+
+        Private Sub Champ(name As String, titre As String, valeur As String)
+            _Champs.Controls.Add(New LabeledTextBox With {.Name = name, .LabelText = titre, .Text = valeur, .Width = 220, .Height = 24, .ReadOnly = _LectureSeule})
+        End Sub
+
+        ''' <summary>When set, no field nor line can be changed.</summary>
+        Public Property LectureSeule As Boolean Implements IMajFactureForm.LectureSeule
+            Get
+                Return _LectureSeule
+            End Get
+            Set(value As Boolean)
+                _LectureSeule = value
+                For Each c As LabeledTextBox In _Champs.Controls.OfType(Of LabeledTextBox)
+                    c.ReadOnly = value
+                Next
+                dGridLignes.ReadOnly = value
+            End Set
+        End Property
+
+        Private Sub btnFermer_Click(sender As Object, e As EventArgs) Handles btnFermer.Click
+            Close()
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,17 @@
+' Stand-in for the GallaTor framework's common helpers (GallaTor.Common, the vendor's, not served by
+' any registry): opening a web page or a mail link in the system's handler.
+Namespace GallaTor.Common
+
+    Public NotInheritable Class Navigateur
+
+        Private Sub New()
+        End Sub
+
+        ''' <summary>Opens <paramref name="url"/> with the system's handler; gives the process started (Nothing when none).</summary>
+        Public Shared Function OpenUrl(url As String) As IDisposable
+            Return System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(url) With {.UseShellExecute = True})
+        End Function
+
+    End Class
+
+End Namespace
