@@ -54,6 +54,7 @@ INSERT INTO BilanCvoLigne (IdBilanCvo, Espece, NombrePieces, Ube, MontantHT, Mon
     (2, 'Bovin', 2, 8.00, 30.00, 6.00),
     (3, 'Caprin', 1, 1.50, 10.00, 2.00),
     (4, 'Bovin', 1, 4.00, 15.00, 3.00);
+
 -- Compte tiers: accountings, organismes, holders with unpaid invoices (CL, IPG, CPB), an order.
 USE lordaren;
 

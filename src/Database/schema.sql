@@ -189,6 +189,9 @@ CREATE TABLE MIL_UBE (
     UbeCaprinsReproducteurs    DECIMAL(12,2) NOT NULL,
     UbeCaprinsEngraissement    DECIMAL(12,2) NOT NULL,
     PRIMARY KEY (Annee, Departement, NumeroCheptel)
+);
+
+-- ---------------------------------------------------------------------------------------------
 -- Compte tiers (unpaid accounts): accountings and their sync log, holders (tiers), their invoices
 -- (of the organismes, see Compta below) with lines, and the orders that invoices bill.
 -- ---------------------------------------------------------------------------------------------

@@ -39,6 +39,8 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
 
         Protected Overrides Sub OnShown(e As EventArgs)
             MyBase.OnShown(e)
+            ' Windows activates a form as it shows it; under Mono without a window manager none is activated.
+            If ActiveForm IsNot Me Then OnActivated(EventArgs.Empty)
             RaiseEvent FormLoaded(Me, EventArgs.Empty)
         End Sub
 

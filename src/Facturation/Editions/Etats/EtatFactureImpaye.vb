@@ -63,9 +63,12 @@ Namespace Facturation.Editions.Etats
         Protected Overrides Sub OnPrintPage(e As PrintPageEventArgs)
             MyBase.OnPrintPage(e)
             Dim g As Graphics = e.Graphics
-            Dim zone As Rectangle = e.MarginBounds
+            ' Drawn in points: the margins, given in hundredths of an inch, are converted.
+            g.PageUnit = GraphicsUnit.Point
+            Dim m As Rectangle = e.MarginBounds
+            Dim zone As New Rectangle(CInt(m.Left * 0.72), CInt(m.Top * 0.72), CInt(m.Width * 0.72), CInt(m.Height * 0.72))
             Dim y As Single = zone.Top
-            Using fTitre As New Font("Arial", 14, FontStyle.Bold), fGras As New Font("Arial", 9, FontStyle.Bold), fTexte As New Font("Arial", 9)
+            Using fTitre As New Font("Arial", 13, FontStyle.Bold), fGras As New Font("Arial", 7, FontStyle.Bold), fTexte As New Font("Arial", 7)
                 g.DrawString(_Titre, fTitre, Brushes.Black, zone.Left, y)
                 y += fTitre.GetHeight(g) + 2
                 g.DrawString("Organismes : " & _LibelleOrganismes & "   -   Edité le " & Date.Today.ToShortDateString(), fTexte, Brushes.Black, zone.Left, y)
@@ -91,12 +94,15 @@ Namespace Facturation.Editions.Etats
                 y += fTexte.GetHeight(g) * 2
 
                 Dim colonnes As New List(Of String) From {"Org.", "N° ordre", "Année", "Prestation", "N° titre", "Date titre"}
-                If _Modele = ModeleListeFactureImpaye.ControleLaitier Then colonnes.Add("Mois CL")
+                Dim poids As New List(Of Single) From {1, 1, 0.7, 2.2, 1, 1.1}
+                If _Modele = ModeleListeFactureImpaye.ControleLaitier Then colonnes.Add("Mois CL") : poids.Add(0.9)
                 colonnes.AddRange({"Total TTC", "Payé", "Reste dû"})
-                Dim largeur As Single = zone.Width / colonnes.Count
+                poids.AddRange({1.1, 1.1, 1.1})
                 Dim ligne = Sub(valeurs As IList(Of String), police As Font)
+                                Dim x As Single = zone.Left
                                 For i As Integer = 0 To valeurs.Count - 1
-                                    g.DrawString(valeurs(i), police, Brushes.Black, New RectangleF(zone.Left + i * largeur, y, largeur, police.GetHeight(g)))
+                                    g.DrawString(valeurs(i), police, Brushes.Black, x, y)
+                                    x += zone.Width * poids(i) / poids.Sum()
                                 Next
                                 y += police.GetHeight(g) + 2
                             End Sub

@@ -1,0 +1,195 @@
+Imports System.Diagnostics
+Imports GallaTor.Winforms.KryptonToolkit.Controls
+Imports Lordaren.Facturation.Objets
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Controls
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Editions
+
+Public Class SuiviImpayeTiersTests
+
+    ''' <summary>Three holders: 1 in milk recording, flagged, bovines; 2 bovines and ovines; 3 in milk recording, ovines.</summary>
+    Private Shared Sub Donnees()
+        Sql("Lordaren", "DELETE FROM FactureLigne; DELETE FROM Facture; DELETE FROM CommandeLigne; DELETE FROM Commande;
+            DELETE FROM Tiers; DELETE FROM Organisme; DELETE FROM ComptabiliteSync; DELETE FROM Comptabilite;
+            INSERT INTO Comptabilite VALUES ('CAA', 'CA Alsace', 1, 1), ('EDE', 'EDE', 1, 0), ('NEW', 'CA Alsace bis', 1, 1);
+            INSERT INTO ComptabiliteSync (IdComptabilite, Logiciel, DateSync, Utilisateur) VALUES
+              ('CAA', 'MUSE', '2026-11-02 09:15:00', 'J. MEYER'), ('CAA', 'MUSE', '2026-12-01 14:30:00', 'S. KLEIN'),
+              ('CAA', 'AUTRE', '2026-12-10 08:00:00', 'X'), ('EDE', 'MUSE', '2026-12-05 08:00:00', 'Y');
+            INSERT INTO Organisme VALUES ('CAIAE', 'CAIA', 'CAIA', 'CAA'), ('CARAE', 'CARA', 'CARA', 'CAA'),
+              ('CRAEL', 'CRA', 'CRA', 'CAA'), ('EDE67', 'CA67', 'EDE', 'EDE'), ('GDS67', 'GDS67', 'GDS', NULL);
+            INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Commune, NomAgentCL, EstFlaguePasseport, EstActifBovins, EstActifOvins) VALUES
+              (1, 'FR67001001', 'GAEC DU RIED', 'SELESTAT', 'M. SCHMITT', 1, 1, 0),
+              (2, 'FR67002002', 'EARL DES VOSGES', 'SCHIRMECK', NULL, 0, 1, 1),
+              (3, 'FR67003003', 'FERME DU KOCHERSBERG', 'TRUCHTERSHEIM', 'Mme WEBER', 0, 0, 1);
+            INSERT INTO Commande VALUES (1, 2, 'CDE-0042', '2026-03-10', 'Boucles');
+            INSERT INTO CommandeLigne (IdCommande, Article, Quantite, PrixUnitaire) VALUES (1, 'Boucles bovines', 20, 3.10);
+            INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal,
+                                 TotalPaye, DateDernierPaiement, Annule, NumeroTitre, DateTitre, AnneeMoisCL, IdCommande) VALUES
+              (1, 1, 'CAIAE', 'IPG', 1201, 2025, 'Identification', 'Titrée', 480, 100, '2026-02-12', 0, 'T1', '2025-10-15', NULL, NULL),
+              (2, 1, 'CRAEL', 'CL', 1202, 2025, 'Contrôle laitier', 'Titrée', 250.50, 0, NULL, 0, 'T2', '2025-11-20', '2025-10', NULL),
+              (3, 2, 'EDE67', 'IPG', 1301, 2026, 'Boucles', 'Titrée', 62, 0, NULL, 0, 'T3', '2026-04-02', NULL, 1),
+              (4, 2, 'GDS67', 'CPB', 1302, 2025, 'Analyses', 'Titrée', 120, 20, '2026-01-05', 0, 'T4', '2025-12-01', NULL, NULL),
+              (5, 3, 'CARAE', 'CL', 1401, 2025, 'Contrôle laitier', 'Titrée', 310, 0, NULL, 0, 'T5', '2025-06-30', '2025-05', NULL),
+              (6, 3, 'CAIAE', 'IPG', 1402, 2025, 'Identification', 'Annulée', 90, 0, NULL, 1, 'T6', '2025-06-30', NULL, NULL),
+              (7, 3, 'CAIAE', 'IPG', 1403, 2025, 'Identification', 'Soldée', 40, 40, '2025-08-01', 0, 'T7', '2025-06-30', NULL, NULL),
+              (8, 1, 'CAIAE', 'IPG', 1204, 2026, 'Identification', 'Titrée', 75, 0, NULL, 0, 'T8', '" & Date.Today.ToString("yyyy-MM-dd") & "', NULL, NULL);
+            INSERT INTO FactureLigne (IdFacture, Libelle, Quantite, PrixUnitaire) VALUES (1, 'Notifications', 120, 4);")
+    End Sub
+
+    ''' <summary>The unpaid accounts screen of menu entry <paramref name="entree"/>.</summary>
+    Private Shared Function Ouvert(entree As String) As SuiviImpayeTiers
+        Return Ouvrir(Of SuiviImpayeTiers)(entree)
+    End Function
+
+    Private Shared Function Cheptels(f As Form) As String()
+        Return Ctl(Of DataGridView)(f, "dGrid_Impayes").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("colCheptel").Value)).ToArray()
+    End Function
+
+    ''' <summary>Runs <paramref name="action"/> on the dialog of type T as soon as it is shown.</summary>
+    Private Shared Sub AuDialogue(Of T As Form)(action As Action(Of T))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim d As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                   If d Is Nothing OrElse Not d.Visible Then Return
+                                   timer.Stop()
+                                   action(d)
+                                   d.Close()
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>The text of the PDF that <paramref name="imprimer"/> prints, found by its title in ~/PDF (where cups-pdf writes).</summary>
+    Private Shared Function PdfImprime(titre As String, imprimer As Action) As String
+        Dim dossier As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Directory.CreateDirectory(dossier)
+        Dim avant As New HashSet(Of String)(Directory.GetFiles(dossier, "*.pdf"))
+        imprimer()
+        For i As Integer = 1 To 100
+            Threading.Thread.Sleep(300)
+            For Each nouveau As String In Directory.GetFiles(dossier, "*.pdf").Where(Function(p) Not avant.Contains(p))
+                Threading.Thread.Sleep(500)
+                Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & nouveau & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim texte As String = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+                If texte.StartsWith(titre) Then Return texte
+                avant.Add(nouveau)
+            Next
+        Next
+        Throw New TimeoutException("no PDF printed")
+    End Function
+
+    <Fact>
+    Public Sub IpgFlagPasseport_SearchesFiltersAndPrintsTheTickedHoldersStatement()
+        Donnees()
+        Messages()
+        Using f = Ouvert("SuiviImpayeTiersIpg")
+            Assert.Equal("IPG/CPB - Suivi des impayés pour flag passeports", f.Text)
+            Ctl(Of LabeledDateSelector)(f, "txtDtMaxRech").Value = New Date(2026, 6, 30)
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            Assert.Equal({"FR67001001", "FR67002002"}, Cheptels(f))
+            Ctl(Of CheckBox)(f, "ckOvins").Checked = True
+            Assert.Equal({"FR67002002"}, Cheptels(f))
+            Ctl(Of CheckBox)(f, "ckOvins").Checked = False
+            Ctl(Of CheckBox)(f, "ckFlagPasseport").Checked = True
+            Assert.Equal({"FR67001001"}, Cheptels(f))
+            Ctl(Of CheckBox)(f, "ckFlagPasseport").Checked = False
+
+            Dim imprimer = Ctl(Of Button)(f, "btnPrintListeFactImpaye")
+            Assert.False(imprimer.Enabled)
+            Ctl(Of MultiSelect)(f, "MultiSel_Liste").PerformSelectAll()
+            Assert.True(imprimer.Enabled)
+            Ctl(Of DataGridView)(f, "dGrid_Impayes").Rows(1).Cells("colSelected").Value = False
+            Ctl(Of MultiSelect)(f, "MultiSel_Liste").PerformSelectNone()
+            Assert.False(imprimer.Enabled)
+            Ctl(Of MultiSelect)(f, "MultiSel_Liste").PerformSelectAll()
+
+            AuDialogue(Of PrintEtatFactureImpayeGroupeTiers)(Sub(d) Ctl(Of Button)(d, "btnImprimer").PerformClick())
+            Dim pdf As String = PdfImprime("Impression des listes d'impayés IPG/CPB", Sub() imprimer.PerformClick())
+            Assert.Contains("Elevage uniquement (CAIA + CARA + CRA + CA67)", pdf)
+            Assert.Contains("GAEC DU RIED", pdf)
+            Assert.Contains("001201", pdf)
+            Assert.Contains(380D.ToString("N2"), pdf)
+            Assert.Contains("Cheptel flagué", pdf)
+            Assert.Contains("EARL DES VOSGES", pdf)
+            Assert.Contains("001301", pdf)
+            ' Neither the CL invoice, the GDS invoice (organisme not chosen) nor the one titled after the date.
+            Assert.DoesNotContain("001202", pdf)
+            Assert.DoesNotContain("001302", pdf)
+            Assert.DoesNotContain("001204", pdf)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ControleLaitier_SearchesTheMilkRecordingHoldersOverTheLastMonths()
+        Donnees()
+        Dim msgs = Messages()
+        Using f = Ouvert("SuiviImpayeTiersCL")
+            Assert.Equal("Contrôle laitier - Suivi des impayés", f.Text)
+            Assert.StartsWith("ATTENTION !|A partir du 01/01/2019", msgs.First())
+            Ctl(Of LabeledDecimalTextBox)(f, "txtNbMoisRech").Value = 4
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            ' Holder 2 has no CL agent; holder 1's invoice of today is too recent; holder 3's cancelled and paid ones are left out.
+            Assert.Equal({"FR67001001", "FR67003003"}, Cheptels(f))
+            Dim lignes = Ctl(Of DataGridView)(f, "dGrid_Impayes").Rows
+            Assert.Equal({2, 1}, lignes.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("colFactureNombre").Value)))
+            Assert.Equal({630.5D, 310D}, lignes.Cast(Of DataGridViewRow).Select(Function(r) CDec(r.Cells("colTotalImpaye").Value)))
+            Assert.Equal("M. SCHMITT", lignes(0).Cells("colNomAgentCL").Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MuseBox_ShowsTheLastIntegrationOfTheAlsaceAccountingOnly()
+        Donnees()
+        Messages()
+        Using f = Ouvert("SuiviImpayeTiersIpg")
+            Dim ctlCompta = Ctl(Of ComptabiliteSelector)(f, "ctlComptabilite")
+            Dim txtDate = Ctl(Of LabeledTextBox)(f, "txtDtDernMajRestes")
+            Dim txtUser = Ctl(Of LabeledTextBox)(f, "txtUserMajRestes")
+            Dim comptas = Comptabilite.LoadAll()
+            ctlCompta.Comptabilite = comptas.Single(Function(c) c.IdComptabilite = "CAA")
+            Assert.True(txtDate.Visible)
+            Assert.Equal(New Date(2026, 12, 1, 14, 30, 0).ToShortDateString() & " " & New Date(2026, 12, 1, 14, 30, 0).ToShortTimeString(), txtDate.Text)
+            Assert.Equal("S. KLEIN", txtUser.Text)
+            ctlCompta.Comptabilite = comptas.Single(Function(c) c.IdComptabilite = "NEW")
+            Assert.Equal({"N/A", "N/A"}, {txtDate.Text, txtUser.Text})
+            ctlCompta.Comptabilite = comptas.Single(Function(c) c.IdComptabilite = "EDE")
+            Assert.False(txtDate.Visible)
+            Assert.False(txtUser.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Detail_ShowsTheHoldersUnpaidInvoicesAndPrintsItsStatement()
+        Donnees()
+        Messages()
+        Using f = Ouvert("SuiviImpayeTiersIpg")
+            Ctl(Of LabeledDateSelector)(f, "txtDtMaxRech").Value = New Date(2026, 6, 30)
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            Dim grille = Ctl(Of DataGridView)(f, "dGrid_Impayes")
+            grille.CurrentCell = grille.Rows(1).Cells("colCheptel")
+            Dim vu As String = Nothing
+            Dim pdf As String = Nothing
+            AuDialogue(Of DetailImpayeTiers)(
+                Sub(d)
+                    Dim factures = Ctl(Of DataGridView)(d, "dGrid_Factures").Rows.Cast(Of DataGridViewRow)
+                    vu = d.Text & "|" & Ctl(Of Label)(d, "lblMontantImpaye").Text & "|" & Ctl(Of LabeledTextBox)(d, "txtDtDernPaiement").Text & "|" &
+                         String.Join(",", factures.Select(Function(r) CStr(r.Cells("Col_NumOrdre").Value)))
+                    AuDialogue(Of PrintEtatFactureImpayeTiers)(Sub(p) Ctl(Of Button)(p, "btnImprimer").PerformClick())
+                    pdf = PdfImprime("Impression d'une liste d'impayés IPG/CPB d'un tiers", Sub() Ctl(Of Button)(d, "btnPrintListeFactImpaye").PerformClick())
+                End Sub)
+            Ctl(Of Button)(f, "btnViewDetail").PerformClick()
+            Assert.Equal("IPG/CPB - Détail des impayés d'un cheptel|" & 162D.ToString("C2") & " TTC|" & New Date(2026, 1, 5).ToShortDateString() & "|001302,001301", vu)
+            Assert.Contains("EARL DES VOSGES", pdf)
+            Assert.Contains("001301", pdf)
+            Assert.DoesNotContain("001302", pdf)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Detail_WithoutAHolder_Refuses()
+        Using detail As New DetailImpayeTiers(MainWindow.BuildServices(), Nothing)
+            Assert.Throws(Of ArgumentNullException)(Sub() detail.Init(Nothing, ModeSuiviImpayeTiers.ControleLaitier))
+        End Using
+    End Sub
+
+End Class
