@@ -10,13 +10,13 @@ Public Class SuiviImpayeTiersTests
     ''' <summary>Three holders: 1 in milk recording, flagged, bovines; 2 bovines and ovines; 3 in milk recording, ovines.</summary>
     Private Shared Sub Donnees()
         Sql("Lordaren", "DELETE FROM FactureLigne; DELETE FROM Facture; DELETE FROM CommandeLigne; DELETE FROM Commande;
-            DELETE FROM Tiers; DELETE FROM Organisme; DELETE FROM ComptabiliteSync; DELETE FROM Comptabilite;
+            DELETE FROM Tiers; DELETE FROM ComptabiliteSync; DELETE FROM Comptabilite;
             INSERT INTO Comptabilite VALUES ('CAA', 'CA Alsace', 1, 1), ('EDE', 'EDE', 1, 0), ('NEW', 'CA Alsace bis', 1, 1);
             INSERT INTO ComptabiliteSync (IdComptabilite, Logiciel, DateSync, Utilisateur) VALUES
               ('CAA', 'MUSE', '2026-11-02 09:15:00', 'J. MEYER'), ('CAA', 'MUSE', '2026-12-01 14:30:00', 'S. KLEIN'),
               ('CAA', 'AUTRE', '2026-12-10 08:00:00', 'X'), ('EDE', 'MUSE', '2026-12-05 08:00:00', 'Y');
-            INSERT INTO Organisme VALUES ('CAIAE', 'CAIA', 'CAIA', 'CAA'), ('CARAE', 'CARA', 'CARA', 'CAA'),
-              ('CRAEL', 'CRA', 'CRA', 'CAA'), ('EDE67', 'CA67', 'EDE', 'EDE'), ('GDS67', 'GDS67', 'GDS', NULL);
+            REPLACE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('CAIAE', 'CAIA'), ('CARAE', 'CARA'), ('CRAEL', 'CRA'),
+              ('EDE67', 'CA67'), ('GDS67', 'GDS67');
             INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Commune, NomAgentCL, EstFlaguePasseport, EstActifBovins, EstActifOvins) VALUES
               (1, 'FR67001001', 'GAEC DU RIED', 'SELESTAT', 'M. SCHMITT', 1, 1, 0),
               (2, 'FR67002002', 'EARL DES VOSGES', 'SCHIRMECK', NULL, 0, 1, 1),

@@ -4,7 +4,7 @@ Namespace Core.Data
     Public Module DataRowValues
 
         ''' <summary>The value of column <paramref name="column"/> of <paramref name="row"/>, or T's default when null.</summary>
-        Public Function Valeur(Of T)(row As DataRow, column As String) As T
+        Public Function ValeurColonne(Of T)(row As DataRow, column As String) As T
             Dim v As Object = row(column)
             If v Is Nothing OrElse IsDBNull(v) Then Return Nothing
             Return CType(v, T)

@@ -30,14 +30,14 @@ Namespace Facturation.Objets
                     "SELECT Article, Quantite, PrixUnitaire FROM CommandeLigne WHERE IdCommande = @Id ORDER BY IdLigne",
                     New SqlParameter("@Id", idCommande))
                 Return New Commande With {
-                    .IdCommande = Valeur(Of Integer)(r, "IdCommande"),
-                    .NumeroCommande = Valeur(Of String)(r, "NumeroCommande"),
-                    .DateCommande = Valeur(Of Date)(r, "DateCommande"),
-                    .Libelle = Valeur(Of String)(r, "Libelle"),
+                    .IdCommande = ValeurColonne(Of Integer)(r, "IdCommande"),
+                    .NumeroCommande = ValeurColonne(Of String)(r, "NumeroCommande"),
+                    .DateCommande = ValeurColonne(Of Date)(r, "DateCommande"),
+                    .Libelle = ValeurColonne(Of String)(r, "Libelle"),
                     .Lignes = lignes.Rows.Cast(Of DataRow).Select(Function(l) New CommandeLigne With {
-                        .Article = Valeur(Of String)(l, "Article"),
-                        .Quantite = Valeur(Of Decimal)(l, "Quantite"),
-                        .PrixUnitaire = Valeur(Of Decimal)(l, "PrixUnitaire")}).ToList()}
+                        .Article = ValeurColonne(Of String)(l, "Article"),
+                        .Quantite = ValeurColonne(Of Decimal)(l, "Quantite"),
+                        .PrixUnitaire = ValeurColonne(Of Decimal)(l, "PrixUnitaire")}).ToList()}
             End Using
         End Function
 

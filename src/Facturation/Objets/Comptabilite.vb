@@ -22,23 +22,23 @@ Namespace Facturation.Objets
                 Dim dt As DataTable = w.GetDataTable(Nothing, CommandType.Text,
                     "SELECT IdComptabilite, Libelle, EstComptautise, EstComptabiliteCAAlsace FROM Comptabilite ORDER BY Libelle")
                 Return dt.Rows.Cast(Of DataRow).Select(Function(r) New Comptabilite With {
-                    .IdComptabilite = Valeur(Of String)(r, "IdComptabilite"),
-                    .Libelle = Valeur(Of String)(r, "Libelle"),
-                    .EstComptautise = Valeur(Of Boolean)(r, "EstComptautise"),
-                    .EstComptabiliteCAAlsace = Valeur(Of Boolean)(r, "EstComptabiliteCAAlsace")}).ToList()
+                    .IdComptabilite = ValeurColonne(Of String)(r, "IdComptabilite"),
+                    .Libelle = ValeurColonne(Of String)(r, "Libelle"),
+                    .EstComptautise = ValeurColonne(Of Boolean)(r, "EstComptautise"),
+                    .EstComptabiliteCAAlsace = ValeurColonne(Of Boolean)(r, "EstComptabiliteCAAlsace")}).ToList()
             End Using
         End Function
 
         ''' <summary>When <paramref name="logiciel"/> last sent its file for this accounting; Date.MinValue when never.</summary>
         Public Function GetLastSyncDate(logiciel As String) As Date
             Dim r As DataRow = DerniereSync(logiciel)
-            Return If(r Is Nothing, Date.MinValue, Valeur(Of Date)(r, "DateSync"))
+            Return If(r Is Nothing, Date.MinValue, ValeurColonne(Of Date)(r, "DateSync"))
         End Function
 
         ''' <summary>Who integrated the last file of <paramref name="logiciel"/>; Nothing when never.</summary>
         Public Function GetLastSyncUser(logiciel As String) As String
             Dim r As DataRow = DerniereSync(logiciel)
-            Return If(r Is Nothing, Nothing, Valeur(Of String)(r, "Utilisateur"))
+            Return If(r Is Nothing, Nothing, ValeurColonne(Of String)(r, "Utilisateur"))
         End Function
 
         Private Function DerniereSync(logiciel As String) As DataRow

@@ -122,9 +122,9 @@ Namespace Facturation.Objets
                             "SELECT Libelle, Quantite, PrixUnitaire FROM FactureLigne WHERE IdFacture = @Id ORDER BY IdLigne",
                             New SqlParameter("@Id", IdFacture))
                         _Lignes = dt.Rows.Cast(Of DataRow).Select(Function(r) New FactureLigne With {
-                            .Libelle = Valeur(Of String)(r, "Libelle"),
-                            .Quantite = Valeur(Of Decimal)(r, "Quantite"),
-                            .PrixUnitaire = Valeur(Of Decimal)(r, "PrixUnitaire")}).ToList()
+                            .Libelle = ValeurColonne(Of String)(r, "Libelle"),
+                            .Quantite = ValeurColonne(Of Decimal)(r, "Quantite"),
+                            .PrixUnitaire = ValeurColonne(Of Decimal)(r, "PrixUnitaire")}).ToList()
                     End Using
                 End If
                 Return _Lignes
@@ -133,23 +133,23 @@ Namespace Facturation.Objets
 
         Friend Shared Function FromRow(r As DataRow) As Facture
             Return New Facture With {
-                .IdFacture = Valeur(Of Integer)(r, "IdFacture"),
-                .IdTiers = Valeur(Of Integer)(r, "IdTiers"),
-                .IdOrganisme = Valeur(Of String)(r, "IdOrganisme"),
-                .LibelleOrganismeNomCourt = Valeur(Of String)(r, "LibelleOrganisme"),
-                .TypeFacture = Valeur(Of String)(r, "TypeFacture"),
-                .NumeroOrdre = Valeur(Of Integer)(r, "NumeroOrdre"),
-                .Annee = Valeur(Of Integer)(r, "Annee"),
-                .TypePrestation = Valeur(Of String)(r, "TypePrestation"),
-                .Statut = Valeur(Of String)(r, "Statut"),
-                .MontantTotal = Valeur(Of Decimal)(r, "MontantTotal"),
-                .TotalPaye = Valeur(Of Decimal)(r, "TotalPaye"),
-                .Annule = Valeur(Of Boolean)(r, "Annule"),
-                .NumeroTitre = Valeur(Of String)(r, "NumeroTitre"),
-                .DateTitre = Valeur(Of Date)(r, "DateTitre"),
-                .AnneeMoisCL = Valeur(Of String)(r, "AnneeMoisCL"),
-                .IdCommande = Valeur(Of Integer)(r, "IdCommande"),
-                .IdCotisation = Valeur(Of Integer)(r, "IdCotisation")}
+                .IdFacture = ValeurColonne(Of Integer)(r, "IdFacture"),
+                .IdTiers = ValeurColonne(Of Integer)(r, "IdTiers"),
+                .IdOrganisme = ValeurColonne(Of String)(r, "IdOrganisme"),
+                .LibelleOrganismeNomCourt = ValeurColonne(Of String)(r, "LibelleOrganisme"),
+                .TypeFacture = ValeurColonne(Of String)(r, "TypeFacture"),
+                .NumeroOrdre = ValeurColonne(Of Integer)(r, "NumeroOrdre"),
+                .Annee = ValeurColonne(Of Integer)(r, "Annee"),
+                .TypePrestation = ValeurColonne(Of String)(r, "TypePrestation"),
+                .Statut = ValeurColonne(Of String)(r, "Statut"),
+                .MontantTotal = ValeurColonne(Of Decimal)(r, "MontantTotal"),
+                .TotalPaye = ValeurColonne(Of Decimal)(r, "TotalPaye"),
+                .Annule = ValeurColonne(Of Boolean)(r, "Annule"),
+                .NumeroTitre = ValeurColonne(Of String)(r, "NumeroTitre"),
+                .DateTitre = ValeurColonne(Of Date)(r, "DateTitre"),
+                .AnneeMoisCL = ValeurColonne(Of String)(r, "AnneeMoisCL"),
+                .IdCommande = ValeurColonne(Of Integer)(r, "IdCommande"),
+                .IdCotisation = ValeurColonne(Of Integer)(r, "IdCotisation")}
         End Function
 
     End Class

@@ -127,9 +127,9 @@ Namespace Facturation.Objets
         Friend Shared Function FromRow(r As DataRow, dtMax As Date, ipg As Boolean) As SuiviImpaye
             Return New SuiviImpaye With {
                 .Cheptel = Tiers.FromRow(r),
-                .NombreFactures = CInt(Valeur(Of Long)(r, "NombreFactures")),
-                .TotalImpayeTtc = Valeur(Of Decimal)(r, "TotalImpayeTtc"),
-                .DateDernierPaiement = Valeur(Of Date)(r, "DateDernierPaiement"),
+                .NombreFactures = CInt(ValeurColonne(Of Long)(r, "NombreFactures")),
+                .TotalImpayeTtc = ValeurColonne(Of Decimal)(r, "TotalImpayeTtc"),
+                .DateDernierPaiement = ValeurColonne(Of Date)(r, "DateDernierPaiement"),
                 ._DtMax = dtMax,
                 ._Ipg = ipg}
         End Function

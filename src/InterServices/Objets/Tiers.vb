@@ -59,24 +59,24 @@ Namespace InterServices.Objets
         ''' <summary>A holder read from a row of the Tiers table.</summary>
         Friend Shared Function FromRow(r As DataRow) As Tiers
             Return New Tiers With {
-                .IdTiers = Valeur(Of Integer)(r, "IdTiers"),
-                .NumeroTiers = New NumeroTiers(Valeur(Of String)(r, "NumeroTiers"), CType(Valeur(Of Integer)(r, "TypeTiers"), TypeTiersEnum)),
-                .InfoCheptel = New InfoCheptel With {.EstFlaguePasseport = Valeur(Of Boolean)(r, "EstFlaguePasseport")},
-                .Denomination = Valeur(Of String)(r, "Denomination"),
-                .Adresse = Valeur(Of String)(r, "Adresse"),
-                .CodePostal = Valeur(Of String)(r, "CodePostal"),
-                .Commune = Valeur(Of String)(r, "Commune"),
-                .Pays = Valeur(Of String)(r, "Pays"),
-                .Telephone = Valeur(Of String)(r, "Telephone"),
-                .Fax = Valeur(Of String)(r, "Fax"),
-                .CodeOctagri = Valeur(Of String)(r, "CodeOctagri"),
-                .LienHttpOctagri = Valeur(Of String)(r, "LienHttpOctagri"),
-                .NomAgentCL = Valeur(Of String)(r, "NomAgentCL"),
-                .EstActifBovins = Valeur(Of Boolean)(r, "EstActifBovins"),
-                .EstActifOvins = Valeur(Of Boolean)(r, "EstActifOvins"),
-                .EstActifCaprins = Valeur(Of Boolean)(r, "EstActifCaprins"),
-                .EstActifPorcins = Valeur(Of Boolean)(r, "EstActifPorcins"),
-                .EstActifVolailleLapin = Valeur(Of Boolean)(r, "EstActifVolailleLapin")}
+                .IdTiers = ValeurColonne(Of Integer)(r, "IdTiers"),
+                .NumeroTiers = New NumeroTiers(ValeurColonne(Of String)(r, "NumeroTiers"), CType(ValeurColonne(Of Integer)(r, "TypeTiers"), TypeTiersEnum)),
+                .InfoCheptel = New InfoCheptel With {.EstFlaguePasseport = ValeurColonne(Of Boolean)(r, "EstFlaguePasseport")},
+                .Denomination = ValeurColonne(Of String)(r, "Denomination"),
+                .Adresse = ValeurColonne(Of String)(r, "Adresse"),
+                .CodePostal = ValeurColonne(Of String)(r, "CodePostal"),
+                .Commune = ValeurColonne(Of String)(r, "Commune"),
+                .Pays = ValeurColonne(Of String)(r, "Pays"),
+                .Telephone = ValeurColonne(Of String)(r, "Telephone"),
+                .Fax = ValeurColonne(Of String)(r, "Fax"),
+                .CodeOctagri = ValeurColonne(Of String)(r, "CodeOctagri"),
+                .LienHttpOctagri = ValeurColonne(Of String)(r, "LienHttpOctagri"),
+                .NomAgentCL = ValeurColonne(Of String)(r, "NomAgentCL"),
+                .EstActifBovins = ValeurColonne(Of Boolean)(r, "EstActifBovins"),
+                .EstActifOvins = ValeurColonne(Of Boolean)(r, "EstActifOvins"),
+                .EstActifCaprins = ValeurColonne(Of Boolean)(r, "EstActifCaprins"),
+                .EstActifPorcins = ValeurColonne(Of Boolean)(r, "EstActifPorcins"),
+                .EstActifVolailleLapin = ValeurColonne(Of Boolean)(r, "EstActifVolailleLapin")}
         End Function
 
     End Class
