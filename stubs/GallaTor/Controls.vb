@@ -732,14 +732,6 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Public Property DisableContextMenu As Boolean
         Public Property DisableTopLeftMenu As Boolean
         Public Property HideOuterBorders As Boolean
-
-        ''' <summary>Sizes the columns to their new rows, as AutoSizeColumnsMode asks (Mono doesn't on binding).</summary>
-        Protected Overrides Sub OnDataBindingComplete(e As DataGridViewBindingCompleteEventArgs)
-            MyBase.OnDataBindingComplete(e)
-            If AutoSizeColumnsMode <> DataGridViewAutoSizeColumnsMode.None AndAlso AutoSizeColumnsMode <> DataGridViewAutoSizeColumnsMode.Fill Then
-                AutoResizeColumns(AutoSizeColumnsMode)
-            End If
-        End Sub
     End Class
 
     ''' <summary>A column that shows an image for its value.</summary>
