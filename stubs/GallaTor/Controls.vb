@@ -732,6 +732,21 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Public Property DisableContextMenu As Boolean
         Public Property DisableTopLeftMenu As Boolean
         Public Property HideOuterBorders As Boolean
+
+        ''' <summary>Tells that a check box was ticked or unticked (Mono's grid doesn't).</summary>
+        Protected Overrides Sub OnCellContentClick(e As DataGridViewCellEventArgs)
+            MyBase.OnCellContentClick(e)
+            If TypeOf CurrentCell Is DataGridViewCheckBoxCell AndAlso Not IsCurrentCellDirty AndAlso
+               Not Object.Equals(CurrentCell.EditedFormattedValue, CurrentCell.FormattedValue) Then
+                OnCurrentCellDirtyStateChanged(EventArgs.Empty)
+            End If
+        End Sub
+
+        ''' <summary>Commits the current cell's edit to the bound item (Mono's grid only does so when the edit ends).</summary>
+        Public Shadows Function CommitEdit(context As DataGridViewDataErrorContexts) As Boolean
+            Dim fait As Boolean = MyBase.CommitEdit(context)
+            Return EndEdit() AndAlso fait
+        End Function
     End Class
 
     ''' <summary>A column that shows an image for its value.</summary>
