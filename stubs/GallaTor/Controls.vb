@@ -695,8 +695,10 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Inherits UserControl
         Implements ISupportInitialize
 
-        Private ReadOnly _Tous As New LinkLabel With {.Text = "Tout sélectionner", .AutoSize = True, .Dock = DockStyle.Left}
-        Private ReadOnly _Aucun As New LinkLabel With {.Text = "Tout désélectionner", .AutoSize = True, .Dock = DockStyle.Left}
+        ' Two boxes, ticked and empty, so both fit the 50 pixels the screens give the control.
+        Private ReadOnly _Tous As New LinkLabel With {.Text = ChrW(&H2611), .AutoSize = True, .Dock = DockStyle.Left}
+        Private ReadOnly _Aucun As New LinkLabel With {.Text = ChrW(&H2610), .AutoSize = True, .Dock = DockStyle.Left}
+        Private ReadOnly _Aide As New ToolTip
 
         Public Event SelectAll As EventHandler
         Public Event SelectNone As EventHandler
@@ -706,6 +708,8 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             Controls.Add(_Tous)
             AddHandler _Tous.LinkClicked, Sub(s, e) PerformSelectAll()
             AddHandler _Aucun.LinkClicked, Sub(s, e) PerformSelectNone()
+            _Aide.SetToolTip(_Tous, "Tout sélectionner")
+            _Aide.SetToolTip(_Aucun, "Tout désélectionner")
         End Sub
 
         Public Sub PerformSelectAll()
