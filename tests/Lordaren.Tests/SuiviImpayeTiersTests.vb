@@ -45,19 +45,6 @@ Public Class SuiviImpayeTiersTests
         Return Ctl(Of DataGridView)(f, "dGrid_Impayes").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("colCheptel").Value)).ToArray()
     End Function
 
-    ''' <summary>Runs <paramref name="action"/> on the dialog of type T as soon as it is shown.</summary>
-    Private Shared Sub AuDialogue(Of T As Form)(action As Action(Of T))
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   Dim d As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                   If d Is Nothing OrElse Not d.Visible Then Return
-                                   timer.Stop()
-                                   action(d)
-                                   d.Close()
-                               End Sub
-        timer.Start()
-    End Sub
-
     ''' <summary>The text of the PDF that <paramref name="imprimer"/> prints, found by its title in ~/PDF (where cups-pdf writes).</summary>
     Private Shared Function PdfImprime(titre As String, imprimer As Action) As String
         Dim dossier As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
@@ -96,14 +83,20 @@ Public Class SuiviImpayeTiersTests
 
             Dim imprimer = Ctl(Of Button)(f, "btnPrintListeFactImpaye")
             Assert.False(imprimer.Enabled)
-            Ctl(Of MultiSelect)(f, "MultiSel_Liste").PerformSelectAll()
+            Dim grille = Ctl(Of DataGridView)(f, "dGrid_Impayes")
+            grille.CurrentCell = grille.Rows(0).Cells("colSelected")
+            grille.BeginEdit(False)
+            DirectCast(grille.CurrentCell, DataGridViewCheckBoxCell).EditingCellFormattedValue = True
+            ' As a click on the box does.
+            GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                Invoke(grille, {New DataGridViewCellEventArgs(0, 0)})
             Assert.True(imprimer.Enabled)
-            Ctl(Of DataGridView)(f, "dGrid_Impayes").Rows(1).Cells("colSelected").Value = False
+            Assert.Equal("Nb élevages : 2 - Nb élevages sélectionnés : 1", f.Controls.OfType(Of StatusStrip).Single().Items(0).Text)
             Ctl(Of MultiSelect)(f, "MultiSel_Liste").PerformSelectNone()
             Assert.False(imprimer.Enabled)
             Ctl(Of MultiSelect)(f, "MultiSel_Liste").PerformSelectAll()
 
-            AuDialogue(Of PrintEtatFactureImpayeGroupeTiers)(Sub(d) Ctl(Of Button)(d, "btnImprimer").PerformClick())
+            QuandOuvert(Of PrintEtatFactureImpayeGroupeTiers)(Sub(d) Ctl(Of Button)(d, "btnImprimer").PerformClick())
             Dim pdf As String = PdfImprime("Impression des listes d'impayés IPG/CPB", Sub() imprimer.PerformClick())
             Assert.Contains("Elevage uniquement (CAIA + CARA + CRA + CA67)", pdf)
             Assert.Contains("GAEC DU RIED", pdf)
@@ -169,13 +162,14 @@ Public Class SuiviImpayeTiersTests
             grille.CurrentCell = grille.Rows(1).Cells("colCheptel")
             Dim vu As String = Nothing
             Dim pdf As String = Nothing
-            AuDialogue(Of DetailImpayeTiers)(
+            QuandOuvert(Of DetailImpayeTiers)(
                 Sub(d)
                     Dim factures = Ctl(Of DataGridView)(d, "dGrid_Factures").Rows.Cast(Of DataGridViewRow)
                     vu = d.Text & "|" & Ctl(Of Label)(d, "lblMontantImpaye").Text & "|" & Ctl(Of LabeledTextBox)(d, "txtDtDernPaiement").Text & "|" &
                          String.Join(",", factures.Select(Function(r) CStr(r.Cells("Col_NumOrdre").Value)))
-                    AuDialogue(Of PrintEtatFactureImpayeTiers)(Sub(p) Ctl(Of Button)(p, "btnImprimer").PerformClick())
+                    QuandOuvert(Of PrintEtatFactureImpayeTiers)(Sub(p) Ctl(Of Button)(p, "btnImprimer").PerformClick())
                     pdf = PdfImprime("Impression d'une liste d'impayés IPG/CPB d'un tiers", Sub() Ctl(Of Button)(d, "btnPrintListeFactImpaye").PerformClick())
+                    d.Close()
                 End Sub)
             Ctl(Of Button)(f, "btnViewDetail").PerformClick()
             Assert.Equal("IPG/CPB - Détail des impayés d'un cheptel|" & 162D.ToString("C2") & " TTC|" & New Date(2026, 1, 5).ToShortDateString() & "|001302,001301", vu)
