@@ -10,7 +10,7 @@ Namespace Elevage.Objets.OpCom
         Inherits SelectableObject
 
         ''' <summary>The folder, beside the file, that archived files are moved to.</summary>
-        Public Const DossierArchives As String = "Archives"
+        Private Const DossierArchives As String = "Archives"
 
         Private Shared ReadOnly _Images As New Dictionary(Of StatutFichierOpCom, Image) From {
             {StatutFichierOpCom.NonTraite, Pastille(Color.Transparent)},
