@@ -47,12 +47,29 @@ Public Class BordereauAtmTests
         Return Ctl(Of DataGridView)(f, grille).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("LibellePiece").Value)).ToArray()
     End Function
 
+    ''' <summary>The text of the PDF printed since <paramref name="avant"/> that holds <paramref name="marque"/> (other runs print to the same folder).</summary>
+    Friend Shared Function PdfImprime(avant As String(), marque As String) As String
+        Dim pdf As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        For i As Integer = 1 To 100
+            For Each fichier As String In If(Directory.Exists(pdf), Directory.GetFiles(pdf), {}).Except(avant)
+                Dim texte As String = Process.Start(New ProcessStartInfo("pdftotext", """" & fichier & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}).StandardOutput.ReadToEnd()
+                If texte.Contains(marque) Then Return texte
+            Next
+            Threading.Thread.Sleep(200)
+        Next
+        Return String.Empty
+    End Function
+
+    Friend Shared Function PdfAvant() As String()
+        Dim pdf As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Return If(Directory.Exists(pdf), Directory.GetFiles(pdf), {})
+    End Function
+
     <Fact>
     Public Sub CreerComposerValiderImprimerSupprimer_FromTheMenu()
         Pieces()
         Dim msgs = Messages()
-        Dim pdf As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim avant As String() = If(Directory.Exists(pdf), Directory.GetFiles(pdf), {})
+        Dim avant As String() = PdfAvant()
         Using f = Ecran()
             Dim dispo As Integer = -1
             Creer(f, "Reversement janvier", Sub(d)
@@ -76,14 +93,7 @@ Public Class BordereauAtmTests
                                                       p.Close()
                                                   End Sub)
             Cliquer(f, "Btn_Imprimer")
-            Dim fichier As String = Nothing
-            For i As Integer = 1 To 100
-                fichier = If(Directory.Exists(pdf), Directory.GetFiles(pdf).Except(avant).FirstOrDefault(), Nothing)
-                If fichier IsNot Nothing AndAlso New FileInfo(fichier).Length > 0 Then Exit For
-                Threading.Thread.Sleep(200)
-            Next
-            Threading.Thread.Sleep(500)
-            Dim texte As String = Process.Start(New ProcessStartInfo("pdftotext", """" & fichier & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}).StandardOutput.ReadToEnd()
+            Dim texte As String = PdfImprime(avant, "GDS68-" & Annee & "-001")
             Assert.Contains("GDS68-" & Annee & "-001", texte)
             Assert.Contains("Bordereau 002", texte)
             Assert.Contains("97,20", texte.Replace(".", ","))

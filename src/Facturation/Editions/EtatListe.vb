@@ -45,7 +45,7 @@ Namespace Facturation.Editions
             g.PageUnit = GraphicsUnit.Point
             Dim m As Rectangle = e.MarginBounds
             Dim zone As New Rectangle(CInt(m.X * 0.72), CInt(m.Y * 0.72), CInt(m.Width * 0.72), CInt(m.Height * 0.72))
-            Using fTitre As New Font("Arial", 12, FontStyle.Bold), fTexte As New Font("Arial", 9), fGras As New Font("Arial", 9, FontStyle.Bold)
+            Using fTitre As New Font("Arial", 12, FontStyle.Bold), fTexte As New Font("Arial", 8), fGras As New Font("Arial", 8, FontStyle.Bold)
                 Dim y As Single = zone.Top
                 g.DrawString(Titre, fTitre, Brushes.Black, zone.Left, y)
                 y += fTitre.GetHeight(g) + 6

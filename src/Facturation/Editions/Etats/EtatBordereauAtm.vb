@@ -25,8 +25,8 @@ Namespace Facturation.Editions.Etats
             Dim elements As List(Of BaseBilanCvoElementAtm) = bord.Elements.ToList()
             Select Case modele
                 Case ModeleBordereauAtm.ListeCheptels
-                    etat.AjouterColonne("Cheptel", 100)
-                    etat.AjouterColonne("Nom", 250)
+                    etat.AjouterColonne("Cheptel", 130)
+                    etat.AjouterColonne("Nom", 240)
                     etat.AjouterColonne("Nb pièces", 80, True)
                     etat.AjouterColonne("UBE", 80, True)
                     etat.AjouterColonne("CVO HT", 90, True)
@@ -35,12 +35,12 @@ Namespace Facturation.Editions.Etats
                     Next
                     etat.Total = {"Total", "", elements.Count.ToString(), bord.LibelleCvoTotalUbe, bord.LibelleCvoTotalHT}
                 Case Else
-                    etat.AjouterColonne("Date", 80)
-                    etat.AjouterColonne("Pièce", 200)
-                    etat.AjouterColonne("Campagne", 70)
-                    etat.AjouterColonne("UBE", 80, True)
-                    etat.AjouterColonne("CVO HT", 90, True)
-                    etat.AjouterColonne("CVO TTC", 90, True)
+                    etat.AjouterColonne("Date", 90)
+                    etat.AjouterColonne("Pièce", 180)
+                    etat.AjouterColonne("Campagne", 80)
+                    etat.AjouterColonne("UBE", 70, True)
+                    etat.AjouterColonne("CVO HT", 80, True)
+                    etat.AjouterColonne("CVO TTC", 80, True)
                     For Each e As BaseBilanCvoElementAtm In elements
                         etat.Lignes.Add({e.DatePiece.ToShortDateString(), e.LibellePiece, e.Campagne.ToString(), e.LibelleCvoTotalUBE, e.LibelleCvoTotalHT, e.LibelleCvoTotalTTC})
                     Next
