@@ -94,7 +94,7 @@ Namespace Facturation.Editions.Etats
                 y += fTexte.GetHeight(g) * 2
 
                 Dim colonnes As New List(Of String) From {"Org.", "N° ordre", "Année", "Prestation", "N° titre", "Date titre"}
-                Dim poids As New List(Of Single) From {1, 1, 0.7, 2.2, 1, 1.1}
+                Dim poids As New List(Of Single) From {0.8, 0.9, 0.6, 2.6, 1, 1.1}
                 If _Modele = ModeleListeFactureImpaye.ControleLaitier Then colonnes.Add("Mois CL") : poids.Add(0.9)
                 colonnes.AddRange({"Total TTC", "Payé", "Reste dû"})
                 poids.AddRange({1.1, 1.1, 1.1})
