@@ -37,6 +37,7 @@ Public Class MainWindow
         Entree(compta, "GestBordereauxAtm", "Bordereaux de reversement A.T.M", Function(s) New GestBordereauxAtm(s))
         Entree(compteTiers, "SuiviImpayeTiersCL", "Contrôle laitier", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.ControleLaitier))
         Entree(compteTiers, "SuiviImpayeTiersIpg", "IPG / flag passeport", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.IpgFlagPasseport))
+        Entree(ipg, "ConsultEqua", "Consultation équarrissage", Function(s) New ConsultEqua(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub

@@ -97,3 +97,21 @@ INSERT INTO FactureLigne (IdFacture, Libelle, Quantite, PrixUnitaire) VALUES
     (3, 'Commande CDE-2026-0042', 1, 70.00),
     (4, 'Analyses de sang', 8, 15.00),
     (5, 'Pesées de contrôle laitier', 10, 31.00);
+
+-- IPG: herd locations and rendering plants (ConsultEqua, MapElevage).
+USE ede;
+INSERT INTO InfoCheptel (NumCheptel, CodeInsee, Commune, Departement, CoordLambertReference, CoordLambertX, CoordLambertY) VALUES
+    ('FR68001001', '68224', 'MULHOUSE', 68, 'Centre du bâtiment principal', '7.3359', '47.7508'),
+    ('FR68002002', '68066', 'COLMAR', 68, 'Entrée de l''exploitation', '7.3585', '48.0794');
+
+INSERT INTO EquarissageEtablissement (IdEtablissement, NomEtablissement, NumeroCheptel, SiteWeb, NumeroServeurVocal,
+    NumeroAssistance, Notes, NomResponsable, TelephoneResponsable, MailResponsable, EstSifdda, EstAtemax) VALUES
+    (1, 'EQUARRISSAGE DE L''EST', 'FR68999001', 'www.equarrissage-est.example', '0800 00 68 68', '03 89 00 00 01',
+     'Collecte sous 48 h ouvrées', 'M. MARTIN', '03 89 00 00 02', 'collecte@equarrissage-est.example', TRUE, FALSE),
+    (2, 'ATEMAX CENTRE-EST', 'FR68999002', 'atemax.example', '0800 00 67 67', '03 88 00 00 01',
+     NULL, 'Mme DURAND', '03 88 00 00 02', 'centre-est@atemax.example', FALSE, TRUE);
+
+INSERT INTO EquarissageCommune (CodeInsee, IdEtablissement, DateDebut, DateFin) VALUES
+    ('68224', 1, '2015-01-01', NULL),
+    ('68066', 1, '2015-01-01', '2019-12-31'),
+    ('68066', 2, '2020-01-01', NULL);

@@ -371,3 +371,42 @@ CREATE TABLE BilanCvoCotisation (
     CvoTVA                   DECIMAL(12,2) NOT NULL,
     IdBordereauTransDetteAtm INT           NULL
 );
+
+-- ---------------------------------------------------------------------------------------------
+-- IPG: where herds are (commune, department, coordinates) and the rendering plants of communes.
+-- ---------------------------------------------------------------------------------------------
+USE ede;
+
+CREATE TABLE InfoCheptel (
+    NumCheptel            VARCHAR(12)  NOT NULL PRIMARY KEY,
+    CodeInsee             VARCHAR(5)   NOT NULL,
+    Commune               VARCHAR(100) NOT NULL,
+    Departement           INT          NOT NULL,
+    CoordLambertReference VARCHAR(50)  NULL,
+    CoordLambertX         VARCHAR(20)  NULL,
+    CoordLambertY         VARCHAR(20)  NULL
+);
+
+CREATE TABLE EquarissageEtablissement (
+    IdEtablissement      INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    NomEtablissement     VARCHAR(100) NOT NULL,
+    NumeroCheptel        VARCHAR(12)  NULL,
+    SiteWeb              VARCHAR(255) NULL,
+    NumeroServeurVocal   VARCHAR(20)  NULL,
+    NumeroAssistance     VARCHAR(20)  NULL,
+    Notes                VARCHAR(255) NULL,
+    NomResponsable       VARCHAR(100) NULL,
+    TelephoneResponsable VARCHAR(20)  NULL,
+    MailResponsable      VARCHAR(255) NULL,
+    EstSifdda            BOOLEAN      NOT NULL DEFAULT FALSE,
+    EstAtemax            BOOLEAN      NOT NULL DEFAULT FALSE
+);
+
+-- The plant that serves a commune from DateDebut to DateFin (open when null).
+CREATE TABLE EquarissageCommune (
+    CodeInsee       VARCHAR(5) NOT NULL,
+    IdEtablissement INT        NOT NULL REFERENCES EquarissageEtablissement (IdEtablissement),
+    DateDebut       DATE       NOT NULL,
+    DateFin         DATE       NULL,
+    PRIMARY KEY (CodeInsee, DateDebut)
+);

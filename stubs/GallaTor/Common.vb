@@ -7,8 +7,15 @@ Namespace GallaTor.Common
         Private Sub New()
         End Sub
 
+        ''' <summary>When set (by a test), the links are added to it instead of being opened.</summary>
+        Public Shared Property Enregistrement As IList(Of String)
+
         ''' <summary>Opens <paramref name="url"/> with the system's handler; gives the process started (Nothing when none).</summary>
         Public Shared Function OpenUrl(url As String) As IDisposable
+            If Enregistrement IsNot Nothing Then
+                Enregistrement.Add(url)
+                Return Nothing
+            End If
             Return System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(url) With {.UseShellExecute = True})
         End Function
 

@@ -4,6 +4,7 @@ Namespace Core.Entities
     Public Enum TypeTiersEnum
         Eleveur = 1
         GroupementPrestation = 2
+        Cheptel = 3
     End Enum
 
 End Namespace

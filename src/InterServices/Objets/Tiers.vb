@@ -7,6 +7,7 @@ Namespace InterServices.Objets
     Public Enum TiersFilterMode
         Eleveur
         Cheptel
+        ETATS_CIVILS_VALIDES
     End Enum
 
     ''' <summary>A party the organisation deals with (a herd, a breeder...), known by its number.</summary>
@@ -97,6 +98,13 @@ Namespace InterServices.Objets
     Public Class InfoCheptel
         ''' <summary>The herd's passports are flagged (held back) for unpaid invoices.</summary>
         Public Property EstFlaguePasseport As Boolean
+        ''' <summary>The herd's commune (INSEE code) and department.</summary>
+        Public Property CodeInsee As String
+        Public Property Departement As Integer
+        ''' <summary>Where the herd's location was taken, and its longitude (X) and latitude (Y).</summary>
+        Public Property CoordoneesLambertReference As String
+        Public Property CoordoneesLambertX As String
+        Public Property CoordoneesLambertY As String
     End Class
 
 
