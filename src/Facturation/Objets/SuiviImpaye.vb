@@ -1,4 +1,5 @@
 Imports GallaTor.Data
+Imports GallaTor.Objets.Core
 Imports Lordaren.Core.Data
 Imports Lordaren.InterServices.Objets
 Imports Microsoft.Data.SqlClient
@@ -7,13 +8,12 @@ Namespace Facturation.Objets
 
     ''' <summary>A holder with unpaid invoices: how many, how much, and the holder's herd.</summary>
     Public Class SuiviImpaye
+        Inherits SelectableObject
 
         Private _Factures As FactureCollection
         Private _DtMax As Date
         Private _Ipg As Boolean
 
-        ''' <summary>Ticked in a list, e.g. to print the holder's statement.</summary>
-        Public Property Selected As Boolean
         Public Property Cheptel As Tiers
         Public Property NombreFactures As Integer
         Public Property TotalImpayeTtc As Decimal
@@ -138,13 +138,9 @@ Namespace Facturation.Objets
 
     ''' <summary>A list of holders with unpaid invoices, some of them ticked.</summary>
     Public Class SuiviImpayeCollection
-        Inherits BindingList(Of SuiviImpaye)
+        Inherits SelectableCollection(Of SuiviImpaye)
 
         Private Sub New()
-        End Sub
-
-        Private Sub New(items As IList(Of SuiviImpaye))
-            MyBase.New(items)
         End Sub
 
         Public Shared Function NewInstance() As SuiviImpayeCollection
@@ -153,7 +149,9 @@ Namespace Facturation.Objets
 
         ''' <summary>A list holding <paramref name="items"/> (the same objects).</summary>
         Public Shared Function NewInstance(items As List(Of SuiviImpaye)) As SuiviImpayeCollection
-            Return New SuiviImpayeCollection(items)
+            Dim result As New SuiviImpayeCollection
+            items.ForEach(AddressOf result.Add)
+            Return result
         End Function
 
         ''' <summary>
@@ -191,21 +189,6 @@ Namespace Facturation.Objets
                 Return Enumerable.Count(Me, Function(i) i.Selected)
             End Get
         End Property
-
-        Public Sub SelectAll()
-            Selectionner(True)
-        End Sub
-
-        Public Sub SelectNone()
-            Selectionner(False)
-        End Sub
-
-        Private Sub Selectionner(valeur As Boolean)
-            For Each i As SuiviImpaye In Me
-                i.Selected = valeur
-            Next
-            ResetBindings()
-        End Sub
 
     End Class
 
