@@ -38,6 +38,7 @@ Public Class MainWindow
         Entree(compteTiers, "SuiviImpayeTiersCL", "Contrôle laitier", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.ControleLaitier))
         Entree(compteTiers, "SuiviImpayeTiersIpg", "IPG / flag passeport", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.IpgFlagPasseport))
         Entree(ipg, "ConsultEqua", "Consultation équarrissage", Function(s) New ConsultEqua(s))
+        Entree(ipg, "MapElevage", "Localisation d'une exploitation", Function(s) New MapElevage(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub
