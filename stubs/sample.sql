@@ -43,11 +43,12 @@ INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('GDS68', 'GDS d
 INSERT INTO DemandeFacturation (CodeOrganisme, AnneeComptable, NumeroDemande, Objet, TypeFacture) VALUES
     ('GDS68', YEAR(CURDATE()), 1, 'Cotisations bovines', 'Cotisation');
 
-INSERT INTO BilanCvo (TypePiece, CodeOrganisme, AnneeComptable, DatePiece, LibellePiece, Campagne, IdDemandeFacturation, NumeroTiers, NomTiers) VALUES
-    ('B', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 20), 'Bordereau 001', YEAR(CURDATE()), NULL, 'FR68001001', 'GAEC DU HAUT RHIN'),
-    ('B', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 45), 'Bordereau 002', YEAR(CURDATE()), NULL, 'FR68002002', 'EARL DES PRES'),
-    ('F', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 30), 'Facture 00012', YEAR(CURDATE()), 1, 'FR68001001', 'GAEC DU HAUT RHIN'),
-    ('F', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 60), 'Facture 00013', YEAR(CURDATE()), 1, 'FR68002002', 'EARL DES PRES');
+INSERT INTO BilanCvo (TypePiece, CodeOrganisme, AnneeComptable, DatePiece, LibellePiece, Campagne, IdDemandeFacturation, NumeroTiers, NomTiers, IdFacture) VALUES
+    ('B', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 20), 'Bordereau 001', YEAR(CURDATE()), NULL, 'FR68001001', 'GAEC DU HAUT RHIN', NULL),
+    ('B', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 45), 'Bordereau 002', YEAR(CURDATE()), NULL, 'FR68002002', 'EARL DES PRES', NULL),
+    ('F', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 30), 'Facture 00012', YEAR(CURDATE()), 1, 'FR68001001', 'GAEC DU HAUT RHIN', 20),
+    ('F', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 60), 'Facture 00013', YEAR(CURDATE()), 1, 'FR68002002', 'EARL DES PRES', 21);
+
 
 INSERT INTO BilanCvoLigne (IdBilanCvo, Espece, NombrePieces, Ube, MontantHT, MontantTVA) VALUES
     (1, 'Bovin', 3, 12.50, 45.00, 9.00), (1, 'Ovin', 1, 0.80, 6.00, 1.20),
@@ -115,3 +116,9 @@ INSERT INTO EquarissageCommune (CodeInsee, IdEtablissement, DateDebut, DateFin) 
     ('68224', 1, '2015-01-01', NULL),
     ('68066', 1, '2015-01-01', '2019-12-31'),
     ('68066', 2, '2020-01-01', NULL);
+
+-- Compta: the invoices of the two titles of GDS68 (holders 1 and 2 of the Compte tiers rows).
+USE lordaren;
+INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, Annule, NumeroTitre, DateTitre) VALUES
+    (20, 1, 'GDS68', 'CPB', 12, YEAR(CURDATE()), 'Cotisation caprine', 'Titrée', 60.00, 0, 0, 'T-00012', MAKEDATE(YEAR(CURDATE()), 30)),
+    (21, 2, 'GDS68', 'CPB', 13, YEAR(CURDATE()), 'Cotisation bovine', 'Titrée', 90.00, 40.00, 0, 'T-00013', MAKEDATE(YEAR(CURDATE()), 60));

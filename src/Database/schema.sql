@@ -325,6 +325,7 @@ CREATE TABLE BilanCvo (
     IdDemandeFacturation INT          NULL,
     NumeroTiers          VARCHAR(12)  NULL,
     NomTiers             VARCHAR(100) NULL,
+    IdFacture            INT          NULL,
     IdBordereauAtm       INT          NULL
 );
 

@@ -12,12 +12,16 @@ Public Class BordereauAtmTests
         Sql("Lordaren", "DELETE FROM BilanCvoLigne; DELETE FROM BilanCvo; DELETE FROM BordereauAtm; DELETE FROM DemandeFacturation; DELETE FROM Organisme;
             INSERT INTO Organisme VALUES ('GDS68', 'GDS du Haut-Rhin');
             INSERT INTO DemandeFacturation VALUES (7, 'GDS68', " & Annee & ", 1, 'Cotisations', 'Cotisation'), (8, 'GDS68', " & Annee & ", 2, 'Analyses', 'Prestation');
-            INSERT INTO BilanCvo (IdBilanCvo, TypePiece, CodeOrganisme, AnneeComptable, DatePiece, LibellePiece, Campagne, IdDemandeFacturation, NumeroTiers, NomTiers) VALUES
-              (1, 'B', 'GDS68', " & Annee & ", '" & Annee & "-01-10', 'Bordereau 001', " & Annee & ", NULL, 'FR68001001', 'GAEC A'),
-              (2, 'B', 'GDS68', " & Annee & ", '" & Annee & "-01-20', 'Bordereau 002', " & Annee & ", NULL, 'FR68002002', 'EARL B'),
-              (3, 'F', 'GDS68', " & Annee & ", '" & Annee & "-01-15', 'Facture 00012', " & Annee & ", 7, 'FR68001001', 'GAEC A'),
-              (5, 'F', 'GDS68', " & Annee & ", '" & Annee & "-01-16', 'Facture 00013', " & Annee & ", 8, 'FR68002002', 'EARL B'),
-              (4, 'B', 'GDS68', " & Annee - 1 & ", '" & Annee - 1 & "-03-01', 'Bordereau ancien', " & Annee - 1 & ", NULL, 'FR68001001', 'GAEC A');
+            DELETE FROM Facture WHERE IdFacture = 50; DELETE FROM Tiers WHERE IdTiers = 50;
+            INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination) VALUES (50, 'FR68002002', 'EARL B');
+            INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye) VALUES
+              (50, 50, 'GDS68', 'CPB', 13, " & Annee & ", 'Analyses', 'Titrée', 90, 40);
+            INSERT INTO BilanCvo (IdBilanCvo, TypePiece, CodeOrganisme, AnneeComptable, DatePiece, LibellePiece, Campagne, IdDemandeFacturation, NumeroTiers, NomTiers, IdFacture) VALUES
+              (1, 'B', 'GDS68', " & Annee & ", '" & Annee & "-01-10', 'Bordereau 001', " & Annee & ", NULL, 'FR68001001', 'GAEC A', NULL),
+              (2, 'B', 'GDS68', " & Annee & ", '" & Annee & "-01-20', 'Bordereau 002', " & Annee & ", NULL, 'FR68002002', 'EARL B', NULL),
+              (3, 'F', 'GDS68', " & Annee & ", '" & Annee & "-01-15', 'Facture 00012', " & Annee & ", 7, 'FR68001001', 'GAEC A', NULL),
+              (5, 'F', 'GDS68', " & Annee & ", '" & Annee & "-01-16', 'Facture 00013', " & Annee & ", 8, 'FR68002002', 'EARL B', 50),
+              (4, 'B', 'GDS68', " & Annee - 1 & ", '" & Annee - 1 & "-03-01', 'Bordereau ancien', " & Annee - 1 & ", NULL, 'FR68001001', 'GAEC A', NULL);
             INSERT INTO BilanCvoLigne VALUES (1, 'Bovin', 3, 12.5, 45, 9), (1, 'Ovin', 1, 0.8, 6, 1.2), (2, 'Bovin', 2, 8, 30, 6), (3, 'Caprin', 1, 1.5, 10, 2), (4, 'Bovin', 1, 1, 1, 0);")
     End Sub
 
@@ -109,7 +113,7 @@ Public Class BordereauAtmTests
     End Sub
 
     <Fact>
-    Public Sub CompositionTitres_FiltersByBillingRequest_AndLeavingWithoutSavingAsksFirst()
+    Public Sub CompositionTitres_FiltersByBillingRequest_ThenBilan_AndLeavingWithoutSavingAsksFirst()
         Pieces()
         Dim msgs = Messages()
         Using f = Ecran()
@@ -140,6 +144,14 @@ Public Class BordereauAtmTests
             Assert.Equal({"Facture 00013"}, dispo)
             Assert.Equal("1", Ctl(Of LabeledTextBox)(f, "txtNbTitres").Text)
             Assert.Equal(5, Valeur("Lordaren", "SELECT IdBilanCvo FROM BilanCvo WHERE IdBordereauAtm IS NOT NULL"))
+
+            Dim bilan As String() = Nothing
+            QuandOuvert(Of DetailLot)(Sub(d)
+                                          bilan = {Ctl(Of DataGridView)(d, "dGrid_Factures").Rows(0).Cells("LibelleNumeroOrdre").Value.ToString(), Ctl(Of Label)(d, "lblTotaux").Text}
+                                          d.Close()
+                                      End Sub)
+            Cliquer(f, "Btn_Bilan")
+            Assert.Equal({"000013", "Nb factures : 1 - Total : 90.00 - Payé : 40.00 - Reste à payer : 50.00"}, bilan)
         End Using
         Assert.Equal({"Quitter sans sauvegarder les modifications ?|Etes-vous sûr de vouloir quitter cette fenêtre sans sauvegarder les modifications de la composition de ce bordereau de reversement ?",
                       "Quitter sans sauvegarder les modifications ?|Etes-vous sûr de vouloir quitter cette fenêtre sans sauvegarder les modifications de la composition de ce bordereau de reversement ?"}, msgs)

@@ -102,6 +102,11 @@ Namespace Facturation.Objets
             End Get
         End Property
 
+        ''' <summary>The invoices of the titles the slip holds.</summary>
+        Public Function LoadFactures() As FactureCollection
+            Return FactureCollection.LoadBordereauAtm(IdBordereauAtm)
+        End Function
+
         Public Function Copy() As BordereauAtm
             Return DirectCast(MemberwiseClone(), BordereauAtm)
         End Function

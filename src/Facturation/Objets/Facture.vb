@@ -193,6 +193,12 @@ Namespace Facturation.Objets
                            New SqlParameter("@IdTiers", idTiers), New SqlParameter("@DtMax", dtMax), New SqlParameter("@Ipg", If(ipg, 1, 0)))
         End Function
 
+        ''' <summary>The invoices that the ATM remittance slip <paramref name="idBordereauAtm"/> holds (BilanCvo pieces of kind "F").</summary>
+        Friend Shared Function LoadBordereauAtm(idBordereauAtm As Integer) As FactureCollection
+            Return Charger(Requete & "WHERE f.IdFacture IN (SELECT b.IdFacture FROM BilanCvo b WHERE b.IdBordereauAtm = @Id) ORDER BY f.Annee, f.NumeroOrdre",
+                           New SqlParameter("@Id", idBordereauAtm))
+        End Function
+
         Private Shared Function Charger(sql As String, ParamArray parameters As SqlParameter()) As FactureCollection
             Dim result As New FactureCollection
             Using w = NewLordarenDataWorker.NewInstance

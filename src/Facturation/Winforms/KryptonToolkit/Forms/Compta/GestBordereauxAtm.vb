@@ -81,6 +81,11 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.Compta
                         f.Init(e.CurrentBordereau, If(e.Action = BordereauAtmAction.CompositionBordereau, ModeConstitutionBordAtm.Bordereau, ModeConstitutionBordAtm.FactureTitre))
                         f.ShowDialog(GallaTor.Winforms.Core.InitialFormPosition.CenterParent, Me)
                     End Using
+                Case BordereauAtmAction.BilanComptable
+                    Using f As New DetailLot(Services)
+                        f.Init(e.CurrentBordereau.LoadFactures(), True)
+                        f.ShowDialog(GallaTor.Winforms.Core.InitialFormPosition.CenterParent, Me)
+                    End Using
             End Select
         End Sub
 
