@@ -33,6 +33,7 @@ Public Class MainWindow
 
         Entree(ipg, "ExportEco68", "Extraction du fichier CSV ECO68", Function(s) New ExportEco68(s))
         Entree(ipg, "OpComVersVse", "Fichier VSE des opérateurs commerciaux", Function(s) New OpComVersVse(s))
+        Entree(statistiques, "ExtractEffectifParCategorie", "Effectifs par catégorie", Function(s) New ExtractEffectifParCategorie(s))
         Entree(statistiques, "VisuStatsHorsDelai", "Mouvements hors délai", Function(s) New VisuStatsHorsDelai(s))
         Entree(compta, "GestBordereauxAtm", "Bordereaux de reversement A.T.M", Function(s) New GestBordereauxAtm(s))
         Entree(compteTiers, "SuiviImpayeTiersCL", "Contrôle laitier", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.ControleLaitier))

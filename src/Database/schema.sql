@@ -101,7 +101,7 @@ INSERT INTO CauseSortie (Code, Libelle) VALUES
 ALTER TABLE Presence ADD DateNotifEntree DATE NULL, ADD DateNotifSortie DATE NULL;
 
 CREATE TABLE Filiation (
-    NumBovin VARCHAR(14) NOT NULL PRIMARY KEY REFERENCES Bovin (NumBovin),
+    NumBovin VARCHAR(14) NOT NULL PRIMARY KEY,
     RacePere VARCHAR(4)  NULL
 );
 

@@ -280,6 +280,25 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             End Set
         End Property
 
+        ''' <summary>A date is chosen (the box is ticked).</summary>
+        Public Property Checked As Boolean
+            Get
+                Return _Picker.Checked
+            End Get
+            Set(value As Boolean)
+                _Picker.Checked = value
+            End Set
+        End Property
+
+        Public Property DateEnabled As Boolean
+            Get
+                Return _Picker.Enabled
+            End Get
+            Set(value As Boolean)
+                _Picker.Enabled = value
+            End Set
+        End Property
+
         ''' <summary>The date chosen, or Date.MinValue when none is.</summary>
         Public Property Value As Date
             Get
@@ -729,7 +748,14 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         End Sub
     End Class
 
-    ''' <summary>The framework's grid: a Windows Forms DataGridView with its menu settings.</summary>
+    ''' <summary>
+    ''' The framework's grid: a Windows Forms DataGridView with its menu settings. Under Mono the grid
+    ''' keeps the columns it matched when first bound, and a BindingSource on another BindingSource
+    ''' neither follows a DataMember naming a list of the other's current row nor keeps a DataMember
+    ''' set before its DataSource: this grid binds again when the kind of rows of its source changes,
+    ''' and itself follows such a list (when the DataMember was dropped, the list property of the
+    ''' other's rows that holds this grid's columns).
+    ''' </summary>
     Public Class DataGridView
         Inherits System.Windows.Forms.DataGridView
 
@@ -751,6 +777,66 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             Dim fait As Boolean = MyBase.CommitEdit(context)
             Return EndEdit() AndAlso fait
         End Function
+        Private _Source As Object
+        Private _Parent As BindingSource
+        Private _Lie As Object
+        Private _Colonnes As String
+
+        Public Shadows Property DataSource As Object
+            Get
+                Return _Source
+            End Get
+            Set(value As Object)
+                Dim ancien = TryCast(_Source, BindingSource)
+                If ancien IsNot Nothing Then RemoveHandler ancien.ListChanged, AddressOf Source_ListChanged
+                _Source = value
+                Dim bs = TryCast(value, BindingSource)
+                If bs IsNot Nothing Then AddHandler bs.ListChanged, AddressOf Source_ListChanged
+                _Lie = Nothing
+                Lier()
+            End Set
+        End Property
+
+        Private Sub Source_ListChanged(sender As Object, e As ListChangedEventArgs)
+            If e.ListChangedType = ListChangedType.Reset OrElse e.ListChangedType = ListChangedType.PropertyDescriptorChanged Then Lier()
+        End Sub
+
+        ''' <summary>The list property of the parent's current row that this grid shows (its source's DataMember when Mono dropped it), or Nothing when it shows its source itself.</summary>
+        Private Function Membre(bs As BindingSource, parent As BindingSource) As String
+            If Not String.IsNullOrEmpty(bs.DataMember) Then Return Nothing
+            Dim noms = Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.DataPropertyName).Where(Function(n) Not String.IsNullOrEmpty(n)).ToList()
+            Dim proprietes As PropertyDescriptorCollection = parent.GetItemProperties(Nothing)
+            If noms.Count = 0 OrElse noms.All(Function(n) proprietes.Find(n, False) IsNot Nothing) Then Return Nothing
+            Return proprietes.Cast(Of PropertyDescriptor).Where(Function(p) GetType(IList).IsAssignableFrom(p.PropertyType) AndAlso
+                noms.All(Function(n) p.PropertyType.GetProperty("Item", {GetType(Integer)})?.PropertyType?.GetProperty(n) IsNot Nothing)).Select(Function(p) p.Name).FirstOrDefault()
+        End Function
+
+        Private Sub Lier()
+            Dim cible As Object = _Source
+            Dim bs = TryCast(_Source, BindingSource)
+            Dim parent = TryCast(bs?.DataSource, BindingSource)
+            Dim nom As String = If(parent Is Nothing, Nothing, Membre(bs, parent))
+            If nom Is Nothing Then parent = Nothing
+            If parent IsNot _Parent Then
+                If _Parent IsNot Nothing Then RemoveHandler _Parent.CurrentChanged, AddressOf Parent_CurrentChanged
+                _Parent = parent
+                If parent IsNot Nothing Then AddHandler parent.CurrentChanged, AddressOf Parent_CurrentChanged
+            End If
+            If parent IsNot Nothing Then
+                Dim courant As Object = If(parent.Position >= 0 AndAlso parent.Position < parent.Count, parent(parent.Position), Nothing)
+                cible = If(courant Is Nothing, Nothing, TypeDescriptor.GetProperties(courant)(nom)?.GetValue(courant))
+            End If
+            Dim colonnes As String = If(cible Is Nothing, "", String.Join(",", ListBindingHelper.GetListItemProperties(cible).Cast(Of PropertyDescriptor).Select(Function(p) p.Name)))
+            If cible Is _Lie AndAlso colonnes = _Colonnes Then Return
+            _Lie = cible
+            _Colonnes = colonnes
+            MyBase.DataSource = Nothing
+            MyBase.DataSource = cible
+        End Sub
+
+        Private Sub Parent_CurrentChanged(sender As Object, e As EventArgs)
+            Lier()
+        End Sub
     End Class
 
     ''' <summary>A column that shows an image for its value.</summary>

@@ -58,6 +58,20 @@ Public Module Ecran
         End Using
     End Function
 
+    ''' <summary>Answers the next file dialog: types <paramref name="chemin"/> as the file name and confirms.</summary>
+    Public Sub RepondreFichier(chemin As String)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso x.GetType().FullName.EndsWith("CommonDialog+DialogForm"))
+                If f Is Nothing Then Return
+                timer.Dispose()
+                f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = chemin
+                f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+            End Sub
+        timer.Start()
+    End Sub
+
     ''' <summary>Runs SQL on the database named by the connection string <paramref name="base"/>.</summary>
     Public Sub Sql(base As String, text As String)
         Using cn As New MySqlConnection(ConfigurationManager.ConnectionStrings(base).ConnectionString)

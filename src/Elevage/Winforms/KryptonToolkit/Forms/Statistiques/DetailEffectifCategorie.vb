@@ -35,7 +35,7 @@ Public Class DetailEffectifCategorie
 
     Private Sub For_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Effectif must be set before the form is shown, or Load throws.
-        ArgumentNullException.ThrowIfNull(Effectif, NameOf(Effectif))
+        If Effectif Is Nothing Then Throw New ArgumentNullException(NameOf(Effectif))
 
         Me.BanniereTitre = "Visualisation détaillée des bovins du cheptel " & Effectif.Cheptel.FormattedNumeroTiers & " - " & Effectif.DateEffectif.ToShortDateString
         Me.BanniereTexte = "Cette fenêtre affiche les catégories comptabilisées et les bovins qui sont rattachés à chaque catégorie."
