@@ -35,6 +35,7 @@ Public Class MainWindow
         Entree(ipg, "OpComVersVse", "Fichier VSE des opérateurs commerciaux", Function(s) New OpComVersVse(s))
         Entree(statistiques, "ExtractEffectifParCategorie", "Effectifs par catégorie", Function(s) New ExtractEffectifParCategorie(s))
         Entree(statistiques, "VisuStatsHorsDelai", "Mouvements hors délai", Function(s) New VisuStatsHorsDelai(s))
+        Entree(statistiques, "ImportationCalculUbe", "Importation du calcul UBE de GEREMIE", Function(s) New ImportationCalculUbe(s))
         Entree(compta, "GestBordereauxAtm", "Bordereaux de reversement A.T.M", Function(s) New GestBordereauxAtm(s))
         Entree(compteTiers, "SuiviImpayeTiersCL", "Contrôle laitier", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.ControleLaitier))
         Entree(compteTiers, "SuiviImpayeTiersIpg", "IPG / flag passeport", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.IpgFlagPasseport))

@@ -33,6 +33,16 @@ Namespace GallaTor.Objets.References
             End Get
         End Property
 
+        Public ReadOnly Property Notation4Chiffres As String
+            Get
+                Return AnneeNumber.ToString("0000", Globalization.CultureInfo.InvariantCulture)
+            End Get
+        End Property
+
+        Public Overrides Function ToString() As String
+            Return Notation4Chiffres
+        End Function
+
     End Class
 
     ''' <summary>An ISO 8601 week: it starts on a Monday, and week 1 holds the year's first Thursday.</summary>
@@ -81,6 +91,13 @@ Namespace GallaTor.Objets.References
         End Function
 
     End Class
+
+    ''' <summary>A French department, by its number; None (or Aucun) when there is none.</summary>
+    Public Enum Departement
+        None = 0
+        Aucun = None
+        <Description("Ardèche")> Ardeche = 7
+    End Enum
 
     Public Module AnneeExtensions
 

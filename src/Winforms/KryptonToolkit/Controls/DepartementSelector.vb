@@ -1,0 +1,47 @@
+Imports GallaTor.Objets.References
+Imports GallaTor.UI.Specialized
+Imports GallaTor.Winforms.KryptonToolkit.Controls
+
+Namespace Winforms.KryptonToolkit.Controls
+
+    ''' <summary>A list of departments to choose from, "(aucun)" first.</summary>
+    Public Class DepartementSelector
+        Inherits LabeledComboBox
+
+        Public Event DepartementChanged As EventHandler
+
+        Public Sub New()
+            AddHandler ValueChanged, Sub(s, e) RaiseEvent DepartementChanged(Me, e)
+        End Sub
+
+        ''' <summary>Lists the departments of <paramref name="zone"/>'s zone, <paramref name="zone"/> chosen.</summary>
+        Public Sub InitializeFromZone(zone As Departement)
+            Dim items As New IntegerComboItemCollection
+            items.Add(Departement.None, "(aucun)", Departement.None)
+            items.Add(zone, Libelle(zone), zone)
+            Initialize(items, zone)
+        End Sub
+
+        Public ReadOnly Property Departement As Departement
+            Get
+                Return If(SelectedModel Is Nothing, GallaTor.Objets.References.Departement.None, CType(SelectedModel, GallaTor.Objets.References.Departement))
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleDepartement As String
+            Get
+                Return Libelle(Departement)
+            End Get
+        End Property
+
+        ''' <summary>The department's name ("Ardèche"), or its number when it has none here.</summary>
+        Public Shared Function Libelle(departement As Departement) As String
+            If departement = GallaTor.Objets.References.Departement.None Then Return String.Empty
+            Dim champ = GetType(Departement).GetField(departement.ToString())
+            Dim description = If(champ Is Nothing, Nothing, CType(Attribute.GetCustomAttribute(champ, GetType(DescriptionAttribute)), DescriptionAttribute))
+            Return If(description?.Description, CInt(departement).ToString("00"))
+        End Function
+
+    End Class
+
+End Namespace
