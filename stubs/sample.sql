@@ -122,7 +122,9 @@ USE lordaren;
 INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, Annule, NumeroTitre, DateTitre) VALUES
     (20, 1, 'GDS68', 'CPB', 12, YEAR(CURDATE()), 'Cotisation caprine', 'Titrée', 60.00, 0, 0, 'T-00012', MAKEDATE(YEAR(CURDATE()), 30)),
     (21, 2, 'GDS68', 'CPB', 13, YEAR(CURDATE()), 'Cotisation bovine', 'Titrée', 90.00, 40.00, 0, 'T-00013', MAKEDATE(YEAR(CURDATE()), 60));
+
 -- A calf in pension in the first herd (counted by the mode with pensions).
+USE ede;
 INSERT INTO Bovin (NumBovin, Sexe, Race, DateNaissance, Nom, NumMere, DatePremierVelage) VALUES
     ('FR6800100103', 'M', '66', '2024-11-02', NULL, NULL, NULL);
 INSERT INTO Presence (NumCheptel, NumBovin, DateEntree, CauseEntree, DateSortie, CauseSortie, DateNotifEntree) VALUES
