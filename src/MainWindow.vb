@@ -41,6 +41,7 @@ Public Class MainWindow
         Entree(compteTiers, "SuiviImpayeTiersIpg", "IPG / flag passeport", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.IpgFlagPasseport))
         Entree(ipg, "ConsultEqua", "Consultation équarrissage", Function(s) New ConsultEqua(s))
         Entree(ipg, "MapElevage", "Localisation d'une exploitation", Function(s) New MapElevage(s))
+        Entree(ipg, "VerifCheptelsOctagri", "Vérification des cheptels dans OCTAGRI", Function(s) New VerifCheptelsOctagri(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub

@@ -129,3 +129,15 @@ INSERT INTO Bovin (NumBovin, Sexe, Race, DateNaissance, Nom, NumMere, DatePremie
     ('FR6800100103', 'M', '66', '2024-11-02', NULL, NULL, NULL);
 INSERT INTO Presence (NumCheptel, NumBovin, DateEntree, CauseEntree, DateSortie, CauseSortie, DateNotifEntree) VALUES
     ('FR68001001', 'FR6800100103', '2025-01-10', 'P', NULL, NULL, '2025-01-14');
+
+-- IPG: departments and OCTAGRI anomalies on the holders' herds (VerifCheptelsOctagri).
+USE lordaren;
+INSERT INTO Departement (Numero, Libelle) VALUES
+    (7, 'Ardèche'), (54, 'Meurthe-et-Moselle'), (57, 'Moselle'), (67, 'Bas-Rhin'), (68, 'Haut-Rhin'),
+    (88, 'Vosges'), (90, 'Territoire de Belfort');
+
+INSERT INTO CheptelAnoOctagri (NumeroCheptel, DateAnomalie, Categorie, CodeAnomalie, LibelleAnomalie, Statut) VALUES
+    ('FR67001001', '2026-11-02', 'Adresse', '012', 'Adresse du détenteur différente de celle de la BDNI', NULL),
+    ('FR67002002', '2026-11-05', 'Espèce', '020', 'Espèce ovine déclarée sans animal présent', NULL),
+    ('FR67002002', '2026-11-06', 'Adresse', '012', 'Adresse du détenteur différente de celle de la BDNI', 1),
+    ('FR67003003', '2026-11-09', 'Détenteur', '031', 'Détenteur inconnu dans OCTAGRI', NULL);

@@ -411,3 +411,24 @@ CREATE TABLE EquarissageCommune (
     DateFin         DATE       NULL,
     PRIMARY KEY (CodeInsee, DateDebut)
 );
+
+-- ---------------------------------------------------------------------------------------------
+-- IPG: the departments, and the anomalies OCTAGRI finds on herds (the holders are in Tiers) with
+-- the status the staff gave them (null: none yet; 1 treated ... 6 ignored).
+-- ---------------------------------------------------------------------------------------------
+USE lordaren;
+
+CREATE TABLE Departement (
+    Numero  INT          NOT NULL PRIMARY KEY,
+    Libelle VARCHAR(60)  NOT NULL
+);
+
+CREATE TABLE CheptelAnoOctagri (
+    IdAnomalie      INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    NumeroCheptel   VARCHAR(12)  NOT NULL,
+    DateAnomalie    DATE         NOT NULL,
+    Categorie       VARCHAR(20)  NULL,
+    CodeAnomalie    VARCHAR(10)  NOT NULL,
+    LibelleAnomalie VARCHAR(255) NOT NULL,
+    Statut          INT          NULL
+);

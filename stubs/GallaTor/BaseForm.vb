@@ -135,6 +135,11 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
             ProgressBarReset()
         End Sub
 
+        ''' <summary>Clears what the last action left in the status strip.</summary>
+        Protected Sub ResetActions()
+            ResetAllStatusInfo()
+        End Sub
+
         Protected Sub CursorSetHourglass()
             Cursor = Cursors.WaitCursor
         End Sub

@@ -92,8 +92,9 @@ Namespace GallaTor.Objets.References
 
     End Class
 
-    ''' <summary>A French department, by its number; None (or Aucun) when there is none.</summary>
+    ''' <summary>A French department, by its number; None (or Aucun) when there is none, AllFrance for every one.</summary>
     Public Enum Departement
+        AllFrance = -1
         None = 0
         Aucun = None
         <Description("Ardèche")> Ardeche = 7

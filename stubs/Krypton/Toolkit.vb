@@ -462,8 +462,30 @@ Namespace Krypton.Toolkit
             _Header.Controls.Add(_Title)
             Controls.Add(Panel)
             Controls.Add(_Header)
-            ButtonSpecs.Added = Sub(b) _Header.Controls.Add(b.Button)
+            ButtonSpecs.Added = Sub(b)
+                                    _Header.Controls.Add(b.Button)
+                                    AddHandler b.Click, Sub() If b.Type <> PaletteButtonSpecStyle.Generic Then Collapsed = Not Collapsed
+                                End Sub
         End Sub
+
+        Private _HauteurDeployee As Integer
+
+        ''' <summary>Only the title bar shows when collapsed; an arrow button of the header toggles it.</summary>
+        Public Property Collapsed As Boolean
+            Get
+                Return Not Panel.Visible
+            End Get
+            Set(value As Boolean)
+                If value = Collapsed Then Return
+                If value Then _HauteurDeployee = Height
+                AutoSize = False
+                Panel.Visible = Not value
+                Height = If(value, _Header.Height, Math.Max(_HauteurDeployee, _Header.Height))
+                For Each b As ButtonSpecHeaderGroup In ButtonSpecs.Where(Function(x) x.Type <> PaletteButtonSpecStyle.Generic)
+                    b.Type = If(value, PaletteButtonSpecStyle.ArrowUp, PaletteButtonSpecStyle.ArrowDown)
+                Next
+            End Set
+        End Property
 
         Public ReadOnly Property Panel As KryptonGroupPanel
         Public ReadOnly Property ValuesPrimary As HeaderValues

@@ -1,10 +1,11 @@
 Imports GallaTor.Objets.References
 Imports GallaTor.UI.Specialized
 Imports GallaTor.Winforms.KryptonToolkit.Controls
+Imports Lordaren.Core.Data
 
 Namespace Winforms.KryptonToolkit.Controls
 
-    ''' <summary>A list of departments to choose from, "(aucun)" first.</summary>
+    ''' <summary>A list of departments to choose from: "(aucun)" and a zone's, or all those of the database.</summary>
     Public Class DepartementSelector
         Inherits LabeledComboBox
 
@@ -14,11 +15,23 @@ Namespace Winforms.KryptonToolkit.Controls
             AddHandler ValueChanged, Sub(s, e) RaiseEvent DepartementChanged(Me, e)
         End Sub
 
-        ''' <summary>Lists the departments of <paramref name="zone"/>'s zone, <paramref name="zone"/> chosen.</summary>
+        ''' <summary>
+        ''' Lists the departments of <paramref name="zone"/>'s zone, <paramref name="zone"/> chosen: for
+        ''' AllFrance, "Toute la France" then every department of the table Departement.
+        ''' </summary>
         Public Sub InitializeFromZone(zone As Departement)
             Dim items As New IntegerComboItemCollection
-            items.Add(Departement.None, "(aucun)", Departement.None)
-            items.Add(zone, Libelle(zone), zone)
+            If zone = Departement.AllFrance Then
+                items.Add(zone, "Toute la France", zone)
+                Using worker As NewLordarenDataWorker = NewLordarenDataWorker.NewInstance
+                    For Each r As DataRow In worker.GetDataTable(Nothing, CommandType.Text, "SELECT Numero, Libelle FROM Departement ORDER BY Numero").Rows
+                        items.Add(CInt(r("Numero")), CInt(r("Numero")).ToString("00") & " - " & CStr(r("Libelle")), CType(r("Numero"), Departement))
+                    Next
+                End Using
+            Else
+                items.Add(Departement.None, "(aucun)", Departement.None)
+                items.Add(zone, Libelle(zone), zone)
+            End If
             Initialize(items, zone)
         End Sub
 
