@@ -1,6 +1,7 @@
 Imports System.Globalization
 Imports System.IO
 Imports GallaTor.Data
+Imports GallaTor.Objets.Core
 Imports GallaTor.Objets.References
 Imports Lordaren.Core.Data
 Imports Lordaren.Winforms.KryptonToolkit.Controls
@@ -15,6 +16,7 @@ Namespace Elevage.Objets.Statistiques
     ''' table MIL_UBE.
     ''' </summary>
     Public Class ImportCalculUbe
+        Inherits SelectableObject
 
         Private Shared _UbeStorage As NewLordarenDataWorker
 
@@ -32,7 +34,6 @@ Namespace Elevage.Objets.Statistiques
             End Get
         End Property
 
-        Public Property Selected As Boolean
         Public Property Annee As Annee
         Public Property Departement As Departement
         ''' <summary>The herd's number without its country code ("07001001").</summary>
@@ -106,7 +107,7 @@ Namespace Elevage.Objets.Statistiques
     End Class
 
     Public Class ImportCalculUbeCollection
-        Inherits List(Of ImportCalculUbe)
+        Inherits SelectableCollection(Of ImportCalculUbe)
 
         Public Shared Function NewInstance() As ImportCalculUbeCollection
             Return New ImportCalculUbeCollection
@@ -114,19 +115,11 @@ Namespace Elevage.Objets.Statistiques
 
         Public Shared Function NewInstance(items As IEnumerable(Of ImportCalculUbe)) As ImportCalculUbeCollection
             Dim result As New ImportCalculUbeCollection
-            result.AddRange(items)
+            For Each item As ImportCalculUbe In items
+                result.Add(item)
+            Next
             Return result
         End Function
-
-        Public Sub SelectAll()
-            ForEach(Sub(u) u.Selected = True)
-        End Sub
-
-        Public ReadOnly Property SelectedItems As List(Of ImportCalculUbe)
-            Get
-                Return FindAll(Function(u) u.Selected)
-            End Get
-        End Property
 
         Public ReadOnly Property NombreTotalSelectionne As Integer
             Get
