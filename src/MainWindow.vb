@@ -1,7 +1,12 @@
+Imports Lordaren.Apps.GestIpg
+Imports Lordaren.Authentication.Entities
+Imports Lordaren.Elevage.UIWorkers
+Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.ControleLaitier
 Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Ipg
 Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Statistiques
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Compta
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Extractions
 Imports Microsoft.Extensions.DependencyInjection
 
 ''' <summary>
@@ -42,13 +47,18 @@ Public Class MainWindow
         Entree(ipg, "ConsultEqua", "Consultation équarrissage", Function(s) New ConsultEqua(s))
         Entree(ipg, "MapElevage", "Localisation d'une exploitation", Function(s) New MapElevage(s))
         Entree(ipg, "VerifCheptelsOctagri", "Vérification des cheptels dans OCTAGRI", Function(s) New VerifCheptelsOctagri(s))
+        Entree(controleLaitier, "SuiviActiviteCL", "Suivi des activités des agents", Function(s) New SuiviActiviteCL(s))
+        Entree(extractions, "ExtrListBouclesBovElec", "Listes de boucles électroniques bovines", Function(s) New ExtrListBouclesBovElec(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub
 
     ''' <summary>The program's services, built once at start.</summary>
     Public Shared Function BuildServices() As IServiceProvider
-        Return New ServiceCollection().BuildServiceProvider()
+        Return New ServiceCollection() _
+            .AddSingleton(Of GestIpgRuntimeSettings)(Function(p) New GestIpgRuntimeSettings(User.Load(Environment.UserName))) _
+            .AddTransient(Of IBilanBoucBovinElecUIWorker, BilanBoucBovinElecUIWorker)() _
+            .BuildServiceProvider()
     End Function
 
     ''' <summary>The unpaid accounts screen in <paramref name="mode"/>, with the program's form loader.</summary>

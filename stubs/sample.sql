@@ -141,3 +141,44 @@ INSERT INTO CheptelAnoOctagri (NumeroCheptel, DateAnomalie, Categorie, CodeAnoma
     ('FR67002002', '2026-11-05', 'Espèce', '020', 'Espèce ovine déclarée sans animal présent', NULL),
     ('FR67002002', '2026-11-06', 'Adresse', '012', 'Adresse du détenteur différente de celle de la BDNI', 1),
     ('FR67003003', '2026-11-09', 'Détenteur', '031', 'Détenteur inconnu dans OCTAGRI', NULL);
+
+-- Extractions: electronic ear tags ordered by the herds in 2026.
+USE ede;
+INSERT INTO Cheptel (NumCheptel, Nom) VALUES ('FR68003003', 'SCEA DU RIED');
+INSERT INTO InfoCheptel (NumCheptel, CodeInsee, Commune, Departement) VALUES ('FR68003003', '67462', 'SELESTAT', 67);
+INSERT INTO CommandeBoucleElec (NumCheptel, DateCommande, NumeroBoucle, TypeBoucle, Technologie) VALUES
+    ('FR68001001', '2026-02-03', 'FR6800100110', 'N10', 'HDX'),
+    ('FR68001001', '2026-02-03', 'FR6800100111', 'N10', 'HDX'),
+    ('FR68001001', '2026-02-03', 'FR6800100112', 'N10', 'FDX'),
+    ('FR68001001', '2026-04-20', 'FR6800100101', 'R2', 'HDX'),
+    ('FR68002002', '2026-03-11', 'FR6800200210', 'N10', 'FDX'),
+    ('FR68002002', '2026-03-11', 'FR6800200211', 'N10', 'FDX'),
+    ('FR68002002', '2026-05-28', 'FR6800200201', 'R2', 'FDX'),
+    ('FR68003003', '2026-06-02', 'FR6800300301', 'N10', 'HDX'),
+    ('FR68003003', '2026-08-19', 'FR6800300302', 'R2', 'HDX');
+
+-- Contrôle laitier: two agents and their hours in 2025 and 2026, with the public holidays.
+USE lordaren;
+
+INSERT INTO ControleurLaitier (IdControleur, Nom, Prenom, Zone, DureeJournaliere) VALUES
+    (1, 'MEYER', 'Paul', 'Haut-Rhin Sud', 7),
+    (2, 'HOFFMANN', 'Anne', 'Haut-Rhin Nord', 3.5);
+
+INSERT INTO ActiviteCL (IdControleur, DateActivite, Duree) VALUES
+    (1, '2025-01-15', 150), (1, '2025-02-14', 140), (1, '2025-03-14', 152), (1, '2025-04-15', 140),
+    (1, '2025-05-15', 126), (1, '2025-06-16', 140), (1, '2025-07-15', 154), (1, '2025-09-15', 160),
+    (1, '2025-10-15', 161), (1, '2025-11-14', 133), (1, '2025-12-15', 147),
+    (2, '2025-01-15', 80), (2, '2025-03-14', 70), (2, '2025-06-16', 72.5), (2, '2025-10-15', 75),
+    (1, '2026-01-15', 147), (1, '2026-02-16', 140), (1, '2026-03-16', 154), (1, '2026-06-15', 150),
+    (1, '2026-11-16', 140), (1, '2026-12-14', 60),
+    (2, '2026-02-16', 70), (2, '2026-09-15', 77.5);
+
+INSERT INTO JourFerie (DateFerie, Libelle) VALUES
+    ('2025-01-01', 'Jour de l''an'), ('2025-04-21', 'Lundi de Pâques'), ('2025-05-01', 'Fête du travail'),
+    ('2025-05-08', 'Victoire 1945'), ('2025-05-29', 'Ascension'), ('2025-06-09', 'Lundi de Pentecôte'),
+    ('2025-07-14', 'Fête nationale'), ('2025-08-15', 'Assomption'), ('2025-11-11', 'Armistice'),
+    ('2025-12-25', 'Noël'), ('2025-12-26', 'Saint Étienne'),
+    ('2026-01-01', 'Jour de l''an'), ('2026-04-06', 'Lundi de Pâques'), ('2026-05-01', 'Fête du travail'),
+    ('2026-05-08', 'Victoire 1945'), ('2026-05-14', 'Ascension'), ('2026-05-25', 'Lundi de Pentecôte'),
+    ('2026-07-14', 'Fête nationale'), ('2026-11-11', 'Armistice'), ('2026-12-25', 'Noël'),
+    ('2026-12-26', 'Saint Étienne');

@@ -432,3 +432,52 @@ CREATE TABLE CheptelAnoOctagri (
     LibelleAnomalie VARCHAR(255) NOT NULL,
     Statut          INT          NULL
 );
+
+-- ---------------------------------------------------------------------------------------------
+-- Extractions: the electronic ear tags ordered for the herds (ExtrListBouclesBovElec).
+-- ---------------------------------------------------------------------------------------------
+USE ede;
+
+-- One electronic tag ordered for a herd: TypeBoucle N10 or R2, Technologie HDX or FDX.
+CREATE TABLE CommandeBoucleElec (
+    IdCommandeBoucle INT         NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    NumCheptel       VARCHAR(12) NOT NULL,
+    DateCommande     DATE        NOT NULL,
+    NumeroBoucle     VARCHAR(14) NOT NULL,
+    TypeBoucle       VARCHAR(3)  NOT NULL,
+    Technologie      CHAR(3)     NOT NULL
+);
+
+-- ---------------------------------------------------------------------------------------------
+-- The program's users (the session's runtime settings), and Contrôle laitier: the agents, the
+-- hours of activity they record, and the public holidays that are not working days (SuiviActiviteCL).
+-- ---------------------------------------------------------------------------------------------
+USE lordaren;
+
+CREATE TABLE Utilisateur (
+    Login      VARCHAR(50)  NOT NULL PRIMARY KEY,
+    Nom        VARCHAR(100) NOT NULL,
+    IsVelbeTro BOOLEAN      NOT NULL DEFAULT FALSE
+);
+
+-- DureeJournaliere: the hours an agent owes per working day.
+CREATE TABLE ControleurLaitier (
+    IdControleur     INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    Nom              VARCHAR(50)  NOT NULL,
+    Prenom           VARCHAR(50)  NOT NULL,
+    Zone             VARCHAR(50)  NOT NULL,
+    DureeJournaliere DECIMAL(4,2) NOT NULL DEFAULT 7
+);
+
+-- Hours of activity an agent recorded on a day.
+CREATE TABLE ActiviteCL (
+    IdActivite   INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdControleur INT          NOT NULL,
+    DateActivite DATE         NOT NULL,
+    Duree        DECIMAL(5,2) NOT NULL
+);
+
+CREATE TABLE JourFerie (
+    DateFerie DATE        NOT NULL PRIMARY KEY,
+    Libelle   VARCHAR(50) NOT NULL
+);

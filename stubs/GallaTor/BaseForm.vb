@@ -198,6 +198,15 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
             End If
         End Sub
 
+        ''' <summary>Shows the data steps that <paramref name="source"/> reports, until disconnected.</summary>
+        Protected Sub ConnectBaseFormEvents(source As IDataProcessingSource)
+            AddHandler source.DataProcessing, AddressOf HandleBaseFormEvents
+        End Sub
+
+        Protected Sub DisconnectBaseFormEvents(source As IDataProcessingSource)
+            RemoveHandler source.DataProcessing, AddressOf HandleBaseFormEvents
+        End Sub
+
         Protected Overridable Sub BeginExecQueryAction(e As BeginExecQueryEventArgs)
             Cursor = Cursors.WaitCursor
         End Sub

@@ -837,6 +837,19 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Private Sub Parent_CurrentChanged(sender As Object, e As EventArgs)
             Lier()
         End Sub
+
+        ''' <summary>
+        ''' Binds the column to its new property, as the .NET grid does: Mono's grid keeps a bound column on
+        ''' the property it was first bound to, until the grid is bound again.
+        ''' </summary>
+        Protected Overrides Sub OnColumnDataPropertyNameChanged(e As DataGridViewColumnEventArgs)
+            MyBase.OnColumnDataPropertyNameChanged(e)
+            If DataSource IsNot Nothing Then
+                Dim source As Object = DataSource
+                DataSource = Nothing
+                DataSource = source
+            End If
+        End Sub
     End Class
 
     ''' <summary>A column that shows an image for its value.</summary>

@@ -77,6 +77,11 @@ Namespace GallaTor.Data
         Sub RollbackTransaction(uid As Guid)
     End Interface
 
+    ''' <summary>Something that reports the steps of its data work (a form connects to it to show them).</summary>
+    Public Interface IDataProcessingSource
+        Event DataProcessing As EventHandler(Of DataProcessingEventArgs)
+    End Interface
+
 End Namespace
 
 Namespace GallaTor.Data.SqlServer

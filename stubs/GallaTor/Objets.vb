@@ -1,7 +1,7 @@
 ' Stand-in for the GallaTor framework's object bases (GallaTor.Objets and GallaTor.Objets.Core, the
 ' vendor's, not served by any registry): the progress a long task reports, and the objects and
 ' collections whose items a user ticks in a grid, and the object enums (names spelled two ways by the
-' screens are one value).
+' screens are one value), and bindable lists that a grid sorts by a column.
 Namespace GallaTor.Objets
 
     ''' <summary>Where a long task stands: step <see cref="Position"/> of <see cref="Maximum"/>, on <see cref="Message"/>.</summary>
@@ -29,6 +29,59 @@ Namespace GallaTor.Objets.Core
         Null
     End Enum
 
+    ''' <summary>A bindable list that a bound grid sorts by clicking a column (by the bound property).</summary>
+    Public Class SortableBindingList(Of T)
+        Inherits BindingList(Of T)
+
+        Private _SortProperty As PropertyDescriptor
+        Private _SortDirection As ListSortDirection
+
+        Protected Overrides ReadOnly Property SupportsSortingCore As Boolean
+            Get
+                Return True
+            End Get
+        End Property
+
+        Protected Overrides ReadOnly Property IsSortedCore As Boolean
+            Get
+                Return _SortProperty IsNot Nothing
+            End Get
+        End Property
+
+        Protected Overrides ReadOnly Property SortPropertyCore As PropertyDescriptor
+            Get
+                Return _SortProperty
+            End Get
+        End Property
+
+        Protected Overrides ReadOnly Property SortDirectionCore As ListSortDirection
+            Get
+                Return _SortDirection
+            End Get
+        End Property
+
+        ''' <summary>Sorts the items by the value of <paramref name="prop"/> (empty values first when ascending).</summary>
+        Protected Overrides Sub ApplySortCore(prop As PropertyDescriptor, direction As ListSortDirection)
+            Dim sens As Integer = If(direction = ListSortDirection.Ascending, 1, -1)
+            Dim liste = DirectCast(Items, List(Of T))
+            Dim tries = liste.Select(Function(item, rang) New With {item, rang}).ToList()
+            tries.Sort(Function(a, b)
+                           Dim c As Integer = Collections.Comparer.Default.Compare(prop.GetValue(a.item), prop.GetValue(b.item)) * sens
+                           Return If(c <> 0, c, a.rang.CompareTo(b.rang))
+                       End Function)
+            liste.Clear()
+            liste.AddRange(tries.Select(Function(x) x.item))
+            _SortProperty = prop
+            _SortDirection = direction
+            OnListChanged(New ListChangedEventArgs(ListChangedType.Reset, -1))
+        End Sub
+
+        Protected Overrides Sub RemoveSortCore()
+            _SortProperty = Nothing
+        End Sub
+
+    End Class
+
     ''' <summary>An object a user ticks in a list; it is ticked when created.</summary>
     Public MustInherit Class SelectableObject
         Implements INotifyPropertyChanged
@@ -52,9 +105,9 @@ Namespace GallaTor.Objets.Core
         End Sub
     End Class
 
-    ''' <summary>A bindable list of objects a user ticks.</summary>
+    ''' <summary>A bindable, sortable list of objects a user ticks.</summary>
     Public Class SelectableCollection(Of T As SelectableObject)
-        Inherits BindingList(Of T)
+        Inherits SortableBindingList(Of T)
 
         ''' <summary>The ticked items, in the list's order.</summary>
         Public ReadOnly Property SelectedItems As IList(Of T)

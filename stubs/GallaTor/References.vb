@@ -110,4 +110,17 @@ Namespace GallaTor.Objets.References
 
     End Module
 
+    ''' <summary>A period of days, from DateDebut to DateFin included.</summary>
+    Public Class Periode
+
+        Public Sub New(dateDebut As Date, dateFin As Date)
+            Me.DateDebut = dateDebut.Date
+            Me.DateFin = dateFin.Date
+        End Sub
+
+        Public ReadOnly Property DateDebut As Date
+        Public ReadOnly Property DateFin As Date
+
+    End Class
+
 End Namespace

@@ -118,7 +118,7 @@ Public Class SuiviActiviteCL
     End Sub
 
     Private Sub dGrid_InfoTop_Sorted(sender As Object, e As EventArgs) Handles dGrid_InfoTop.Sorted
-        Dim index As Integer = Me.dGrid_InfoTop.SortedColumn.Index + 1
+        Dim index As Integer = Me.dGrid_InfoTop.SortedColumn.Index + If(Me.dGrid_InfoTop.SortedColumn.Index = 0, 1, 2)
         Select Case dGrid_InfoTop.SortOrder
             Case SortOrder.Ascending
                 Me.dGrid_Agents.Sort(dGrid_Agents.Columns(index), ListSortDirection.Ascending)

@@ -1,0 +1,34 @@
+' Stand-in for the GallaTor framework's editions (GallaTor.Objets.Editions, the vendor's, not served by
+' any registry): what a mail merge (publipostage) offers the screens that print with it. The program's
+' own publipostages lay out their pages.
+Imports GallaTor.Data
+
+Namespace GallaTor.Objets.Editions
+
+    ''' <summary>Tells of one object: the one just printed, for instance.</summary>
+    Public Class EntityEventArgs(Of T)
+        Inherits EventArgs
+
+        Public Sub New(current As T)
+            Me.Current = current
+        End Sub
+
+        Public ReadOnly Property Current As T
+    End Class
+
+    ''' <summary>A mail merge: one document per record, printed as one job.</summary>
+    Public Interface IBasePublipostage
+        Inherits IDataProcessingSource
+
+        ''' <summary>Prints the records added, or shows them in a preview when <paramref name="apercu"/>.</summary>
+        Sub Print(apercu As Boolean)
+    End Interface
+
+    ''' <summary>A mail merge over records of type <typeparamref name="T"/>, telling of each record printed.</summary>
+    Public Interface IBasePublipostage(Of T)
+        Inherits IBasePublipostage
+
+        Event RecordPrinted As EventHandler(Of EntityEventArgs(Of T))
+    End Interface
+
+End Namespace
