@@ -1,0 +1,98 @@
+Imports System.Diagnostics
+Imports GallaTor.Winforms.KryptonToolkit.Controls
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Extractions
+
+Public Class ExtrListBouclesBovElecTests
+
+    Private Shared Sub Periode(f As Form, debut As Date, fin As Date)
+        Ctl(Of LabeledDateSelector)(f, "dtPickDebut").Value = debut
+        Ctl(Of LabeledDateSelector)(f, "dtPickFin").Value = fin
+    End Sub
+
+    ''' <summary>Ticks the check box of row <paramref name="ligne"/> as a click on it does.</summary>
+    Private Shared Sub Cocher(grid As DataGridView, ligne As Integer)
+        grid.CurrentCell = grid.Rows(ligne).Cells(0)
+        grid.BeginEdit(False)
+        DirectCast(grid.CurrentCell, DataGridViewCheckBoxCell).EditingCellFormattedValue = True
+        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+            Invoke(grid, {New DataGridViewCellEventArgs(0, ligne)})
+    End Sub
+
+    <Fact>
+    Public Sub Print_PrintsOneListPerTickedHerdAndUnticksIt()
+        Sql("Ede", "DELETE FROM CommandeBoucleElec; DELETE FROM InfoCheptel WHERE NumCheptel LIKE 'FR6709%'; DELETE FROM Cheptel WHERE NumCheptel LIKE 'FR6709%';
+            INSERT INTO Cheptel (NumCheptel, Nom) VALUES ('FR67090001', 'GAEC UN'), ('FR67090002', 'EARL DEUX'), ('FR67090003', 'SCEA TROIS');
+            INSERT INTO InfoCheptel (NumCheptel, CodeInsee, Commune, Departement) VALUES ('FR67090001', '67001', 'ACHENHEIM', 67);
+            INSERT INTO CommandeBoucleElec (NumCheptel, DateCommande, NumeroBoucle, TypeBoucle, Technologie) VALUES
+              ('FR67090001', '2025-02-01', 'FR6709000111', 'N10', 'HDX'), ('FR67090001', '2025-02-01', 'FR6709000112', 'N10', 'FDX'),
+              ('FR67090001', '2025-03-01', 'FR6709000113', 'R2', 'FDX'), ('FR67090001', '2024-12-31', 'FR6709000199', 'N10', 'HDX'),
+              ('FR67090002', '2025-06-30', 'FR6709000221', 'R2', 'HDX'), ('FR67090003', '2025-01-01', 'FR6709000331', 'N10', 'HDX');")
+        Dim dossier As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Directory.CreateDirectory(dossier)
+        Dim avant As String() = Directory.GetFiles(dossier, "*.pdf")
+        Dim msgs = Messages()
+
+        Using f = Ouvrir(Of ExtrListBouclesBovElec)("ExtrListBouclesBovElec")
+            Periode(f, New Date(2025, 1, 1), New Date(2025, 6, 30))
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            Dim grid = Ctl(Of DataGridView)(f, "dGridMvt")
+            Dim lignes = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell)().Skip(1).Select(Function(c) c.Value))).ToArray()
+            Assert.Equal({"FR67090001 GAEC UN ACHENHEIM 1 1 2 0 1 1", "FR67090002 EARL DEUX  0 0 0 1 0 1", "FR67090003 SCEA TROIS  1 0 1 0 0 0"}, lignes)
+
+            Ctl(Of MultiSelect)(f, "MultiSel_Liste").PerformSelectNone()
+            Dim btnPrint = Ctl(Of Button)(f, "btnPrint")
+            Assert.False(btnPrint.Enabled)
+            Cocher(grid, 0)
+            Cocher(grid, 2)
+            Assert.True(btnPrint.Enabled)
+            btnPrint.PerformClick()
+            Assert.Equal({False, False, False}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value).ToArray())
+            Assert.False(btnPrint.Enabled)
+
+            Ctl(Of Button)(f, "btnEffacer").PerformClick()
+            Assert.Equal(0, grid.Rows.Count)
+        End Using
+        Assert.Empty(msgs)
+
+        Dim pdf As String = Nothing
+        For i As Integer = 1 To 60
+            pdf = Directory.GetFiles(dossier, "*.pdf").Except(avant).FirstOrDefault()
+            If pdf IsNot Nothing Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Assert.NotNull(pdf)
+        Threading.Thread.Sleep(1000)
+        Dim texte As String = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+        Dim pages As String() = texte.Split(ChrW(12)).Where(Function(p) p.Trim() <> "").ToArray()
+        Assert.Equal(2, pages.Length)
+        Assert.Contains("FR67090001", pages(0))
+        Assert.Contains("ACHENHEIM", pages(0))
+        Assert.Contains("Période du 01/01/2025 au 30/06/2025", pages(0))
+        Assert.Equal({"FR6709000112", "FR6709000111", "FR6709000113"}, Boucles(pages(0)))
+        Assert.Contains("N10 : 1 HDX, 1 FDX, total 2", pages(0))
+        Assert.Contains("R2 : 0 HDX, 1 FDX, total 1", pages(0))
+        Assert.Contains("FR67090003", pages(1))
+        Assert.Equal({"FR6709000331"}, Boucles(pages(1)))
+    End Sub
+
+    Private Shared Function Boucles(page As String) As String()
+        Return page.Split({" "c, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(m) m.StartsWith("FR6709") AndAlso m.Length = 12).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Rechercher_RefusesAMissingOrReversedPeriod()
+        Dim msgs = Messages()
+        Using f = Ouvrir(Of ExtrListBouclesBovElec)("ExtrListBouclesBovElec")
+            Periode(f, Date.MinValue, New Date(2025, 6, 30))
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            Periode(f, New Date(2025, 1, 1), Date.MinValue)
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            Periode(f, New Date(2025, 1, 1), New Date(2025, 1, 1))
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            Assert.Equal(0, Ctl(Of DataGridView)(f, "dGridMvt").Rows.Count)
+        End Using
+        Assert.Equal({"Date de d", "Date de fin de p", "Incoh"}, msgs.Select(Function(m) m.Split(ChrW(&HFFFD))(0)).ToArray())
+    End Sub
+
+End Class
