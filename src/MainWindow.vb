@@ -49,6 +49,7 @@ Public Class MainWindow
         Entree(ipg, "VerifCheptelsOctagri", "Vérification des cheptels dans OCTAGRI", Function(s) New VerifCheptelsOctagri(s))
         Entree(controleLaitier, "SuiviActiviteCL", "Suivi des activités des agents", Function(s) New SuiviActiviteCL(s))
         Entree(extractions, "ExtrListBouclesBovElec", "Listes de boucles électroniques bovines", Function(s) New ExtrListBouclesBovElec(s))
+        Entree(ipg, "StockDocCirc", "Stock de documents de circulation ovins/caprins", Function(s) New StockDocCirc(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub
@@ -84,7 +85,17 @@ Public Class MainWindow
 
     Private Sub Entree(parent As ToolStripMenuItem, name As String, text As String, create As Func(Of IServiceProvider, Form))
         Dim item As New ToolStripMenuItem(text) With {.Name = name}
-        AddHandler item.Click, Sub() create(_Services).Show(Me)
+        ' A screen that refuses to open (its constructor throws) says why.
+        AddHandler item.Click, Sub()
+                                   Dim screen As Form
+                                   Try
+                                       screen = create(_Services)
+                                   Catch ex As Exception
+                                       GallaTor.UI.Core.UserMessage.MessageException(ex)
+                                       Return
+                                   End Try
+                                   screen.Show(Me)
+                               End Sub
         parent.DropDownItems.Add(item)
     End Sub
 

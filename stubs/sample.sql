@@ -182,3 +182,13 @@ INSERT INTO JourFerie (DateFerie, Libelle) VALUES
     ('2026-05-08', 'Victoire 1945'), ('2026-05-14', 'Ascension'), ('2026-05-25', 'Lundi de Pentecôte'),
     ('2026-07-14', 'Fête nationale'), ('2026-11-11', 'Armistice'), ('2026-12-25', 'Noël'),
     ('2026-12-26', 'Saint Étienne');
+
+-- IPG: the stock of movement-document sheets (StockDocCirc): 125 sheets a ream, 7 reams a carton.
+USE lordaren;
+INSERT INTO ParamDivers (CodeParam, Valeur) VALUES ('DOC_OC_NB_DOC_RAM', '125'), ('DOC_OC_NB_RAM_CARTON', '7');
+INSERT INTO MvtDocCirc (CodeTypeOperation, DateOperation, ModeRetrait, NombreDocuments, NumeroTiers, Commentaire) VALUES
+    ('L', '2026-09-01 09:00', 0, 1750, NULL, 'Deux cartons de l''imprimeur'),
+    ('D', '2026-10-05 10:30', 1, 3, 'FR68001001', NULL),
+    ('D', '2026-11-12 14:15', 1, 6, 'FR68002002', 'Envoi par la poste'),
+    ('R', '2026-11-20 11:00', 0, 1, 'FR68002002', 'Feuillet non utilisé'),
+    ('E', '2026-12-01 16:00', 1, 2, NULL, 'Feuillets abîmés');

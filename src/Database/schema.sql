@@ -481,3 +481,38 @@ CREATE TABLE JourFerie (
     DateFerie DATE        NOT NULL PRIMARY KEY,
     Libelle   VARCHAR(50) NOT NULL
 );
+
+-- ---------------------------------------------------------------------------------------------
+-- IPG: the stock of movement-document sheets (ovins/caprins): its parameters, the kinds of movement
+-- (references DOCOPE: A adjustment, D given to a herd, E destroyed, L delivered, R returned by a
+-- herd) and the movements.
+-- ---------------------------------------------------------------------------------------------
+USE lordaren;
+
+CREATE TABLE ParamDivers (
+    CodeParam VARCHAR(30)  NOT NULL PRIMARY KEY,
+    Valeur    VARCHAR(255) NULL
+);
+
+CREATE TABLE IF NOT EXISTS RefFacturationDivers (
+    TypeRef VARCHAR(10)  NOT NULL,
+    ValRef  VARCHAR(10)  NOT NULL,
+    LibRef  VARCHAR(100) NOT NULL,
+    Ordre   INT          NOT NULL DEFAULT 0,
+    PRIMARY KEY (TypeRef, ValRef)
+);
+
+INSERT INTO RefFacturationDivers (TypeRef, ValRef, LibRef, Ordre) VALUES
+    ('DOCOPE', 'A', 'Ajustement d''inventaire', 1), ('DOCOPE', 'D', 'Don à un éleveur', 2),
+    ('DOCOPE', 'E', 'Destruction', 3), ('DOCOPE', 'L', 'Livraison de l''imprimeur', 4),
+    ('DOCOPE', 'R', 'Retour d''un éleveur', 5);
+
+CREATE TABLE MvtDocCirc (
+    IdMvt             INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    CodeTypeOperation VARCHAR(10)   NOT NULL,
+    DateOperation     DATETIME      NOT NULL,
+    ModeRetrait       BOOLEAN       NOT NULL,
+    NombreDocuments   DECIMAL(10,0) NOT NULL,
+    NumeroTiers       VARCHAR(12)   NULL,
+    Commentaire       VARCHAR(250)  NULL
+);

@@ -115,4 +115,31 @@ Namespace GallaTor.UI.Specialized
         End Sub
     End Class
 
+    ''' <summary>A reference value (a code and its label) that a combo item can show.</summary>
+    Public Interface IReferenceDivers
+        ReadOnly Property ValRef As String
+        ReadOnly Property LibRef As String
+    End Interface
+
+    ''' <summary>An item showing a reference value: its code is the id, its label the description.</summary>
+    Public Class RefDiversComboItem
+        Inherits StringComboItem
+
+        Public Sub New(ref As IReferenceDivers)
+            MyBase.New(ref.ValRef, ref.LibRef, ref)
+        End Sub
+    End Class
+
+    Public Class RefDiversComboItemCollection
+        Inherits GallaTor.UI.Core.ComboItemCollection(Of String, String, RefDiversComboItem)
+
+        Public Sub New()
+            MyBase.New(False)
+        End Sub
+
+        Public Overloads Sub Add(ref As IReferenceDivers)
+            Add(New RefDiversComboItem(ref))
+        End Sub
+    End Class
+
 End Namespace

@@ -571,8 +571,14 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Private Sub New(combo As ComboBox)
             MyBase.New(combo)
             _Combo = combo
-            AddHandler _Combo.SelectedIndexChanged, Sub(s, e) RaiseEvent ValueChanged(Me, EventArgs.Empty)
+            AddHandler _Combo.SelectedIndexChanged, Sub(s, e)
+                                                        RaiseEvent SelectedValueChanged(Me, EventArgs.Empty)
+                                                        RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                                                    End Sub
         End Sub
+
+        ''' <summary>Raised before ValueChanged, so a binding on SelectedValue has pushed the value when ValueChanged runs.</summary>
+        Public Event SelectedValueChanged As EventHandler
 
         ''' <summary>Fills the list with <paramref name="items"/> and selects the item whose id or model is <paramref name="selected"/>.</summary>
         Public Sub Initialize(items As IEnumerable, Optional selected As Object = Nothing)

@@ -40,6 +40,12 @@ Namespace GallaTor.Extensions
             Return value.ToString("N0")
         End Function
 
+        ''' <summary>The number with its thousands separated and <paramref name="decimales"/> decimals ("1 234,5").</summary>
+        <Extension>
+        Public Function ToNumberString(value As Decimal, decimales As Integer) As String
+            Return value.ToString("N" & decimales)
+        End Function
+
         <Extension>
         Public Function ToNumberInvariantString(value As Integer) As String
             Return value.ToString(Globalization.CultureInfo.InvariantCulture)

@@ -150,4 +150,15 @@ Namespace GallaTor.Objets.Core
         Delete = Suppression
     End Enum
 
+    Public Enum DataState
+        ''' <summary>Not in the database yet.</summary>
+        NewItem
+        ''' <summary>As read from (or last saved to) the database.</summary>
+        Read
+        ''' <summary>Read, then changed.</summary>
+        Modified
+        ''' <summary>To be deleted on the next save.</summary>
+        Deleted
+    End Enum
+
 End Namespace

@@ -114,6 +114,7 @@ Namespace Krypton.Toolkit
         Public ReadOnly Property LongText As New PaletteText
         Public ReadOnly Property Image As New PaletteImage
         Public Property TextH As PaletteRelativeAlign
+        Public Property Color1 As Color
     End Class
 
     ''' <summary>A palette state: the border, back and content settings a designer sets.</summary>
@@ -124,6 +125,8 @@ Namespace Krypton.Toolkit
         Public ReadOnly Property ShortText As New PaletteText
         Public Property Font As Font
         Public Property ColorStyle As PaletteColorStyle
+        Public Property Color1 As Color
+        Public Property Color2 As Color
     End Class
 
     ''' <summary>Text and image of a Krypton control, mapped onto the plain control.</summary>

@@ -27,7 +27,8 @@ Namespace Elevage.Objets.Arsoe
                     "SELECT NumCheptel, Nom FROM Cheptel WHERE NumCheptel = @Num OR NumCheptel = CONCAT('FR', @Num)",
                     New SqlParameter("@Num", numero.Trim()))
                 If dt.Rows.Count = 0 Then Return Nothing
-                Return New Cheptel With {.NumeroCheptel = CStr(dt.Rows(0)("NumCheptel")), .Denomination = CStr(dt.Rows(0)("Nom"))}
+                Return New Cheptel With {.NumeroCheptel = CStr(dt.Rows(0)("NumCheptel")), .Denomination = CStr(dt.Rows(0)("Nom")),
+                                         .NumeroTiers = New InterServices.Objets.NumeroTiers(CStr(dt.Rows(0)("NumCheptel")), Core.Entities.TypeTiersEnum.Cheptel)}
             End Using
         End Function
 

@@ -1,5 +1,6 @@
 Imports GallaTor.Winforms.KryptonToolkit.Controls
 Imports Lordaren.Elevage.Objets.Arsoe
+Imports Lordaren.Core.Entities
 Imports Lordaren.InterServices.Objets
 
 Namespace Winforms.KryptonToolkit.Controls
@@ -20,10 +21,38 @@ Namespace Winforms.KryptonToolkit.Controls
         Public Sub New()
             Controls.Add(_Nom)
             Controls.Add(_Numero)
-            AddHandler _Numero.Validated, Sub(s, e) _Nom.Text = If(TryCast(Tiers, Cheptel)?.Denomination, If(_Numero.TextLength = 0, "", "Inconnu"))
+            ' No number is pushed to a bound object as Nothing (not as DBNull).
+            AddHandler DataBindings.CollectionChanged, Sub(s, e) If TypeOf e.Element Is Binding Then DirectCast(e.Element, Binding).DataSourceNullValue = Nothing
+            AddHandler _Numero.Validated, Sub(s, e)
+                                              _Nom.Text = If(TryCast(Tiers, Cheptel)?.Denomination, If(_Numero.TextLength = 0, "", "Inconnu"))
+                                              RaiseEvent NumeroTiersChanged(Me, EventArgs.Empty)
+                                          End Sub
+        End Sub
+
+        Public Event NumeroTiersChanged As EventHandler
+
+        ''' <summary>The number typed (Nothing when none); setting it shows that number and its herd.</summary>
+        <Bindable(True)>
+        Public Property NumeroTiers As NumeroTiers
+            Get
+                If _Numero.Text.Trim() = String.Empty Then Return Nothing
+                Return If(Tiers?.NumeroTiers, New NumeroTiers(_Numero.Text.Trim(), TypeTiersEnum.Cheptel))
+            End Get
+            Set(value As NumeroTiers)
+                If value?.Numero = NumeroTiers?.Numero Then Return
+                _Numero.Text = If(value?.Numero, String.Empty)
+                _Nom.Text = If(TryCast(Tiers, Cheptel)?.Denomination, If(_Numero.TextLength = 0, "", "Inconnu"))
+                RaiseEvent NumeroTiersChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        ''' <summary>Clears the number.</summary>
+        Public Sub Reset()
+            NumeroTiers = Nothing
         End Sub
 
         Public Property AllowedTiers As TiersFilterMode
+        Public Property AutoLoadTiers As Boolean
         Public Property BackStyleType As BackStyleType
 
         Public Property MaxLength As Integer
