@@ -244,10 +244,22 @@ Namespace Krypton.Toolkit
         Public Property GroupBackStyle As PaletteBackStyle
         Public Property GroupBorderStyle As PaletteBorderStyle
 
+        ''' <summary>While a designer fills the panel, the panel keeps its size (the group's is set last).</summary>
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            Panel.Dock = DockStyle.None
         End Sub
 
+        ''' <summary>The panel fills the group; its anchored controls keep the margins the designer gave them.</summary>
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+            Dim anchors = Panel.Controls.Cast(Of Control)().ToDictionary(Function(c) c, Function(c) c.Anchor)
+            For Each c As Control In anchors.Keys
+                c.Anchor = AnchorStyles.Top Or AnchorStyles.Left
+            Next
+            Panel.Bounds = ClientRectangle
+            For Each c As Control In anchors.Keys
+                c.Anchor = anchors(c)
+            Next
+            Panel.Dock = DockStyle.Fill
         End Sub
     End Class
 
