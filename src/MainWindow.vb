@@ -7,6 +7,7 @@ Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Statistiques
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Compta
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Extractions
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 Imports Microsoft.Extensions.DependencyInjection
 
 ''' <summary>
@@ -41,6 +42,7 @@ Public Class MainWindow
         Entree(statistiques, "ExtractEffectifParCategorie", "Effectifs par catégorie", Function(s) New ExtractEffectifParCategorie(s))
         Entree(statistiques, "VisuStatsHorsDelai", "Mouvements hors délai", Function(s) New VisuStatsHorsDelai(s))
         Entree(statistiques, "ImportationCalculUbe", "Importation du calcul UBE de GEREMIE", Function(s) New ImportationCalculUbe(s))
+        Entree(gestionCotisation, "GestionTypeCotis", "Paramétrage des types de cotisation", Function(s) New GestionTypeCotis(s))
         Entree(compta, "GestBordereauxAtm", "Bordereaux de reversement A.T.M", Function(s) New GestBordereauxAtm(s))
         Entree(compteTiers, "SuiviImpayeTiersCL", "Contrôle laitier", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.ControleLaitier))
         Entree(compteTiers, "SuiviImpayeTiersIpg", "IPG / flag passeport", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.IpgFlagPasseport))

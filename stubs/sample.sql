@@ -192,3 +192,27 @@ INSERT INTO MvtDocCirc (CodeTypeOperation, DateOperation, ModeRetrait, NombreDoc
     ('D', '2026-11-12 14:15', 1, 6, 'FR68002002', 'Envoi par la poste'),
     ('R', '2026-11-20 11:00', 0, 1, 'FR68002002', 'Feuillet non utilisé'),
     ('E', '2026-12-01 16:00', 1, 2, NULL, 'Feuillets abîmés');
+-- Gestion cotisation: organismes, their services and prices of this year, a bovine type with two
+-- articles and a used ovine type (it has a fee) for the CRAEL.
+USE lordaren;
+
+INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('CRAEL', 'Chambre d''agriculture d''Alsace'),
+    ('GDS67', 'GDS du Bas-Rhin'), ('ALSVO', 'Alsace Volailles');
+
+INSERT INTO Prestation (CodeOrganisme, CodeTypePrestation, LibellePrestation, DateDebut) VALUES
+    ('CRAEL', 'COBO', 'Cotisation bovine', '2004-01-01'), ('CRAEL', 'COBO', 'Identification bovine', '2004-01-01'),
+    ('CRAEL', 'COOC', 'Cotisation ovine - caprine', '2004-01-01'), ('ALSVO', 'COVO', 'Cotisation volailles', '2004-01-01');
+
+INSERT INTO TarifArticle (CodeOrganisme, LibelleReference, PrixHT, DateDebut, Actif) VALUES
+    ('CRAEL', 'Forfait élevage', 25.00, '2004-01-01', 1), ('CRAEL', 'Par bovin', 1.20, '2004-01-01', 1),
+    ('CRAEL', 'Par mouvement', 0.50, '2004-01-01', 1), ('ALSVO', 'Forfait volailles', 40.00, '2004-01-01', 1);
+
+INSERT INTO TypeCotisation (Annee, CodeOrganisme, CodeEspece, CodeOrganismePrestation, Libelle, CodeSousTypeCotisation,
+                            CodeModeSelection, CodeDepartementSelection, CodePrestation, AvecFactMouvements) VALUES
+    (YEAR(CURDATE()), 'CRAEL', 'BO', 'CRAEL', 'Cotisation bovine Haut-Rhin', 'COBO', 'LB', '68', 1, 1),
+    (YEAR(CURDATE()), 'CRAEL', 'OC', 'CRAEL', 'Cotisation ovine - caprine', 'COOC', 'DTOC', 'AL', 3, 0);
+
+INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle, QuantiteFixe) VALUES
+    (1, 'FIXE', 1, 1), (1, 'NBBO', 2, 0);
+
+INSERT INTO Cotisation (IdTypeCotisation) VALUES (2);

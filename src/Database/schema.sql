@@ -495,6 +495,15 @@ CREATE TABLE ParamDivers (
 );
 
 CREATE TABLE IF NOT EXISTS RefFacturationDivers (
+-- Gestion cotisation: the types of fee of an organisme, campaign and species, with the articles
+-- they bill and the poultry of their hardship fund; the services and prices the articles take, the
+-- billing reference lists, and the fees (only the columns the types need; the fee screens add theirs).
+-- ---------------------------------------------------------------------------------------------
+USE lordaren;
+
+-- TypeRef: COTESP species, COTDEC counting mode, COTDEP departments selected, COTSTY sub-type,
+-- COTSEL selection mode, ESPVOL poultry kinds.
+CREATE TABLE RefFacturationDivers (
     TypeRef VARCHAR(10)  NOT NULL,
     ValRef  VARCHAR(10)  NOT NULL,
     LibRef  VARCHAR(100) NOT NULL,
@@ -515,4 +524,106 @@ CREATE TABLE MvtDocCirc (
     NombreDocuments   DECIMAL(10,0) NOT NULL,
     NumeroTiers       VARCHAR(12)   NULL,
     Commentaire       VARCHAR(250)  NULL
+    ('COTESP', 'BO', 'Bovins', 1), ('COTESP', 'OC', 'Ovins - Caprins', 2), ('COTESP', 'VO', 'Volailles', 3),
+    ('COTDEC', 'FIXE', 'Quantité fixe', 1), ('COTDEC', 'NBBO', 'Nombre de bovins', 2),
+    ('COTDEC', 'NBMV', 'Nombre de mouvements', 3), ('COTDEC', 'NBBC', 'Nombre de boucles', 4),
+    ('COTDEC', 'NBOC', 'Nombre d''ovins - caprins', 5), ('COTDEC', 'NBVO', 'Nombre de volailles', 6),
+    ('COTDEP', 'AL', 'Alsace (67 et 68)', 1), ('COTDEP', '67', 'Bas-Rhin', 2), ('COTDEP', '68', 'Haut-Rhin', 3),
+    ('COTDEP', 'TD', 'Tous départements', 4),
+    ('COTSTY', 'COBO', 'Cotisation bovine', 1), ('COTSTY', 'IPG', 'Identification bovine (IPG)', 2),
+    ('COTSTY', 'FOIP', 'Forfait IPG', 3), ('COTSTY', 'COBG', 'Cotisation bovine GDS', 4),
+    ('COTSTY', 'GDS', 'Cotisation GDS', 5), ('COTSTY', 'FOGD', 'Forfait GDS', 6),
+    ('COTSTY', 'COOC', 'Cotisation ovine - caprine', 7), ('COTSTY', 'COOG', 'Cotisation ovine - caprine GDS', 8),
+    ('COTSTY', 'COVO', 'Cotisation volailles', 9), ('COTSTY', 'COVC', 'Cotisation volailles (coup dur)', 10),
+    ('COTSTY', 'COVL', 'Cotisation volailles (label)', 11),
+    ('COTSEL', 'LB', 'Liste des bovins présents', 1), ('COTSEL', 'SQ', 'Saisie de la quantité', 2),
+    ('COTSEL', 'DTOC', 'Détenteurs ovins - caprins à une date', 3), ('COTSEL', 'LIAV', 'Liste des aviculteurs', 4),
+    ('ESPVOL', 'POUL', 'Poulets', 1), ('ESPVOL', 'DIND', 'Dindes', 2), ('ESPVOL', 'CANA', 'Canards', 3),
+    ('ESPVOL', 'PINT', 'Pintades', 4), ('ESPVOL', 'PPON', 'Poules pondeuses', 5);
+
+-- A service an organisme bills; CodeTypePrestation: COBO, COOC or COVO.
+CREATE TABLE Prestation (
+    IdPrestation       INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    CodeOrganisme      VARCHAR(10)  NOT NULL,
+    CodeTypePrestation VARCHAR(4)   NOT NULL,
+    LibellePrestation  VARCHAR(100) NOT NULL,
+    DateDebut          DATE         NOT NULL,
+    DateFin            DATE         NULL
+);
+
+CREATE TABLE TarifArticle (
+    IdTarifArticle   INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    CodeOrganisme    VARCHAR(10)   NOT NULL,
+    LibelleReference VARCHAR(100)  NOT NULL,
+    PrixHT           DECIMAL(12,2) NOT NULL,
+    DateDebut        DATE          NOT NULL,
+    DateFin          DATE          NULL,
+    Actif            BOOLEAN       NOT NULL DEFAULT 1
+);
+
+CREATE TABLE TypeCotisation (
+    IdTypeCotisation                         INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    Annee                                    INT NOT NULL,
+    CodeOrganisme                            VARCHAR(10) NOT NULL,
+    DateRechercheActifOC                     DATE NULL,
+    DateValeurForcee                         DATE NULL,
+    CodeEspece                               VARCHAR(100) NULL,
+    CodeOrganismePrestation                  VARCHAR(100) NULL,
+    Libelle                                  VARCHAR(100) NULL,
+    CodeSousTypeCotisation                   VARCHAR(100) NULL,
+    CodeModeSelection                        VARCHAR(100) NULL,
+    CodeDepartementSelection                 VARCHAR(100) NULL,
+    TitreArticleFacultatif                   VARCHAR(100) NULL,
+    CodePrestation                           INT NOT NULL DEFAULT 0,
+    MaximumNombreBovins                      INT NOT NULL DEFAULT 0,
+    MinimumNombreBovins                      INT NOT NULL DEFAULT 0,
+    FranchiseRemboursementN98                DECIMAL(12,2) NOT NULL DEFAULT 0,
+    TauxMinRemiseNotifElectronique           DECIMAL(12,2) NOT NULL DEFAULT 0,
+    AvecArticleFacultatif                    BOOLEAN NOT NULL DEFAULT 0,
+    AvecFactVeauxCPB                         BOOLEAN NOT NULL DEFAULT 0,
+    AvecFactBouclesR2Conv                    BOOLEAN NOT NULL DEFAULT 0,
+    AvecFactBouclesR2                        BOOLEAN NOT NULL DEFAULT 0,
+    AvecFactBouclesN98                       BOOLEAN NOT NULL DEFAULT 0,
+    AvecFactBouclesNaisBovin                 BOOLEAN NOT NULL DEFAULT 0,
+    AvecFactMouvements                       BOOLEAN NOT NULL DEFAULT 0,
+    NombreBovinsArrondi                      BOOLEAN NOT NULL DEFAULT 0,
+    AvecFactBouclesN10                       BOOLEAN NOT NULL DEFAULT 0,
+    AvecFactBouclesR2Elec                    BOOLEAN NOT NULL DEFAULT 0,
+    AvecCotisationCpb                        BOOLEAN NOT NULL DEFAULT 0,
+    AvecForfaitNotificationElectronique      BOOLEAN NOT NULL DEFAULT 0,
+    AvecRemboursementN98                     BOOLEAN NOT NULL DEFAULT 0,
+    AvecRemiseNotifElectronique              BOOLEAN NOT NULL DEFAULT 0,
+    AvecDocumentCirculationOC                BOOLEAN NOT NULL DEFAULT 0,
+    OnlyActifsDateJourTraitement             BOOLEAN NOT NULL DEFAULT 0,
+    AvecCaisseCoupDurVolaille                BOOLEAN NOT NULL DEFAULT 0,
+    UtiliserDateMiseFacturation              BOOLEAN NOT NULL DEFAULT 0,
+    ForcerDateValeur                         BOOLEAN NOT NULL DEFAULT 0,
+    AvecDetailVolaille                       BOOLEAN NOT NULL DEFAULT 0,
+    AvecForfaitElevageVolaille               BOOLEAN NOT NULL DEFAULT 0
+);
+
+-- CodeTarifArticle: an IdTarifArticle, or 0 for several prices.
+CREATE TABLE TypeCotisationArticle (
+    IdArticle              INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdTypeCotisation       INT           NOT NULL,
+    CodeModeDecompte       VARCHAR(10)   NULL,
+    CodeTarifArticle       INT           NOT NULL DEFAULT 0,
+    QuantiteFixe           DECIMAL(13,3) NOT NULL DEFAULT 0,
+    Facultatif             BOOLEAN       NOT NULL DEFAULT 0,
+    FacultatifActiveDefaut BOOLEAN       NOT NULL DEFAULT 0,
+    FOREIGN KEY (IdTypeCotisation) REFERENCES TypeCotisation (IdTypeCotisation) ON DELETE CASCADE
+);
+
+CREATE TABLE TypeCotisationCoupDurVolaille (
+    IdDetail         INT         NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdTypeCotisation INT         NOT NULL,
+    TypeVolaille     VARCHAR(10) NOT NULL,
+    FOREIGN KEY (IdTypeCotisation) REFERENCES TypeCotisation (IdTypeCotisation) ON DELETE CASCADE
+);
+
+-- A fee of a breeder; a type with fees can't be deleted.
+CREATE TABLE Cotisation (
+    IdCotisation     INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdTypeCotisation INT NOT NULL,
+    FOREIGN KEY (IdTypeCotisation) REFERENCES TypeCotisation (IdTypeCotisation)
 );

@@ -37,10 +37,14 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
             Controls.Add(_StatusStrip)
         End Sub
 
+        ''' <summary>True once the form is loaded and shown (just before FormLoaded).</summary>
+        Public Property Loaded As Boolean
+
         Protected Overrides Sub OnShown(e As EventArgs)
             MyBase.OnShown(e)
             ' Windows activates a form as it shows it; under Mono without a window manager none is activated.
             If ActiveForm IsNot Me Then OnActivated(EventArgs.Empty)
+            Loaded = True
             RaiseEvent FormLoaded(Me, EventArgs.Empty)
         End Sub
 

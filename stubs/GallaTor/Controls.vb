@@ -271,6 +271,18 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             End Set
         End Property
 
+        ''' <summary>The text shown in place of an empty date (kept: the picker shows its box unticked).</summary>
+        Public Property CustomNullText As String
+
+        Public Property DateEnabled As Boolean
+            Get
+                Return _Picker.Enabled
+            End Get
+            Set(value As Boolean)
+                _Picker.Enabled = value
+            End Set
+        End Property
+
         Public Property [ReadOnly] As Boolean
             Get
                 Return Not _Picker.Enabled
@@ -901,6 +913,7 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Public Property MinimumValue As Decimal
         Public Property MaximumValue As Decimal
         Public Property MaximumDecimales As Integer
+        Public Property MaxLength As Integer
     End Class
 
     ''' <summary>A group box with a caption, whose panel holds the controls.</summary>

@@ -1,7 +1,14 @@
 ' Stand-in for the GallaTor framework's object bases (GallaTor.Objets and GallaTor.Objets.Core, the
 ' vendor's, not served by any registry): the progress a long task reports, and the objects and
 ' collections whose items a user ticks in a grid, and the object enums (names spelled two ways by the
-' screens are one value), and bindable lists that a grid sorts by a column.
+' screens are one value), bindable lists that a grid sorts by a column. Entity and EntityCollection:
+' the state of a business object (new, read, modified, deleted), its save to and reload from the
+' database through a data worker, and the list that deletes the rows removed from it.
+Imports System.Reflection
+Imports System.Runtime.CompilerServices
+Imports GallaTor.Data.SqlServer
+Imports GallaTor.UI.Core
+
 Namespace GallaTor.Objets
 
     ''' <summary>Where a long task stands: step <see cref="Position"/> of <see cref="Maximum"/>, on <see cref="Message"/>.</summary>
@@ -27,6 +34,13 @@ Namespace GallaTor.Objets.Core
         [False]
         [True]
         Null
+        All = Null
+        Use = Null
+        UseDefault = Null
+        Inderminate = Null
+        Undefined = Null
+        DontCare = Null
+        NotDefinedYet = Null
     End Enum
 
     ''' <summary>A bindable list that a bound grid sorts by clicking a column (by the bound property).</summary>
@@ -103,6 +117,11 @@ Namespace GallaTor.Objets.Core
         Protected Sub OnPropertyChanged(name As String)
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(name))
         End Sub
+
+        ''' <summary>Forgets the listeners (for a copy made with MemberwiseClone).</summary>
+        Protected Sub DetachListeners()
+            PropertyChangedEvent = Nothing
+        End Sub
     End Class
 
     ''' <summary>A bindable, sortable list of objects a user ticks.</summary>
@@ -127,6 +146,12 @@ Namespace GallaTor.Objets.Core
                 item.Selected = False
             Next
         End Sub
+
+        Public ReadOnly Property NombreTotalSelectionne As Integer
+            Get
+                Return Items.Where(Function(i) i.Selected).Count()
+            End Get
+        End Property
     End Class
 
     ''' <summary>The state of an edit panel.</summary>
@@ -137,6 +162,8 @@ Namespace GallaTor.Objets.Core
         Create = Creation
         Modification
         Update = Modification
+        Ajout = Creation
+        Consultation
     End Enum
 
     ''' <summary>What was done to an object, as told to the lists that show it.</summary>
@@ -148,8 +175,25 @@ Namespace GallaTor.Objets.Core
         Update = MiseAJour
         Suppression
         Delete = Suppression
+        Aucune = None
+        Add = Creation
+        Ajout = Creation
+        AddedNew = Creation
+        Updated = MiseAJour
+        Modification = MiseAJour
+        Edited = MiseAJour
+        Deleted = Suppression
+        Refresh
+        Restored = Refresh
+        Invalidate
+        Read
+        Consultation = Read
+        MiseATrue
+        MiseAFalse
+        MiseAJourCollection
     End Enum
 
+    ''' <summary>Where an entity stands against the database.</summary>
     Public Enum DataState
         ''' <summary>Not in the database yet.</summary>
         NewItem
@@ -160,5 +204,267 @@ Namespace GallaTor.Objets.Core
         ''' <summary>To be deleted on the next save.</summary>
         Deleted
     End Enum
+
+    Public Class DataStateChangedEventArgs
+        Inherits EventArgs
+
+        Public Sub New(oldState As DataState, newState As DataState)
+            Me.OldState = oldState
+            Me.NewState = newState
+        End Sub
+
+        Public ReadOnly Property OldState As DataState
+        Public ReadOnly Property NewState As DataState
+    End Class
+
+    ''' <summary>
+    ''' Base of a business object kept in the database. A derived class reads and writes its row
+    ''' (Fetch, Insert, Update, DeleteRow) and sets its values through SetValue, which marks the
+    ''' object modified and tells the bound controls.
+    ''' </summary>
+    Public MustInherit Class Entity
+        Inherits SelectableObject
+
+        Private _DataState As DataState = DataState.NewItem
+        ' A new object's values before its first change, which Reload puts back.
+        Private _Initial As Entity
+
+        Public Event DataStateChanged As EventHandler(Of DataStateChangedEventArgs)
+
+        ''' <summary>Identifies the object in memory; a copy keeps it.</summary>
+        <Browsable(False)>
+        Public ReadOnly Property ObjectId As Guid = Guid.NewGuid()
+
+        Private _RaisePropertyChangeEvents As Boolean = True
+        Private _ChangesHeld As Boolean
+
+        ''' <summary>While False, changes raise no PropertyChanged; set back to True, one PropertyChanged tells of them all.</summary>
+        <Browsable(False)>
+        Public Property RaisePropertyChangeEvents As Boolean
+            Get
+                Return _RaisePropertyChangeEvents
+            End Get
+            Set(value As Boolean)
+                _RaisePropertyChangeEvents = value
+                If value AndAlso _ChangesHeld Then
+                    _ChangesHeld = False
+                    OnPropertyChanged(String.Empty)
+                End If
+            End Set
+        End Property
+
+        ''' <summary>Tells the listeners of a change, or holds it while RaisePropertyChangeEvents is False.</summary>
+        Private Sub Notify(name As String)
+            If _RaisePropertyChangeEvents Then OnPropertyChanged(name) Else _ChangesHeld = True
+        End Sub
+
+        <Browsable(False)>
+        Public ReadOnly Property DataState As DataState
+            Get
+                Return _DataState
+            End Get
+        End Property
+
+        ''' <summary>True when the object holds something to save.</summary>
+        <Browsable(False)>
+        Public ReadOnly Property IsDirty As Boolean
+            Get
+                Return _DataState <> DataState.Read
+            End Get
+        End Property
+
+        Protected Sub SetValue(Of T)(ByRef field As T, value As T, <CallerMemberName> Optional name As String = Nothing)
+            If Object.Equals(field, value) Then Return
+            If _DataState = DataState.NewItem AndAlso _Initial Is Nothing Then _Initial = DirectCast(MemberwiseClone(), Entity)
+            field = value
+            MarkModified()
+            Notify(name)
+        End Sub
+
+        ''' <summary>A read object becomes modified (for a change made outside SetValue, such as in a child list).</summary>
+        Protected Sub MarkModified()
+            If _DataState = DataState.Read Then SetDataState(DataState.Modified)
+        End Sub
+
+        Private Sub SetDataState(value As DataState)
+            If _DataState = value Then Return
+            Dim old As DataState = _DataState
+            _DataState = value
+            RaiseEvent DataStateChanged(Me, New DataStateChangedEventArgs(old, value))
+        End Sub
+
+        ''' <summary>Marks the object to be deleted by the next save.</summary>
+        Public Sub Delete()
+            SetDataState(DataState.Deleted)
+        End Sub
+
+        ''' <summary>The object now stands as it is in the database (after a load or a save).</summary>
+        Public Overridable Sub AcceptChanges()
+            _Initial = Nothing
+            If _DataState <> DataState.Deleted Then SetDataState(DataState.Read)
+        End Sub
+
+        ''' <summary>A copy with the same values, state and ObjectId, and no listeners.</summary>
+        Public Overridable Function Copy() As Entity
+            Dim c As Entity = DirectCast(MemberwiseClone(), Entity)
+            c.DetachListeners()
+            c.DataStateChangedEvent = Nothing
+            Return c
+        End Function
+
+#Region " Database "
+
+        ''' <summary>A data worker on the database that holds the object.</summary>
+        Protected MustOverride Function NewDataWorker() As SqlDataWorker
+
+        ''' <summary>Reads the object's row (and its children) by its key.</summary>
+        Protected MustOverride Sub Fetch(worker As SqlDataWorker)
+        Protected MustOverride Sub Insert(worker As SqlDataWorker)
+        Protected MustOverride Sub Update(worker As SqlDataWorker)
+        Protected MustOverride Sub DeleteRow(worker As SqlDataWorker)
+
+        ''' <summary>Saves the object's children, after the object itself is inserted or updated.</summary>
+        Protected Overridable Sub SaveChildren(worker As SqlDataWorker)
+        End Sub
+
+        ''' <summary>
+        ''' Saves the object and its children in one transaction. On an error the transaction is
+        ''' rolled back, the error is shown, the object keeps its changes and False is given.
+        ''' </summary>
+        Public Function SaveToDatabase() As Boolean
+            If _DataState = DataState.Read Then Return True
+            Using worker As SqlDataWorker = NewDataWorker()
+                Dim uid As Guid = worker.BeginTransaction()
+                Try
+                    SaveToDatabase(worker)
+                    worker.CommitTransaction(uid)
+                Catch ex As Exception
+                    worker.RollbackTransaction(uid)
+                    UserMessage.MessageException(ex)
+                    Return False
+                End Try
+            End Using
+            AcceptChanges()
+            Return True
+        End Function
+
+        ''' <summary>Writes the object's changes with <paramref name="worker"/>, inside the caller's transaction.</summary>
+        Public Sub SaveToDatabase(worker As SqlDataWorker)
+            Select Case _DataState
+                Case DataState.NewItem
+                    Insert(worker)
+                    SaveChildren(worker)
+                Case DataState.Modified
+                    Update(worker)
+                    SaveChildren(worker)
+                Case DataState.Deleted
+                    DeleteRow(worker)
+            End Select
+        End Sub
+
+        ''' <summary>Drops the changes: a stored object is read again, a new one gets back its first values.</summary>
+        Public Sub Reload()
+            If _DataState = DataState.NewItem Then
+                If _Initial IsNot Nothing Then RestoreInitial()
+                ReloadNew()
+            Else
+                Using worker As SqlDataWorker = NewDataWorker()
+                    Fetch(worker)
+                End Using
+                AcceptChanges()
+                SetDataState(DataState.Read)
+            End If
+            Notify(String.Empty)
+        End Sub
+
+        ''' <summary>Lets a new object drop what its first values don't hold (its children).</summary>
+        Protected Overridable Sub ReloadNew()
+        End Sub
+
+        Private Sub RestoreInitial()
+            Dim t As Type = [GetType]()
+            While t IsNot GetType(Entity)
+                For Each f As FieldInfo In t.GetFields(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+                    If Not GetType([Delegate]).IsAssignableFrom(f.FieldType) Then f.SetValue(Me, f.GetValue(_Initial))
+                Next
+                t = t.BaseType
+            End While
+            _Initial = Nothing
+        End Sub
+
+#End Region
+
+    End Class
+
+    ''' <summary>
+    ''' A bindable list of entities: selection ticks, search by ObjectId, and the entities removed
+    ''' from it, deleted on the next save when DeleteOnListRemove is set.
+    ''' </summary>
+    Public Class EntityCollection(Of T As Entity)
+        Inherits SelectableCollection(Of T)
+
+        Private ReadOnly _Removed As New List(Of T)
+
+        ''' <summary>A row removed from the list is deleted from the database on the next save.</summary>
+        Public Property DeleteOnListRemove As Boolean
+
+        ''' <summary>A row added through AddNew is committed at once, rather than when the grid leaves it.</summary>
+        Public Property AutoValidateOnAdding As Boolean = True
+
+        Protected Overrides Sub RemoveItem(index As Integer)
+            Dim item As T = Me(index)
+            MyBase.RemoveItem(index)
+            If DeleteOnListRemove AndAlso item.DataState <> DataState.NewItem Then
+                item.Delete()
+                _Removed.Add(item)
+            End If
+        End Sub
+
+        Protected Overrides Function AddNewCore() As Object
+            Dim item As Object = MyBase.AddNewCore()
+            If AutoValidateOnAdding Then EndNew(IndexOf(DirectCast(item, T)))
+            Return item
+        End Function
+
+        ''' <summary>The index of the item with this ObjectId, -1 when none has it.</summary>
+        Public Function FindObjectIndexByGuid(id As Guid) As Integer
+            For i As Integer = 0 To Count - 1
+                If Me(i).ObjectId = id Then Return i
+            Next
+            Return -1
+        End Function
+
+        ''' <summary>True when an item or a removed one holds something to save.</summary>
+        Public ReadOnly Property IsDirty As Boolean
+            Get
+                Return _Removed.Count > 0 OrElse Items.Any(Function(i) i.IsDirty)
+            End Get
+        End Property
+
+        ''' <summary>Writes the removed items' deletion and the items' changes, inside the caller's transaction.</summary>
+        Public Sub SaveToDatabase(worker As SqlDataWorker)
+            For Each item As T In _Removed
+                item.SaveToDatabase(worker)
+            Next
+            For Each item As T In Me
+                item.SaveToDatabase(worker)
+            Next
+        End Sub
+
+        Public Sub AcceptChanges()
+            _Removed.Clear()
+            For Each item As T In Me
+                item.AcceptChanges()
+            Next
+        End Sub
+
+        ''' <summary>Empties the list without deleting anything.</summary>
+        Public Sub Reset()
+            Clear()
+            _Removed.Clear()
+        End Sub
+
+    End Class
+
 
 End Namespace

@@ -43,6 +43,13 @@ Namespace GallaTor.Objets.References
             Return Notation4Chiffres
         End Function
 
+        ''' <summary>The first day of the year (1 January).</summary>
+        Public ReadOnly Property PremierJour As Date
+            Get
+                Return PremierJanvier
+            End Get
+        End Property
+
     End Class
 
     ''' <summary>An ISO 8601 week: it starts on a Monday, and week 1 holds the year's first Thursday.</summary>

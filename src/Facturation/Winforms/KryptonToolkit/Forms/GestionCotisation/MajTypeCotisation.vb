@@ -57,7 +57,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 
             ' Ici on duplique la cotisation pour pour ne pas modifier l'original d'entree
             ' On fait comme si on pouvait deplacer le bouton de validation entre l'utilisateur et nous ( couche business et db )
-            ArgumentNullException.ThrowIfNull(typeCotis, "typeCotis")
+            If typeCotis Is Nothing Then Throw New ArgumentNullException("typeCotis")
             ' The form edits a copy, so the caller's object stays unchanged until a save succeeds.
             ' Every TypeCotisationUpdated event carries this copy, not the object passed in.
             _TypeCotisation = typeCotis.Copy()
