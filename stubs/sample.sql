@@ -192,6 +192,7 @@ INSERT INTO MvtDocCirc (CodeTypeOperation, DateOperation, ModeRetrait, NombreDoc
     ('D', '2026-11-12 14:15', 1, 6, 'FR68002002', 'Envoi par la poste'),
     ('R', '2026-11-20 11:00', 0, 1, 'FR68002002', 'Feuillet non utilisé'),
     ('E', '2026-12-01 16:00', 1, 2, NULL, 'Feuillets abîmés');
+
 -- Gestion cotisation: organismes, their services and prices of this year, a bovine type with two
 -- articles and a used ovine type (it has a fee) for the CRAEL.
 USE lordaren;

@@ -495,15 +495,6 @@ CREATE TABLE ParamDivers (
 );
 
 CREATE TABLE IF NOT EXISTS RefFacturationDivers (
--- Gestion cotisation: the types of fee of an organisme, campaign and species, with the articles
--- they bill and the poultry of their hardship fund; the services and prices the articles take, the
--- billing reference lists, and the fees (only the columns the types need; the fee screens add theirs).
--- ---------------------------------------------------------------------------------------------
-USE lordaren;
-
--- TypeRef: COTESP species, COTDEC counting mode, COTDEP departments selected, COTSTY sub-type,
--- COTSEL selection mode, ESPVOL poultry kinds.
-CREATE TABLE RefFacturationDivers (
     TypeRef VARCHAR(10)  NOT NULL,
     ValRef  VARCHAR(10)  NOT NULL,
     LibRef  VARCHAR(100) NOT NULL,
@@ -524,6 +515,18 @@ CREATE TABLE MvtDocCirc (
     NombreDocuments   DECIMAL(10,0) NOT NULL,
     NumeroTiers       VARCHAR(12)   NULL,
     Commentaire       VARCHAR(250)  NULL
+);
+
+-- ---------------------------------------------------------------------------------------------
+-- Gestion cotisation: the types of fee of an organisme, campaign and species, with the articles
+-- they bill and the poultry of their hardship fund; the services and prices the articles take, the
+-- billing reference lists, and the fees (only the columns the types need; the fee screens add theirs).
+-- ---------------------------------------------------------------------------------------------
+USE lordaren;
+
+-- References (table RefFacturationDivers): COTESP species, COTDEC counting mode, COTDEP departments
+-- selected, COTSTY sub-type, COTSEL selection mode, ESPVOL poultry kinds.
+INSERT INTO RefFacturationDivers (TypeRef, ValRef, LibRef, Ordre) VALUES
     ('COTESP', 'BO', 'Bovins', 1), ('COTESP', 'OC', 'Ovins - Caprins', 2), ('COTESP', 'VO', 'Volailles', 3),
     ('COTDEC', 'FIXE', 'Quantité fixe', 1), ('COTDEC', 'NBBO', 'Nombre de bovins', 2),
     ('COTDEC', 'NBMV', 'Nombre de mouvements', 3), ('COTDEC', 'NBBC', 'Nombre de boucles', 4),

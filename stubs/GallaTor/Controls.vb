@@ -274,15 +274,6 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         ''' <summary>The text shown in place of an empty date (kept: the picker shows its box unticked).</summary>
         Public Property CustomNullText As String
 
-        Public Property DateEnabled As Boolean
-            Get
-                Return _Picker.Enabled
-            End Get
-            Set(value As Boolean)
-                _Picker.Enabled = value
-            End Set
-        End Property
-
         Public Property [ReadOnly] As Boolean
             Get
                 Return Not _Picker.Enabled

@@ -582,6 +582,9 @@ Namespace Facturation.Objets
             For Each c As String In Colonnes
                 CallByName(Me, c, CallType.Let, If(IsDBNull(r(c)), Nothing, r(c)))
             Next
+            ' The lists are refilled silently, then tell their grids once.
+            _Articles.RaiseListChangedEvents = False
+            _DetailsCoupDurVolaille.RaiseListChangedEvents = False
             _Articles.Reset()
             For Each a As DataRow In worker.GetDataTable(Nothing, CommandType.Text,
                     TypeCotisationArticle.SelectSql & "WHERE a.IdTypeCotisation = @Id ORDER BY a.IdArticle",
@@ -598,6 +601,10 @@ Namespace Facturation.Objets
                 detail.Charger(d)
                 _DetailsCoupDurVolaille.Add(detail)
             Next
+            _Articles.RaiseListChangedEvents = True
+            _DetailsCoupDurVolaille.RaiseListChangedEvents = True
+            _Articles.ResetBindings()
+            _DetailsCoupDurVolaille.ResetBindings()
             AcceptChanges()
             _Chargement = False
         End Sub
