@@ -217,3 +217,13 @@ INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarif
     (1, 'FIXE', 1, 1), (1, 'NBBO', 2, 0);
 
 INSERT INTO Cotisation (IdTypeCotisation) VALUES (2);
+
+-- Compta: an ATM bovine CVO fee type billed by GDS68, and three of its fees whose CVO is unpaid
+-- (one turned into a title), to transfer to the ATM.
+USE lordaren;
+INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, CodeOrganismePrestation, Libelle) VALUES
+    (900, YEAR(CURDATE()), 'ATMRU', 'BO', 'GDS68', 'CVO bovine ATM');
+INSERT INTO BilanCvoCotisation (IdTypeCotisation, CodeOrganisme, NumeroOrdre, NumeroTiers, Destinataire, Commune, HasTitre, CvoUbe, CvoHT, CvoTVA) VALUES
+    (900, 'GDS68', 101, 'FR68001001', 'GAEC DU HAUT RHIN', 'MULHOUSE', 0, 10.00, 40.00, 8.00),
+    (900, 'GDS68', 102, 'FR68002002', 'EARL DES PRES', 'COLMAR', 1, 5.00, 20.00, 4.00),
+    (900, 'GDS68', 103, 'FR68001001', 'GAEC DU HAUT RHIN', 'MULHOUSE', 0, 2.00, 8.00, 1.60);

@@ -142,4 +142,30 @@ Namespace GallaTor.UI.Specialized
         End Sub
     End Class
 
+    ''' <summary>An item of a yes / no / either choice; its model is its value.</summary>
+    Public Class TriStateComboItem
+        Inherits GallaTor.UI.Core.ComboItem(Of GallaTor.Objets.Core.TriState, String)
+
+        Public Sub New(id As GallaTor.Objets.Core.TriState, description As String)
+            MyBase.New(id, description, id)
+        End Sub
+    End Class
+
+    Public Class TriStateComboItemCollection
+        Inherits GallaTor.UI.Core.ComboItemCollection(Of GallaTor.Objets.Core.TriState, String, TriStateComboItem)
+
+        Public Sub New()
+            MyBase.New(False)
+        End Sub
+
+        ''' <summary>Fills the three choices, in the order given.</summary>
+        Public Sub Fill(valeur1 As GallaTor.Objets.Core.TriState, texte1 As String, valeur2 As GallaTor.Objets.Core.TriState, texte2 As String,
+                        valeur3 As GallaTor.Objets.Core.TriState, texte3 As String)
+            Clear()
+            Add(New TriStateComboItem(valeur1, texte1))
+            Add(New TriStateComboItem(valeur2, texte2))
+            Add(New TriStateComboItem(valeur3, texte3))
+        End Sub
+    End Class
+
 End Namespace

@@ -8,9 +8,13 @@ Namespace Authentication.Entities
 
         Public Sub New(login As String)
             Me.Login = login
+            Nom = login
         End Sub
 
         Public ReadOnly Property Login As String
+
+        ''' <summary>The user's name (the login when the Utilisateur table doesn't hold the user).</summary>
+        Public Property Nom As String
 
         ''' <summary>True for the users who work on the modules still in test (they get no test warning).</summary>
         Public Property IsVelbeTro As Boolean
@@ -20,9 +24,12 @@ Namespace Authentication.Entities
             Dim user As New User(login)
             Using wd As NewLordarenDataWorker = NewLordarenDataWorker.NewInstance
                 Dim dt As DataTable = wd.GetDataTable(Nothing, CommandType.Text,
-                                                      "SELECT IsVelbeTro FROM Utilisateur WHERE Login = @Login",
+                                                      "SELECT IsVelbeTro, Nom FROM Utilisateur WHERE Login = @Login",
                                                       New SqlParameter("Login", login))
-                If dt.Rows.Count > 0 Then user.IsVelbeTro = CBool(dt.Rows(0)("IsVelbeTro"))
+                If dt.Rows.Count > 0 Then
+                    user.IsVelbeTro = CBool(dt.Rows(0)("IsVelbeTro"))
+                    user.Nom = CStr(dt.Rows(0)("Nom"))
+                End If
             End Using
             Return user
         End Function

@@ -1,11 +1,12 @@
 Imports GallaTor.Data
+Imports GallaTor.Objets.Core
 Imports Microsoft.Data.SqlClient
 
 Namespace Facturation.Objets
 
     ''' <summary>
-    ''' The CVO part of one fee (an invoiced cotisation), and the debt-transfer slip that hands its
-    ''' unpaid debt to the ATM (table BilanCvoCotisation).
+    ''' The unpaid CVO part of one fee (an invoiced cotisation), and the debt-transfer slip that hands
+    ''' this debt to the ATM (table BilanCvoCotisation).
     ''' </summary>
     Public Class BilanCvoCotisation
 
@@ -61,6 +62,15 @@ Namespace Facturation.Objets
 
         Public Shared Function NewInstance() As BilanCvoCotisationCollection
             Return New BilanCvoCotisationCollection
+        End Function
+
+        ''' <summary>
+        ''' The fees of type <paramref name="type"/> whose unpaid CVO no debt-transfer slip holds yet, with
+        ''' a title or not as <paramref name="avecTitre"/> asks (Null: either).
+        ''' </summary>
+        Public Shared Function LoadForTransfertDetteCvo(type As TypeCotisation, avecTitre As TriState, handler As EventHandler(Of DataProcessingEventArgs)) As BilanCvoCotisationCollection
+            Return Load("c.IdTypeCotisation = @Type AND c.IdBordereauTransDetteAtm IS NULL AND (@Titre = -1 OR c.HasTitre = @Titre)", handler,
+                        Param("@Type", type.IdTypeCotisation), Param("@Titre", If(avecTitre = TriState.Null, -1, If(avecTitre = TriState.True, 1, 0))))
         End Function
 
         Friend Shared Function Load(where As String, handler As EventHandler(Of DataProcessingEventArgs), ParamArray parameters As SqlParameter()) As BilanCvoCotisationCollection

@@ -681,6 +681,25 @@ Namespace Facturation.Objets
             Return result
         End Function
 
+        ''' <summary>
+        ''' The types of fee of <paramref name="organisme"/> (the ATM, for its CVO) of a species and a
+        ''' campaign that <paramref name="organismePrestation"/> bills.
+        ''' </summary>
+        Public Shared Function Load(codeEspece As String, campagne As Annee, organisme As Organisme, organismePrestation As Organisme) As TypeCotisationCollection
+            Dim result As New TypeCotisationCollection
+            Using worker As NewLordarenDataWorker = NewLordarenDataWorker.NewInstance
+                For Each r As DataRow In worker.GetDataTable(Nothing, CommandType.Text,
+                        TypeCotisation.SelectSql & "WHERE t.CodeEspece = @Espece AND t.Annee = @Annee AND t.CodeOrganisme = @Organisme AND t.CodeOrganismePrestation = @Prestataire ORDER BY t.Libelle",
+                        New SqlParameter("@Espece", codeEspece), New SqlParameter("@Annee", campagne?.AnneeNumber),
+                        New SqlParameter("@Organisme", organisme?.IdOrganisme), New SqlParameter("@Prestataire", organismePrestation?.IdOrganisme)).Rows
+                    Dim t As New TypeCotisation
+                    t.Charger(r, worker)
+                    result.Add(t)
+                Next
+            End Using
+            Return result
+        End Function
+
     End Class
 
     Public Class TypeCotisationUpdatedEventArgs
