@@ -484,14 +484,16 @@ Namespace Krypton.Toolkit
         End Sub
 
         Private _HauteurDeployee As Integer
+        Private _Collapsed As Boolean
 
         ''' <summary>Only the title bar shows when collapsed; an arrow button of the header toggles it.</summary>
         Public Property Collapsed As Boolean
             Get
-                Return Not Panel.Visible
+                Return _Collapsed
             End Get
             Set(value As Boolean)
-                If value = Collapsed Then Return
+                If value = _Collapsed Then Return
+                _Collapsed = value
                 If value Then _HauteurDeployee = Height
                 AutoSize = False
                 Panel.Visible = Not value

@@ -42,6 +42,8 @@ Public Class VerifCheptelsOctagriTests
 
             Ctl(Of Button)(f, "btnMarkExpertise").PerformClick()
             Assert.Equal(4, Statut(1))
+            ' The details, collapsed at first, are opened with their header's arrow.
+            Ctl(Of Krypton.Toolkit.KryptonHeaderGroup)(f, "hdrGrDetail").ButtonSpecs(0).PerformClick()
             Ctl(Of Button)(f, "btnGotoOctagri").PerformClick()
 
             Ctl(Of DepartementSelector)(f, "ctlDepartement").SelectedValue = -1
