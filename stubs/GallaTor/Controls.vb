@@ -577,6 +577,7 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             AddHandler _Combo.SelectedIndexChanged, Sub(s, e)
                                                         RaiseEvent SelectedValueChanged(Me, EventArgs.Empty)
                                                         RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                                                        EcrireValeurChoisie()
                                                     End Sub
         End Sub
 
@@ -606,6 +607,14 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
                 Return _Combo.Items.Count
             End Get
         End Property
+
+        ' .NET writes a control's value to its source on BindingSource.EndEdit; Mono doesn't, so the
+        ' item chosen is written at once to a source bound on validation.
+        Private Sub EcrireValeurChoisie()
+            For Each b As Binding In DataBindings
+                If b.IsBinding AndAlso b.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation AndAlso SelectedItem IsNot Nothing Then b.WriteValue()
+            Next
+        End Sub
 
         Public Sub SelectFirstItem()
             If _Combo.Items.Count > 0 Then _Combo.SelectedIndex = 0
@@ -779,6 +788,19 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
                Not Object.Equals(CurrentCell.EditedFormattedValue, CurrentCell.FormattedValue) Then
                 OnCurrentCellDirtyStateChanged(EventArgs.Empty)
             End If
+        End Sub
+
+        Private _AjoutEnCours As Boolean
+
+        ''' <summary>Adds one row when the user enters the new row (Mono's grid, moving onto the row it has just added, adds a second one).</summary>
+        Protected Overrides Sub OnUserAddedRow(e As DataGridViewRowEventArgs)
+            If _AjoutEnCours Then Return
+            _AjoutEnCours = True
+            Try
+                MyBase.OnUserAddedRow(e)
+            Finally
+                _AjoutEnCours = False
+            End Try
         End Sub
 
         ''' <summary>Commits the current cell's edit to the bound item (Mono's grid only does so when the edit ends).</summary>

@@ -120,6 +120,69 @@ Public Class TypeCotisationTests
     End Sub
 
     <Fact>
+    Public Sub MajTypeCotisation_CreatesATypeWithAnArticle_ShownInTheList()
+        Types()
+        Dim msgs = Messages()
+        Using f = Ecran()
+            Dim titre As String = Nothing, enregistrable As Boolean = True
+            Nouveau(f, Sub(d)
+                                                  titre = d.BanniereTitre
+                                                  Saisir(d, "txtLibelle", "Type C")
+                                                  Dim grid = Ctl(Of DataGridView)(d, "dgwArticles")
+                                                  grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("QuantiteFixe")
+                                                  Dim articles = DirectCast(grid.DataSource, BindingSource)
+                                                  Dim a = DirectCast(articles(articles.Count - 1), TypeCotisationArticle)
+                                                  a.CodeModeDecompte = "NBBO"
+                                                  a.CodeTarifArticle = 2
+                                                  grid.EndEdit()
+                                                  Cliquer(d, "Btn_Enregistrer")
+                                                  enregistrable = Ctl(Of Button)(d, "Btn_Enregistrer").Enabled
+                                                  Cliquer(d, "btnFermer")
+                                              End Sub)
+            Assert.Equal("Ajout d'un nouveau type de cotisation ", titre)
+            Assert.False(enregistrable)
+            Assert.Equal({"Type A", "Type B", "Type C"}, Libelles(f))
+        End Using
+        Dim id As Object = Valeur("Lordaren", "SELECT IdTypeCotisation FROM TypeCotisation WHERE Libelle = 'Type C' AND CodeEspece = 'BO' AND CodePrestation = 1 AND CodeOrganisme = 'CRAEL' AND Annee = " & Annee)
+        Assert.NotNull(id)
+        Assert.Equal("NBBO-2", Valeur("Lordaren", "SELECT CONCAT(CodeModeDecompte, '-', CodeTarifArticle) FROM TypeCotisationArticle WHERE IdTypeCotisation = " & id))
+        Assert.Empty(msgs)
+    End Sub
+
+    <Fact>
+    Public Sub MajTypeCotisation_ModifiesAType_ThenCloseAsksAndSavesOrDrops()
+        Types()
+        Dim msgs = Messages()
+        Using f = Ecran()
+            Dim montant As Decimal
+            OuvrirFiche(f, 0, Sub(d)
+                             Dim grid = Ctl(Of DataGridView)(d, "dgwArticles")
+                             montant = CDec(grid.Rows(0).Cells("TarifMontantHT").Value)
+                             DirectCast(DirectCast(grid.DataSource, BindingSource)(0), TypeCotisationArticle).QuantiteFixe = 3
+                             Saisir(d, "txtLibelle", "Type A modifié")
+                             Cliquer(d, "btnFermer")
+                         End Sub)
+            Assert.Equal(25D, montant)
+            Assert.Equal({"Type A modifié", "Type B"}, Libelles(f))
+            Assert.Equal(3D, CDec(Valeur("Lordaren", "SELECT QuantiteFixe FROM TypeCotisationArticle WHERE IdTypeCotisation = 1")))
+
+            UserMessage.ReponseEnregistree = UserMessageResponse.No
+            Try
+                OuvrirFiche(f, 0, Sub(d)
+                                 Saisir(d, "txtLibelle", "Type A abandonné")
+                                 Cliquer(d, "btnFermer")
+                             End Sub)
+            Finally
+                UserMessage.ReponseEnregistree = UserMessageResponse.Yes
+            End Try
+            Assert.Equal({"Type A modifié", "Type B"}, Libelles(f))
+        End Using
+        Assert.Equal("Type A modifié", Valeur("Lordaren", "SELECT Libelle FROM TypeCotisation WHERE IdTypeCotisation = 1"))
+        Assert.Equal(2, msgs.Count)
+        Assert.StartsWith("Valider les modifications ?|", msgs(0))
+    End Sub
+
+    <Fact>
     Public Sub MajTypeCotisation_CancelReloadsTheType_AndATypeInUseCantBeChanged()
         Types()
         Dim msgs = Messages()
@@ -147,6 +210,26 @@ Public Class TypeCotisationTests
         End Using
         Assert.Empty(msgs)
         Assert.Equal("Type A", Valeur("Lordaren", "SELECT Libelle FROM TypeCotisation WHERE IdTypeCotisation = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub MajTypeCotisation_ForTheGds67_TheDepartmentIs67AndLocked()
+        Types()
+        Dim msgs = Messages()
+        Using f = Ecran("GDS67")
+            Dim dept As Object = Nothing, libre As Boolean = True
+            Nouveau(f, Sub(d)
+                                                  dept = Ctl(Of LabeledComboBox)(d, "cmbDepartement").SelectedValue
+                                                  libre = Ctl(Of LabeledComboBox)(d, "cmbDepartement").ListeEnabled
+                                                  Saisir(d, "txtLibelle", "Type GDS")
+                                                  Cliquer(d, "Btn_Enregistrer")
+                                                  Cliquer(d, "btnFermer")
+                                              End Sub)
+            Assert.Equal("67", dept)
+            Assert.False(libre)
+        End Using
+        Assert.Equal("67-COBG", Valeur("Lordaren", "SELECT CONCAT(CodeDepartementSelection, '-', CodeSousTypeCotisation) FROM TypeCotisation WHERE Libelle = 'Type GDS'"))
+        Assert.Empty(msgs)
     End Sub
 
 End Class

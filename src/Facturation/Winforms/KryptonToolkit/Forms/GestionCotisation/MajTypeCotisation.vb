@@ -82,6 +82,10 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
             LoadCombos()
 
             dBindTypeCotisation.DataSource = _TypeCotisation
+            ' Mono drops a DataMember set before its DataSource (as the designer does) and can't bind
+            ' it while the parent is empty: the child lists are bound to the type here.
+            dBindTypeCotisArticle.DataMember = "Articles"
+            dBindDetailsCoupDurVolailles.DataMember = "DetailsCoupDurVolaille"
 
             'Donnees du bas
             Me.hgrGeneral.Panel.Controls.Add(panBovins)
