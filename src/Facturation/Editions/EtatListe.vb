@@ -78,7 +78,7 @@ Namespace Facturation.Editions
             Dim echelle As Single = largeurPage / Colonnes.Sum(Function(c) c.Largeur)
             For c As Integer = 0 To Math.Min(valeurs.Length, Colonnes.Count) - 1
                 Dim col = Colonnes(c)
-                Dim format As New StringFormat With {.Alignment = If(col.ADroite, StringAlignment.Far, StringAlignment.Near), .Trimming = StringTrimming.EllipsisCharacter}
+                Dim format As New StringFormat With {.Alignment = If(col.ADroite, StringAlignment.Far, StringAlignment.Near), .Trimming = StringTrimming.None, .FormatFlags = StringFormatFlags.NoWrap}
                 g.DrawString(valeurs(c), police, Brushes.Black, New RectangleF(x, y, col.Largeur * echelle - 4, 2 * police.GetHeight(g)), format)
                 x += col.Largeur * echelle
             Next
