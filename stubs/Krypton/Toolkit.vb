@@ -483,7 +483,6 @@ Namespace Krypton.Toolkit
                                 End Sub
         End Sub
 
-        Private _HauteurDeployee As Integer
         Private _Collapsed As Boolean
 
         ''' <summary>Only the title bar shows when collapsed; an arrow button of the header toggles it.</summary>
@@ -494,10 +493,10 @@ Namespace Krypton.Toolkit
             Set(value As Boolean)
                 If value = _Collapsed Then Return
                 _Collapsed = value
-                If value Then _HauteurDeployee = Height
                 AutoSize = False
                 Panel.Visible = Not value
-                Height = If(value, _Header.Height, Math.Max(_HauteurDeployee, _Header.Height))
+                ' Opened, the group is as tall as its header and the controls of its panel.
+                Height = _Header.Height + If(value, 0, Panel.Controls.Cast(Of Control)().Select(Function(c) c.Bottom).DefaultIfEmpty(0).Max() + 4)
                 For Each b As ButtonSpecHeaderGroup In ButtonSpecs.Where(Function(x) x.Type <> PaletteButtonSpecStyle.Generic)
                     b.Type = If(value, PaletteButtonSpecStyle.ArrowUp, PaletteButtonSpecStyle.ArrowDown)
                 Next
