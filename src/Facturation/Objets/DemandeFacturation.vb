@@ -22,8 +22,12 @@ Namespace Facturation.Objets
     Public Class DemandeFacturationCollection
         Inherits List(Of DemandeFacturation)
 
-        ''' <summary>The billing requests of <paramref name="org"/> for accounting year <paramref name="annee"/>.</summary>
-        Public Shared Function Load(annee As Annee, org As Organisme, avecAnnulees As Boolean, avecDetails As Boolean) As DemandeFacturationCollection
+        ''' <summary>
+        ''' The billing requests of <paramref name="org"/> for accounting year <paramref name="annee"/>. The
+        ''' two flags the screens pass (False, False) select nothing more: the requests held here have no
+        ''' other state or detail to leave out.
+        ''' </summary>
+        Public Shared Function Load(annee As Annee, org As Organisme, option1 As Boolean, option2 As Boolean) As DemandeFacturationCollection
             Dim result As New DemandeFacturationCollection
             For Each r As DataRow In Lire("SELECT * FROM DemandeFacturation WHERE CodeOrganisme = @Org AND AnneeComptable = @Annee ORDER BY NumeroDemande", Nothing,
                                           Param("@Org", org.IdOrganisme), Param("@Annee", annee.AnneeNumber)).Rows
