@@ -16,6 +16,10 @@ Namespace GallaTor.Common
                 Enregistrement.Add(url)
                 Return Nothing
             End If
+            ' Mono on Linux no longer hands a URL to the desktop's handler itself: xdg-open is that handler.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Return System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo("xdg-open", """" & url & """") With {.UseShellExecute = False})
+            End If
             Return System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(url) With {.UseShellExecute = True})
         End Function
 
