@@ -17,10 +17,10 @@ Public Class SuiviImpayeTiersTests
               ('CAA', 'AUTRE', '2026-12-10 08:00:00', 'X'), ('EDE', 'MUSE', '2026-12-05 08:00:00', 'Y');
             REPLACE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('CAIAE', 'CAIA'), ('CARAE', 'CARA'), ('CRAEL', 'CRA'),
               ('EDE67', 'CA67'), ('GDS67', 'GDS67');
-            INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Commune, NomAgentCL, EstFlaguePasseport, EstActifBovins, EstActifOvins) VALUES
-              (1, 'FR67001001', 'GAEC DU RIED', 'SELESTAT', 'M. SCHMITT', 1, 1, 0),
-              (2, 'FR67002002', 'EARL DES VOSGES', 'SCHIRMECK', NULL, 0, 1, 1),
-              (3, 'FR67003003', 'FERME DU KOCHERSBERG', 'TRUCHTERSHEIM', 'Mme WEBER', 0, 0, 1);
+            INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Commune, NomAgentCL, EstFlaguePasseport, EstActifBovins, EstActifOvins, LienHttpOctagri) VALUES
+              (1, 'FR67001001', 'GAEC DU RIED', 'SELESTAT', 'M. SCHMITT', 1, 1, 0, NULL),
+              (2, 'FR67002002', 'EARL DES VOSGES', 'SCHIRMECK', NULL, 0, 1, 1, 'https://octagri.example/E2'),
+              (3, 'FR67003003', 'FERME DU KOCHERSBERG', 'TRUCHTERSHEIM', 'Mme WEBER', 0, 0, 1, NULL);
             INSERT INTO Commande VALUES (1, 2, 'CDE-0042', '2026-03-10', 'Boucles');
             INSERT INTO CommandeLigne (IdCommande, Article, Quantite, PrixUnitaire) VALUES (1, 'Boucles bovines', 20, 3.10);
             INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal,
@@ -152,7 +152,7 @@ Public Class SuiviImpayeTiersTests
     End Sub
 
     <Fact>
-    Public Sub Detail_ShowsTheHoldersUnpaidInvoicesAndPrintsItsStatement()
+    Public Sub Detail_ShowsTheHoldersUnpaidInvoicesPrintsItsStatementAndOpensItsOctagriPage()
         Donnees()
         Messages()
         Using f = Ouvert("SuiviImpayeTiersIpg")
@@ -162,6 +162,7 @@ Public Class SuiviImpayeTiersTests
             grille.CurrentCell = grille.Rows(1).Cells("colCheptel")
             Dim vu As String = Nothing
             Dim pdf As String = Nothing
+            Dim liens As New List(Of String)
             QuandOuvert(Of DetailImpayeTiers)(
                 Sub(d)
                     Dim factures = Ctl(Of DataGridView)(d, "dGrid_Factures").Rows.Cast(Of DataGridViewRow)
@@ -169,6 +170,10 @@ Public Class SuiviImpayeTiersTests
                          String.Join(",", factures.Select(Function(r) CStr(r.Cells("Col_NumOrdre").Value)))
                     QuandOuvert(Of PrintEtatFactureImpayeTiers)(Sub(p) Ctl(Of Button)(p, "btnImprimer").PerformClick())
                     pdf = PdfImprime("Impression d'une liste d'impayés IPG/CPB d'un tiers", Sub() Ctl(Of Button)(d, "btnPrintListeFactImpaye").PerformClick())
+                    GallaTor.Common.Navigateur.Enregistrement = liens
+                    GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                        Invoke(Ctl(Of Control)(d, "lblCodeOctagri"), {EventArgs.Empty})
+                    GallaTor.Common.Navigateur.Enregistrement = Nothing
                     d.Close()
                 End Sub)
             Ctl(Of Button)(f, "btnViewDetail").PerformClick()
@@ -176,6 +181,7 @@ Public Class SuiviImpayeTiersTests
             Assert.Contains("EARL DES VOSGES", pdf)
             Assert.Contains("001301", pdf)
             Assert.DoesNotContain("001302", pdf)
+            Assert.Equal({"https://octagri.example/E2"}, liens)
         End Using
     End Sub
 
