@@ -37,6 +37,13 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
             Controls.Add(_StatusStrip)
         End Sub
 
+        ''' <summary>
+        ''' Kept and not applied: the screens are laid out in pixels for the font they were drawn with,
+        ''' which Mono measures wider; scaling them by font would push the controls that a screen
+        ''' places itself (a size set in code) out of the window.
+        ''' </summary>
+        Public Shadows Property AutoScaleMode As AutoScaleMode
+
         ''' <summary>True once the form is loaded and shown (just before FormLoaded).</summary>
         Public Property Loaded As Boolean
 
