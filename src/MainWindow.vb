@@ -53,6 +53,10 @@ Public Class MainWindow
         Entree(controleLaitier, "SuiviActiviteCL", "Suivi des activités des agents", Function(s) New SuiviActiviteCL(s))
         Entree(extractions, "ExtrListBouclesBovElec", "Listes de boucles électroniques bovines", Function(s) New ExtrListBouclesBovElec(s))
         Entree(ipg, "StockDocCirc", "Stock de documents de circulation ovins/caprins", Function(s) New StockDocCirc(s))
+        Entree(gestionCotisation, "CotisationBilan", "Bilan et extractions par type de cotisation", Function(s) New CotisationBilan(s))
+        Entree(gestionCotisation, "CotisationBilanPeriode", "Bilan et extractions par bordereau", Function(s) New CotisationBilanPeriode(s))
+        Entree(gestionCotisation, "CotisationPrintListe", "Impression des listes", Function(s) New CotisationPrintListe(s))
+        Entree(gestionCotisation, "FactListeCompta", "Liste pour comptabilité", Function(s) New FactListeCompta(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub

@@ -227,3 +227,16 @@ INSERT INTO BilanCvoCotisation (IdTypeCotisation, CodeOrganisme, NumeroOrdre, Nu
     (900, 'GDS68', 101, 'FR68001001', 'GAEC DU HAUT RHIN', 'MULHOUSE', 0, 10.00, 40.00, 8.00),
     (900, 'GDS68', 102, 'FR68002002', 'EARL DES PRES', 'COLMAR', 1, 5.00, 20.00, 4.00),
     (900, 'GDS68', 103, 'FR68001001', 'GAEC DU HAUT RHIN', 'MULHOUSE', 0, 2.00, 8.00, 1.60);
+
+-- Gestion cotisation, bilans and lists: four fees of the CRAEL bovine type and their invoices (one
+-- paid and one partly paid last month, one unpaid, one cancelled); the CRAEL covers 67 and 68.
+USE lordaren;
+INSERT INTO OrganismeDepartement (IdOrganisme, Numero) VALUES ('CRAEL', 67), ('CRAEL', 68);
+INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, Departement, CategorieEleveur) VALUES
+    (11, 1, 68, 'HCP'), (12, 1, 68, 'CPL'), (13, 1, 67, 'CPV'), (14, 1, 68, 'HCP');
+INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal,
+                     TotalPaye, DateDernierPaiement, Annule, NumeroTitre, DateTitre, IdCotisation) VALUES
+    (30, 1, 'CRAEL', 'COT', 2101, YEAR(CURDATE()), 'Cotisation bovine', 'Titrée', 48.00, 48.00, LAST_DAY(CURDATE() - INTERVAL 1 MONTH) - INTERVAL 10 DAY, 0, 'T-02101', MAKEDATE(YEAR(CURDATE()), 20), 11),
+    (31, 2, 'CRAEL', 'COT', 2102, YEAR(CURDATE()), 'Cotisation bovine', 'Titrée', 62.40, 0, NULL, 0, 'T-02102', MAKEDATE(YEAR(CURDATE()), 20), 12),
+    (32, 3, 'CRAEL', 'COT', 2103, YEAR(CURDATE()), 'Cotisation bovine', 'Titrée', 55.20, 30.00, LAST_DAY(CURDATE() - INTERVAL 1 MONTH) - INTERVAL 5 DAY, 0, 'T-02103', MAKEDATE(YEAR(CURDATE()), 20), 13),
+    (33, 1, 'CRAEL', 'COT', 2104, YEAR(CURDATE()), 'Cotisation bovine', 'Annulée', 25.00, 0, NULL, 1, NULL, NULL, 14);

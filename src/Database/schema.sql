@@ -630,3 +630,25 @@ CREATE TABLE Cotisation (
     IdTypeCotisation INT NOT NULL,
     FOREIGN KEY (IdTypeCotisation) REFERENCES TypeCotisation (IdTypeCotisation)
 );
+
+-- ---------------------------------------------------------------------------------------------
+-- Gestion cotisation, bilans and lists: the department and breeder category of each fee, the
+-- departments each organisme covers, and the versions of the accounting lists edited.
+-- ---------------------------------------------------------------------------------------------
+USE lordaren;
+
+-- CategorieEleveur: HCP outside performance recording, CPL milk, CPV meat, CPLV milk and meat.
+ALTER TABLE Cotisation ADD Departement INT NULL, ADD CategorieEleveur VARCHAR(4) NOT NULL DEFAULT 'HCP';
+
+CREATE TABLE OrganismeDepartement (
+    IdOrganisme VARCHAR(10) NOT NULL,
+    Numero      INT         NOT NULL,
+    PRIMARY KEY (IdOrganisme, Numero)
+);
+
+CREATE TABLE VersionListeCompta (
+    IdVersion          INT      NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdTypeCotisation   INT      NOT NULL,
+    NumeroVersion      INT      NOT NULL,
+    DateEditionVersion DATETIME NOT NULL
+);

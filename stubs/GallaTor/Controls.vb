@@ -984,4 +984,40 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         End Sub
     End Class
 
+    ''' <summary>A file path to write, typed or chosen with a save-file dialog.</summary>
+    Public Class LabeledSaveFileTextBox
+        Inherits LabeledControl
+
+        Private ReadOnly _TextBox As TextBox
+
+        Public Sub New()
+            Me.New(New TextBox)
+        End Sub
+
+        Private Sub New(textBox As TextBox)
+            MyBase.New(textBox)
+            _TextBox = textBox
+            Dim bouton As New Button With {.Text = "...", .Dock = DockStyle.Right, .Width = 26}
+            AddHandler bouton.Click, Sub()
+                                         Using dlg As New SaveFileDialog With {.Filter = Filter, .FileName = NomFichier}
+                                             If dlg.ShowDialog(FindForm()) = DialogResult.OK Then NomFichier = dlg.FileName
+                                         End Using
+                                     End Sub
+            Controls.Add(bouton)
+        End Sub
+
+        Public Property Filter As String
+
+        ''' <summary>The path shown.</summary>
+        Public Property NomFichier As String
+            Get
+                Return _TextBox.Text
+            End Get
+            Set(value As String)
+                _TextBox.Text = value
+            End Set
+        End Property
+
+    End Class
+
 End Namespace

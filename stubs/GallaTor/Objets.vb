@@ -29,11 +29,11 @@ End Namespace
 
 Namespace GallaTor.Objets.Core
 
-    ''' <summary>A filter on a yes/no value: only yes, only no, or either (Null).</summary>
+    ''' <summary>A filter on a yes/no value: only yes, only no, or either (Null, the default value: a filter left Nothing takes no side).</summary>
     Public Enum TriState
-        [False]
-        [True]
-        Null
+        [False] = 1
+        [True] = 2
+        Null = 0
         All = Null
         Use = Null
         UseDefault = Null

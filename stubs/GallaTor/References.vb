@@ -130,4 +130,21 @@ Namespace GallaTor.Objets.References
 
     End Class
 
+    ''' <summary>A calendar month: the one that holds the day given.</summary>
+    Public Class Mois
+
+        Public Sub New(jour As Date)
+            PremierJour = New Date(jour.Year, jour.Month, 1)
+        End Sub
+
+        Public ReadOnly Property PremierJour As Date
+
+        Public ReadOnly Property DernierJour As Date
+            Get
+                Return PremierJour.AddMonths(1).AddDays(-1)
+            End Get
+        End Property
+
+    End Class
+
 End Namespace

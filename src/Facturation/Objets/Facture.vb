@@ -1,3 +1,6 @@
+Imports GallaTor.Data
+Imports GallaTor.Objets.Core
+Imports GallaTor.Objets.References
 Imports Lordaren.Core.Data
 Imports Lordaren.InterServices.Objets
 Imports Microsoft.Data.SqlClient
@@ -27,6 +30,10 @@ Namespace Facturation.Objets
         Public Property AnneeMoisCL As String
         Public Property IdCommande As Integer
         Public Property IdCotisation As Integer
+        ''' <summary>The holder's number, name and commune, when the load joins them (fee lists).</summary>
+        Public Property NumeroTiers As String
+        Public Property NomTiers As String
+        Public Property CommuneTiers As String
 
         Private _Lignes As List(Of FactureLigne)
         Private _Commande As Commande
@@ -199,11 +206,72 @@ Namespace Facturation.Objets
                            New SqlParameter("@Id", idBordereauAtm))
         End Function
 
+        Public Shared Function NewInstance() As FactureCollection
+            Return New FactureCollection
+        End Function
+
+        Private Const RequeteCotisation As String =
+            "SELECT f.*, o.LibelleCourt AS LibelleOrganisme, t.NumeroTiers, t.Denomination, t.Commune FROM Facture f " &
+            "JOIN Cotisation c ON c.IdCotisation = f.IdCotisation JOIN TypeCotisation tc ON tc.IdTypeCotisation = c.IdTypeCotisation " &
+            "LEFT JOIN Organisme o ON o.IdOrganisme = f.IdOrganisme LEFT JOIN Tiers t ON t.IdTiers = f.IdTiers "
+
+        ''' <summary>
+        ''' The invoices of the fees of <paramref name="typeCotisation"/>, of <paramref name="departement"/>
+        ''' (all when None), of the breeders of the categories asked for (HCP: outside performance
+        ''' recording, CPL milk, CPV meat, CPLV both), each filter taking a side only when True or False:
+        ''' <paramref name="actif"/> not cancelled, <paramref name="titree"/> with its title,
+        ''' <paramref name="avecPaiement"/> with some payment, <paramref name="payee"/> fully paid.
+        ''' </summary>
+        Public Shared Function LoadCotisations(typeCotisation As TypeCotisation, departement As Departement, actif As TriState, titree As TriState,
+                                               avecPaiement As TriState, payee As TriState, hcp As Boolean, cpl As Boolean, cpv As Boolean, cplv As Boolean,
+                                               handler As EventHandler(Of DataProcessingEventArgs)) As FactureCollection
+            Dim categories As String() = {If(hcp, "'HCP'", Nothing), If(cpl, "'CPL'", Nothing), If(cpv, "'CPV'", Nothing), If(cplv, "'CPLV'", Nothing)}
+            Dim sql As String = RequeteCotisation & "WHERE c.IdTypeCotisation = @IdType AND (@Dept = 0 OR c.Departement = @Dept)" &
+                Filtre(actif, "f.Annule = 0", "f.Annule = 1") & Filtre(titree, "f.NumeroTitre IS NOT NULL", "f.NumeroTitre IS NULL") &
+                Filtre(avecPaiement, "f.TotalPaye > 0", "f.TotalPaye = 0") & Filtre(payee, "f.TotalPaye >= f.MontantTotal", "f.TotalPaye < f.MontantTotal") &
+                " AND c.CategorieEleveur IN (" & String.Join(", ", categories.Where(Function(c) c IsNot Nothing).DefaultIfEmpty("''")) & ")" &
+                " ORDER BY f.NumeroOrdre"
+            Return Charger(handler, sql, New SqlParameter("@IdType", typeCotisation.IdTypeCotisation), New SqlParameter("@Dept", CInt(departement)))
+        End Function
+
+        ''' <summary>
+        ''' The fee invoices of <paramref name="organisme"/> for <paramref name="campagne"/> and
+        ''' <paramref name="espece"/> (every species for ALL), not cancelled, whose last payment fell
+        ''' from <paramref name="debut"/> to <paramref name="fin"/>.
+        ''' </summary>
+        Public Shared Function LoadCotisationsPayeBordereauPeriode(campagne As Annee, organisme As Organisme, espece As RefFacturationDivers, debut As Date, fin As Date,
+                                                                   handler As EventHandler(Of DataProcessingEventArgs)) As FactureCollection
+            Return Charger(handler, RequeteCotisation & "WHERE tc.Annee = @Annee AND tc.CodeOrganisme = @Org AND (@Espece = 'ALL' OR tc.CodeEspece = @Espece) " &
+                           "AND f.Annule = 0 AND f.TotalPaye > 0 AND f.DateDernierPaiement BETWEEN @Debut AND @Fin ORDER BY f.DateDernierPaiement, t.NumeroTiers",
+                           New SqlParameter("@Annee", campagne.AnneeNumber), New SqlParameter("@Org", organisme.IdOrganisme), New SqlParameter("@Espece", espece.ValRef),
+                           New SqlParameter("@Debut", debut.Date), New SqlParameter("@Fin", fin.Date))
+        End Function
+
+        ''' <summary>" AND <paramref name="siVrai"/>" or " AND <paramref name="siFaux"/>", nothing when the filter takes no side.</summary>
+        Private Shared Function Filtre(valeur As TriState, siVrai As String, siFaux As String) As String
+            Select Case valeur
+                Case TriState.True : Return " AND " & siVrai
+                Case TriState.False : Return " AND " & siFaux
+                Case Else : Return String.Empty
+            End Select
+        End Function
+
         Private Shared Function Charger(sql As String, ParamArray parameters As SqlParameter()) As FactureCollection
+            Return Charger(Nothing, sql, parameters)
+        End Function
+
+        Private Shared Function Charger(handler As EventHandler(Of DataProcessingEventArgs), sql As String, ParamArray parameters As SqlParameter()) As FactureCollection
             Dim result As New FactureCollection
             Using w = NewLordarenDataWorker.NewInstance
-                For Each r As DataRow In w.GetDataTable(Nothing, CommandType.Text, sql, parameters).Rows
-                    result.Add(Facture.FromRow(r))
+                Dim dt As DataTable = w.GetDataTable(handler, CommandType.Text, sql, parameters)
+                For Each r As DataRow In dt.Rows
+                    Dim f As Facture = Facture.FromRow(r)
+                    If dt.Columns.Contains("NumeroTiers") Then
+                        f.NumeroTiers = ValeurColonne(Of String)(r, "NumeroTiers")
+                        f.NomTiers = ValeurColonne(Of String)(r, "Denomination")
+                        f.CommuneTiers = ValeurColonne(Of String)(r, "Commune")
+                    End If
+                    result.Add(f)
                 Next
             End Using
             Return result

@@ -132,6 +132,14 @@ Namespace Facturation.Objets
             End Get
         End Property
 
+        ''' <summary>The name of the departments the type selects its breeders in ("Haut-Rhin").</summary>
+        Public ReadOnly Property LibelleDepartementSelection As String
+            Get
+                Dim d As CotisationDeptSelectionDictionary = CotisationDeptSelectionDictionary.NewInstance()
+                Return If(CodeDepartementSelection IsNot Nothing AndAlso d.ContainsKey(CodeDepartementSelection), d(CodeDepartementSelection).LibRef, CodeDepartementSelection)
+            End Get
+        End Property
+
         ''' <summary>The code of the organisme the type belongs to.</summary>
         Public Property CodeOrganisme As String
             Get

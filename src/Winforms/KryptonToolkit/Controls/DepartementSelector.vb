@@ -35,6 +35,20 @@ Namespace Winforms.KryptonToolkit.Controls
             Initialize(items, zone)
         End Sub
 
+        ''' <summary>Lists "(aucun)" then the departments that <paramref name="organisme"/> covers (table OrganismeDepartement).</summary>
+        Public Sub InitializeFromOrganisme(organisme As Lordaren.InterServices.Objets.Organisme)
+            Dim items As New IntegerComboItemCollection From {{Departement.None, "(aucun)", Departement.None}}
+            If organisme IsNot Nothing Then
+                Using worker As NewLordarenDataWorker = NewLordarenDataWorker.NewInstance
+                    For Each r As DataRow In worker.GetDataTable(Nothing, CommandType.Text, "SELECT d.Numero, d.Libelle FROM OrganismeDepartement od JOIN Departement d ON d.Numero = od.Numero WHERE od.IdOrganisme = @Id ORDER BY d.Numero",
+                                                                 New Microsoft.Data.SqlClient.SqlParameter("@Id", organisme.IdOrganisme)).Rows
+                        items.Add(CInt(r("Numero")), CInt(r("Numero")).ToString("00") & " - " & CStr(r("Libelle")), CType(r("Numero"), Departement))
+                    Next
+                End Using
+            End If
+            Initialize(items, Departement.None)
+        End Sub
+
         Public ReadOnly Property Departement As Departement
             Get
                 Return If(SelectedModel Is Nothing, GallaTor.Objets.References.Departement.None, CType(SelectedModel, GallaTor.Objets.References.Departement))

@@ -110,7 +110,7 @@ Public NotInheritable Class CotisationBilan
             Case "IMPAYE"
                 cotisations = Facturation.Objets.FactureCollection.LoadCotisations(libel, Nothing, GallaTor.Objets.Core.TriState.[True], GallaTor.Objets.Core.TriState.Inderminate, GallaTor.Objets.Core.TriState.All, GallaTor.Objets.Core.TriState.[False], True, True, True, True, AddressOf HandleBaseFormEvents)
             Case "ANNULE"
-                cotisations = Facturation.Objets.FactureCollection.LoadCotisations(libel, Nothing, GallaTor.Objets.Core.TriState.Inderminate, GallaTor.Objets.Core.TriState.Inderminate, GallaTor.Objets.Core.TriState.All, GallaTor.Objets.Core.TriState.All, True, True, True, True, AddressOf HandleBaseFormEvents)
+                cotisations = Facturation.Objets.FactureCollection.LoadCotisations(libel, Nothing, GallaTor.Objets.Core.TriState.[False], GallaTor.Objets.Core.TriState.Inderminate, GallaTor.Objets.Core.TriState.All, GallaTor.Objets.Core.TriState.All, True, True, True, True, AddressOf HandleBaseFormEvents)
             Case Else
                 cotisations = Facturation.Objets.FactureCollection.NewInstance()
         End Select
