@@ -60,6 +60,14 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
             StartPosition = If(position = GallaTor.Winforms.Core.InitialFormPosition.CentreEcran OrElse
                                position = GallaTor.Winforms.Core.InitialFormPosition.ScreenCenter,
                                FormStartPosition.CenterScreen, FormStartPosition.CenterParent)
+            Dim parent As Form = TryCast(owner, Form)
+            If StartPosition = FormStartPosition.CenterParent AndAlso parent IsNot Nothing Then
+                ' Centred on the owner, but kept on its screen (Mono would place a dialog larger than its owner off the screen).
+                Dim zone As Rectangle = Screen.FromControl(parent).WorkingArea
+                StartPosition = FormStartPosition.Manual
+                Location = New Point(Math.Max(zone.Left, Math.Min(parent.Left + (parent.Width - Width) \ 2, zone.Right - Width)),
+                                     Math.Max(zone.Top, Math.Min(parent.Top + (parent.Height - Height) \ 2, zone.Bottom - Height)))
+            End If
             Return ShowDialog(owner)
         End Function
 

@@ -227,7 +227,7 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Private ReadOnly _Picker As DateTimePicker
 
         Public Sub New()
-            Me.New(New DateTimePicker With {.ShowCheckBox = True})
+            Me.New(New DateTimePicker With {.ShowCheckBox = True, .Format = DateTimePickerFormat.Short})
         End Sub
 
         Private Sub New(picker As DateTimePicker)
