@@ -191,4 +191,22 @@ Public Class CotisationListesTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FactListeCompta_WithoutTitledFee_WarnsAndWritesNothing()
+        Cotisations()
+        Sql("Lordaren", "UPDATE Facture SET NumeroTitre = NULL WHERE IdCotisation IS NOT NULL")
+        Dim msgs = Messages()
+        Dim fichier As String = Path.Combine(Path.GetTempPath(), "liste-compta-vide.xls")
+        File.Delete(fichier)
+        Using f = Ecran(Of FactListeCompta)("FactListeCompta")
+            Ctl(Of LabeledSaveFileTextBox)(f, "ctlSaveFichier").NomFichier = fichier
+            Cliquer(f, "Btn_ExtractXLS")
+            Cliquer(f, "Btn_Print")
+        End Using
+        Dim vide As String = "Pas de cotisation trouvée !|Il n'y a aucune cotisation pour le type de cotisation sélectionné. L'opération est annulée."
+        Assert.Equal({vide, "CONSEIL !|Il est recommandé d'imprimer les liste pour la comptabilité sous forme de fichier PDF." & Environment.NewLine & "Voulez-vous poursuivre ?", vide}, msgs)
+        Assert.False(File.Exists(fichier))
+        Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM VersionListeCompta"))
+    End Sub
+
 End Class
