@@ -54,16 +54,14 @@ Public Class ExtrListBouclesBovElecTests
         End Using
         Assert.Empty(msgs)
 
-        Dim pdf As String = Nothing
+        ' Other programs may print to the same folder: the list is the new PDF that names the first herd.
+        Dim texte As String = Nothing
         For i As Integer = 1 To 60
-            pdf = Directory.GetFiles(dossier, "*.pdf").Except(avant).FirstOrDefault()
-            If pdf IsNot Nothing Then Exit For
             Threading.Thread.Sleep(500)
+            texte = Directory.GetFiles(dossier, "*.pdf").Except(avant).Select(AddressOf TextePdf).FirstOrDefault(Function(t) t.Contains("FR67090001"))
+            If texte IsNot Nothing Then Exit For
         Next
-        Assert.NotNull(pdf)
-        Threading.Thread.Sleep(1000)
-        Dim texte As String = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+        Assert.NotNull(texte)
         Dim pages As String() = texte.Split(ChrW(12)).Where(Function(p) p.Trim() <> "").ToArray()
         Assert.Equal(2, pages.Length)
         Assert.Contains("FR67090001", pages(0))
@@ -75,6 +73,11 @@ Public Class ExtrListBouclesBovElecTests
         Assert.Contains("FR67090003", pages(1))
         Assert.Equal({"FR6709000331"}, Boucles(pages(1)))
     End Sub
+
+    Private Shared Function TextePdf(pdf As String) As String
+        Return Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+    End Function
 
     Private Shared Function Boucles(page As String) As String()
         Return page.Split({" "c, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(m) m.StartsWith("FR6709") AndAlso m.Length = 12).ToArray()
