@@ -440,6 +440,15 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Public Property ErrorTextColor As Color
         Public Property ErrorContentBackColor As Color
 
+        Public Property TextEnabled As Boolean
+            Get
+                Return Enabled
+            End Get
+            Set(value As Boolean)
+                Enabled = value
+            End Set
+        End Property
+
         Public Property Value As Decimal
             Get
                 Return _Value

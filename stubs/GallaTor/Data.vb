@@ -69,6 +69,11 @@ Namespace GallaTor.Data
         Public ReadOnly Property Count As Integer
     End Class
 
+    ''' <summary>An object that reports the steps of its data work (a data worker, a process).</summary>
+    Public Interface IDataProcessingSource
+        Event DataProcessing As EventHandler(Of DataProcessingEventArgs)
+    End Interface
+
     ''' <summary>A store that can run its work in one transaction.</summary>
     Public Interface IDatabaseTransaction
         ReadOnly Property IsTransactionRunning As Boolean

@@ -24,6 +24,12 @@ Namespace GallaTor.Extensions
             Return String.Format(Globalization.CultureInfo.InvariantCulture, format, args)
         End Function
 
+        ''' <summary>String.Format with the current culture.</summary>
+        <Extension>
+        Public Function ToFormat(format As String, ParamArray args As Object()) As String
+            Return String.Format(format, args)
+        End Function
+
     End Module
 
     Public Module NumberExtensions
@@ -32,6 +38,36 @@ Namespace GallaTor.Extensions
         <Extension>
         Public Function Arrondi(value As Decimal) As Integer
             Return CInt(Math.Round(value, MidpointRounding.AwayFromZero))
+        End Function
+
+        ''' <summary>The value rounded to <paramref name="decimales"/> decimals (halves away from zero).</summary>
+        <Extension>
+        Public Function Arrondi(value As Decimal, decimales As Integer) As Decimal
+            Return Math.Round(value, decimales, MidpointRounding.AwayFromZero)
+        End Function
+
+        ''' <summary>The amount in the current culture's currency, with <paramref name="decimales"/> decimals.</summary>
+        <Extension>
+        Public Function ToCurrencyString(value As Decimal, decimales As Integer) As String
+            Return value.ToString("C" & decimales)
+        End Function
+
+        ''' <summary>A year written with four digits ("2024").</summary>
+        <Extension>
+        Public Function Notation4Chiffres(annee As Integer) As String
+            Return annee.ToString("0000")
+        End Function
+
+        ''' <summary>The first day of the year.</summary>
+        <Extension>
+        Public Function PremierJour(annee As Integer) As Date
+            Return New Date(annee, 1, 1)
+        End Function
+
+        ''' <summary>The last day of the year.</summary>
+        <Extension>
+        Public Function DernierJour(annee As Integer) As Date
+            Return New Date(annee, 12, 31)
         End Function
 
         ''' <summary>The number with its thousands separated ("1 234").</summary>

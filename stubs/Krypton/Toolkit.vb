@@ -119,6 +119,7 @@ Namespace Krypton.Toolkit
 
     ''' <summary>A palette state: the border, back and content settings a designer sets.</summary>
     Public Class PaletteState
+        Public Property TextColor As Color
         Public ReadOnly Property Border As New PaletteBorder
         Public ReadOnly Property Back As New PaletteBack
         Public ReadOnly Property Content As New PaletteContent
@@ -333,6 +334,19 @@ Namespace Krypton.Toolkit
         Public ReadOnly Property StateCommon As New PaletteState
     End Class
 
+    ''' <summary>An entry of a KryptonListBox, shown by its short text.</summary>
+    Public Class KryptonListItem
+        Inherits Component
+
+        Public Property ShortText As String
+        Public Property LongText As String
+        Public Property Tag As Object
+
+        Public Overrides Function ToString() As String
+            Return ShortText
+        End Function
+    End Class
+
     Public Class KryptonPanel
         Inherits Panel
         Implements ISupportInitialize
@@ -442,6 +456,15 @@ Namespace Krypton.Toolkit
 
         Public Property Type As PaletteButtonSpecStyle
         Public Property UniqueName As String
+
+        Public Property Visible As Boolean
+            Get
+                Return Button.Visible
+            End Get
+            Set(value As Boolean)
+                Button.Visible = value
+            End Set
+        End Property
         Public Property KryptonCommand As KryptonCommand
     End Class
 

@@ -7,7 +7,6 @@ Partial Public NotInheritable Class MajCotisation
     Implements IMajCotisationForm
 
 
-    Private Property dBindCotisation As BindingSource
     Private WithEvents btnReloadFacturationBouclesNaisBovin As Krypton.Toolkit.KryptonButton
     Private WithEvents lblTitFacturationBouclesNaisBovin As Krypton.Toolkit.KryptonLabel
     Private WithEvents txtNbFactBouclesN98_BNAI As GallaTor.Winforms.KryptonToolkit.Controls.LabeledDecimalTextBox
