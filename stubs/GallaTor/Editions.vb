@@ -1,6 +1,6 @@
 ' Stand-in for the GallaTor framework's editions (GallaTor.Objets.Editions, the vendor's, not served by
-' any registry): what a mail merge (publipostage) offers the screens that print with it. The program's
-' own publipostages lay out their pages.
+' any registry): what a mail merge (publipostage) offers the screens that print with it: print,
+' reprint a past edition, remind. The program's own publipostages lay out their pages.
 Imports GallaTor.Data
 
 Namespace GallaTor.Objets.Editions
@@ -22,6 +22,18 @@ Namespace GallaTor.Objets.Editions
 
         ''' <summary>Prints the records added, or shows them in a preview when <paramref name="apercu"/>.</summary>
         Sub Print(apercu As Boolean)
+
+        ''' <summary>Prints again the document of the past edition <paramref name="edition"/>.</summary>
+        Sub Reedition(edition As Object)
+
+        ''' <summary>Prints the reminders of the records added for a reminder.</summary>
+        Sub PrintRelance()
+    End Interface
+
+    ''' <summary>A mail merge whose editions may be followed by a reminder.</summary>
+    Public Interface IEditionRelance
+        ''' <summary>Adds the record of the past edition <paramref name="edition"/> to the next reminder.</summary>
+        Sub AjouterElementRelance(edition As Object)
     End Interface
 
     ''' <summary>A mail merge over records of type <typeparamref name="T"/>, telling of each record printed.</summary>

@@ -8,16 +8,6 @@ Namespace GallaTor.Objets.Core
         Deleted
     End Enum
 
-    Public Enum ActionRealiseSurObjet
-        Aucune
-        Consultation
-        Ajout
-        Modification
-        Edited
-        Deleted
-        MiseAJour
-        Updated
-    End Enum
 
     Public Class DataStateChangedEventArgs
         Inherits EventArgs
@@ -72,6 +62,11 @@ Namespace GallaTor.Objets.Core
 
         Public Sub UnlockDataStateValue(key As Guid)
             If key = _LockKey Then _LockKey = Guid.Empty
+        End Sub
+
+        ''' <summary>Takes the data state of <paramref name="other"/>, of which this is a copy.</summary>
+        Protected Sub CopyDataState(other As UpdatableDataEntity)
+            _DataState = other._DataState
         End Sub
 
         Protected Sub MarkLoaded()

@@ -1,15 +1,1366 @@
+Imports GallaTor.Extensions
+Imports GallaTor.Objets.Core
+Imports Lordaren.Core.Data
+Imports Lordaren.Core.Entities
+Imports Lordaren.Elevage.Objets.Arsoe
+Imports Lordaren.Facturation.Editions
+Imports Lordaren.InterServices.Objets
+Imports Microsoft.Data.SqlClient
+
 Namespace Facturation.Objets
 
-    ''' <summary>A holder's cotisation (membership fee); an invoice may bill a complement of it.</summary>
+    ''' <summary>
+    ''' A holder's yearly fee (table Cotisation) for a type of cotisation: the figures each article is
+    ''' counted from (cattle book, censuses, ear tags...), the articles billed, the billed party's
+    ''' address and the invoice that bills it. The figures are kept by column name and saved as they are.
+    ''' </summary>
     Public Class Cotisation
+        Inherits UpdatableDataEntity
+
+        ''' <summary>The columns of table Cotisation besides its key, each a property of the same name.</summary>
+        Private Shared ReadOnly Colonnes As String() = "IdTypeCotisation", "NumeroTiers", "TypeTiers", "CodeOrganisme", "Annee", "TypeFacture", "DateValeur", "CotisationValidee", "FactureAnnule", "DateAnnulation", "UtilisateurAnnulation", "MotifAnnulation", "FactureDestinataire1", "FactureDestinataire2", "FactureComplementAdresse", "FactureAdresseVoie", "FactureDistributionSpeciale", "FactureCodePostal", "FactureCommune", "FacturePays", "CategorieCL", "SectionCL", "AdherentInternet", "DateEditionLivreBovin", "NombreBovins", "NombrePagesLivreBovins", "NombreMouvementPapier", "NombreMouvementElectronique", "NombreMouvementIgnore", "NombreTotalN98", "UbeVache", "UbeAutreBovins", "AvecCvoBovins", "AnneeRecensementOC", "OvinsLaitReproducteurs", "OvinsViandeReproducteurs", "OvinsLaitNesAnneePassee", "OvinsViandeNesAnneePassee", "OvinsEngraissesAnneePassee", "CaprinsLaitReproducteurs", "CaprinsViandeReproducteurs", "CaprinsLaitNesAnneePassee", "CaprinsViandeNesAnneePassee", "CaprinsEngraissesAnneePassee", "AvecCvoOvins", "AvecCvoCaprins", "AvecForfaitCvoOC", "AvecNewForfaitCvoOC", "AvecPartFmseOC", "AvecPartGdsOC", "AvecPartAsdaVerte", "AvecPartAsdaJaune", "AvecPartAsdaVerteJaune", "EstAbonneEstElevageBovin", "EstAbonneEstElevageOvin", "EstAbonneSiteNeutreBovin", "EstAbonneSiteNeutreOvin", "EstAbonneFtp", "AvecAbonnementNotifElectronique", "NombreVeauxCPB", "AvecFactVeauxCPB", "AvecDocumentCirculationOC", "NombreDocumentCirculationOC", "NombreCaisseCoupDurVolaille", "AvecCaisseCoupDurVolaille", "NombreBouclesN98", "NombreBouclesN10Hdx", "NombreBouclesN10Fdx", "NombreBouclesR2Conv", "NombreBouclesR2Hdx", "NombreBouclesR2Fdx", "AvecFactBouclesNaissanceBovins", "AvecFactBouclesN98", "AvecFactBouclesN10", "AvecFactBouclesR2", "AvecFactBouclesR2Conv", "AvecFactBouclesR2Elec", "IdBordereauTransDetteAtm", "MontantCvoRetireHT"
+
+        ''' <summary>UBE of one animal: sheep or goat reproducer, fattened sheep or goat.</summary>
+        Public Const UbeReproducteurOC As Decimal = 0.15D
+        Public Const UbeEngraisseOC As Decimal = 0.05D
+
+        Private _Valeurs As New Dictionary(Of String, Object)
+        Private _Articles As CotisationArticleCollection
+        Private _DetailVolailles As DetailCotisationVolailleCollection
+        Private _TypeCotisation As TypeCotisation
+        Private _Tiers As Cheptel
+        Private _Facture As Facture
+        Private _ModeleBonCotisation As PublipostageBonCotisation
 
         Public Property IdCotisation As Integer
 
-        ''' <summary>A copy to work on, the original left untouched.</summary>
-        Public Function Copy() As Cotisation
-            Return DirectCast(MemberwiseClone(), Cotisation)
+        ''' <summary>The fee's number (its key, IdCotisation).</summary>
+        Public ReadOnly Property IdComplementCotisation As Integer
+            Get
+                Return IdCotisation
+            End Get
+        End Property
+
+        Private Function GetValue(name As String) As Object
+            Dim v As Object = Nothing
+            _Valeurs.TryGetValue(name, v)
+            Return v
         End Function
 
+        Private Sub SetValue(name As String, value As Object)
+            If Object.Equals(GetValue(name), value) Then Return
+            _Valeurs(name) = value
+            MarkModified(name)
+        End Sub
+
+        ''' <summary>The special mode (a passing holder): the address stays editable once validated. Not saved.</summary>
+        Public Property ModeSpecial As Boolean
+
+        Public Property IdTypeCotisation As Integer
+            Get
+                Return CType(GetValue("IdTypeCotisation"), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue("IdTypeCotisation", value)
+            End Set
+        End Property
+
+        Public Property CodeOrganisme As String
+            Get
+                Return CType(GetValue("CodeOrganisme"), String)
+            End Get
+            Set(value As String)
+                SetValue("CodeOrganisme", value)
+            End Set
+        End Property
+
+        Public Property Annee As Integer
+            Get
+                Return CType(GetValue("Annee"), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue("Annee", value)
+            End Set
+        End Property
+
+        Public Property TypeFacture As String
+            Get
+                Return CType(GetValue("TypeFacture"), String)
+            End Get
+            Set(value As String)
+                SetValue("TypeFacture", value)
+            End Set
+        End Property
+
+        Public Property DateValeur As Date
+            Get
+                Return CType(GetValue("DateValeur"), Date)
+            End Get
+            Set(value As Date)
+                SetValue("DateValeur", value)
+            End Set
+        End Property
+
+        Public Property CotisationValidee As Boolean
+            Get
+                Return CType(GetValue("CotisationValidee"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("CotisationValidee", value)
+            End Set
+        End Property
+
+        Public Property FactureAnnule As Boolean
+            Get
+                Return CType(GetValue("FactureAnnule"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("FactureAnnule", value)
+            End Set
+        End Property
+
+        Public Property DateAnnulation As Date
+            Get
+                Return CType(GetValue("DateAnnulation"), Date)
+            End Get
+            Set(value As Date)
+                SetValue("DateAnnulation", value)
+            End Set
+        End Property
+
+        Public Property UtilisateurAnnulation As String
+            Get
+                Return CType(GetValue("UtilisateurAnnulation"), String)
+            End Get
+            Set(value As String)
+                SetValue("UtilisateurAnnulation", value)
+            End Set
+        End Property
+
+        Public Property MotifAnnulation As String
+            Get
+                Return CType(GetValue("MotifAnnulation"), String)
+            End Get
+            Set(value As String)
+                SetValue("MotifAnnulation", value)
+            End Set
+        End Property
+
+        Public Property FactureDestinataire1 As String
+            Get
+                Return CType(GetValue("FactureDestinataire1"), String)
+            End Get
+            Set(value As String)
+                SetValue("FactureDestinataire1", value)
+            End Set
+        End Property
+
+        Public Property FactureDestinataire2 As String
+            Get
+                Return CType(GetValue("FactureDestinataire2"), String)
+            End Get
+            Set(value As String)
+                SetValue("FactureDestinataire2", value)
+            End Set
+        End Property
+
+        Public Property FactureComplementAdresse As String
+            Get
+                Return CType(GetValue("FactureComplementAdresse"), String)
+            End Get
+            Set(value As String)
+                SetValue("FactureComplementAdresse", value)
+            End Set
+        End Property
+
+        Public Property FactureAdresseVoie As String
+            Get
+                Return CType(GetValue("FactureAdresseVoie"), String)
+            End Get
+            Set(value As String)
+                SetValue("FactureAdresseVoie", value)
+            End Set
+        End Property
+
+        Public Property FactureDistributionSpeciale As String
+            Get
+                Return CType(GetValue("FactureDistributionSpeciale"), String)
+            End Get
+            Set(value As String)
+                SetValue("FactureDistributionSpeciale", value)
+            End Set
+        End Property
+
+        Public Property FactureCodePostal As String
+            Get
+                Return CType(GetValue("FactureCodePostal"), String)
+            End Get
+            Set(value As String)
+                SetValue("FactureCodePostal", value)
+            End Set
+        End Property
+
+        Public Property FactureCommune As String
+            Get
+                Return CType(GetValue("FactureCommune"), String)
+            End Get
+            Set(value As String)
+                SetValue("FactureCommune", value)
+            End Set
+        End Property
+
+        Public Property FacturePays As String
+            Get
+                Return CType(GetValue("FacturePays"), String)
+            End Get
+            Set(value As String)
+                SetValue("FacturePays", value)
+            End Set
+        End Property
+
+        Public Property CategorieCL As String
+            Get
+                Return CType(GetValue("CategorieCL"), String)
+            End Get
+            Set(value As String)
+                SetValue("CategorieCL", value)
+            End Set
+        End Property
+
+        Public Property SectionCL As String
+            Get
+                Return CType(GetValue("SectionCL"), String)
+            End Get
+            Set(value As String)
+                SetValue("SectionCL", value)
+            End Set
+        End Property
+
+        Public Property AdherentInternet As Boolean
+            Get
+                Return CType(GetValue("AdherentInternet"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AdherentInternet", value)
+            End Set
+        End Property
+
+        Public Property DateEditionLivreBovin As Date
+            Get
+                Return CType(GetValue("DateEditionLivreBovin"), Date)
+            End Get
+            Set(value As Date)
+                SetValue("DateEditionLivreBovin", value)
+            End Set
+        End Property
+
+        Public Property NombreBovins As Decimal
+            Get
+                Return CType(GetValue("NombreBovins"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("NombreBovins", value)
+            End Set
+        End Property
+
+        Public Property NombrePagesLivreBovins As Byte
+            Get
+                Return CType(GetValue("NombrePagesLivreBovins"), Byte)
+            End Get
+            Set(value As Byte)
+                SetValue("NombrePagesLivreBovins", value)
+            End Set
+        End Property
+
+        Public Property NombreMouvementPapier As Integer
+            Get
+                Return CType(GetValue("NombreMouvementPapier"), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue("NombreMouvementPapier", value)
+            End Set
+        End Property
+
+        Public Property NombreMouvementElectronique As Integer
+            Get
+                Return CType(GetValue("NombreMouvementElectronique"), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue("NombreMouvementElectronique", value)
+            End Set
+        End Property
+
+        Public Property NombreMouvementIgnore As Integer
+            Get
+                Return CType(GetValue("NombreMouvementIgnore"), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue("NombreMouvementIgnore", value)
+            End Set
+        End Property
+
+        Public Property NombreTotalN98 As Integer
+            Get
+                Return CType(GetValue("NombreTotalN98"), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue("NombreTotalN98", value)
+            End Set
+        End Property
+
+        Public Property UbeVache As Decimal
+            Get
+                Return CType(GetValue("UbeVache"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("UbeVache", value)
+            End Set
+        End Property
+
+        Public Property UbeAutreBovins As Decimal
+            Get
+                Return CType(GetValue("UbeAutreBovins"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("UbeAutreBovins", value)
+            End Set
+        End Property
+
+        Public Property AvecCvoBovins As Boolean
+            Get
+                Return CType(GetValue("AvecCvoBovins"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecCvoBovins", value)
+            End Set
+        End Property
+
+        Public Property AnneeRecensementOC As Integer?
+            Get
+                Return CType(GetValue("AnneeRecensementOC"), Integer?)
+            End Get
+            Set(value As Integer?)
+                SetValue("AnneeRecensementOC", value)
+            End Set
+        End Property
+
+        Public Property OvinsLaitReproducteurs As Decimal
+            Get
+                Return CType(GetValue("OvinsLaitReproducteurs"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("OvinsLaitReproducteurs", value)
+            End Set
+        End Property
+
+        Public Property OvinsViandeReproducteurs As Decimal
+            Get
+                Return CType(GetValue("OvinsViandeReproducteurs"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("OvinsViandeReproducteurs", value)
+            End Set
+        End Property
+
+        Public Property OvinsLaitNesAnneePassee As Decimal
+            Get
+                Return CType(GetValue("OvinsLaitNesAnneePassee"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("OvinsLaitNesAnneePassee", value)
+            End Set
+        End Property
+
+        Public Property OvinsViandeNesAnneePassee As Decimal
+            Get
+                Return CType(GetValue("OvinsViandeNesAnneePassee"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("OvinsViandeNesAnneePassee", value)
+            End Set
+        End Property
+
+        Public Property OvinsEngraissesAnneePassee As Decimal
+            Get
+                Return CType(GetValue("OvinsEngraissesAnneePassee"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("OvinsEngraissesAnneePassee", value)
+            End Set
+        End Property
+
+        Public Property CaprinsLaitReproducteurs As Decimal
+            Get
+                Return CType(GetValue("CaprinsLaitReproducteurs"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("CaprinsLaitReproducteurs", value)
+            End Set
+        End Property
+
+        Public Property CaprinsViandeReproducteurs As Decimal
+            Get
+                Return CType(GetValue("CaprinsViandeReproducteurs"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("CaprinsViandeReproducteurs", value)
+            End Set
+        End Property
+
+        Public Property CaprinsLaitNesAnneePassee As Decimal
+            Get
+                Return CType(GetValue("CaprinsLaitNesAnneePassee"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("CaprinsLaitNesAnneePassee", value)
+            End Set
+        End Property
+
+        Public Property CaprinsViandeNesAnneePassee As Decimal
+            Get
+                Return CType(GetValue("CaprinsViandeNesAnneePassee"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("CaprinsViandeNesAnneePassee", value)
+            End Set
+        End Property
+
+        Public Property CaprinsEngraissesAnneePassee As Decimal
+            Get
+                Return CType(GetValue("CaprinsEngraissesAnneePassee"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("CaprinsEngraissesAnneePassee", value)
+            End Set
+        End Property
+
+        Public Property AvecCvoOvins As Boolean
+            Get
+                Return CType(GetValue("AvecCvoOvins"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecCvoOvins", value)
+            End Set
+        End Property
+
+        Public Property AvecCvoCaprins As Boolean
+            Get
+                Return CType(GetValue("AvecCvoCaprins"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecCvoCaprins", value)
+            End Set
+        End Property
+
+        Public Property AvecForfaitCvoOC As Boolean
+            Get
+                Return CType(GetValue("AvecForfaitCvoOC"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecForfaitCvoOC", value)
+            End Set
+        End Property
+
+        Public Property AvecNewForfaitCvoOC As Boolean
+            Get
+                Return CType(GetValue("AvecNewForfaitCvoOC"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecNewForfaitCvoOC", value)
+            End Set
+        End Property
+
+        Public Property AvecPartFmseOC As Boolean
+            Get
+                Return CType(GetValue("AvecPartFmseOC"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecPartFmseOC", value)
+            End Set
+        End Property
+
+        Public Property AvecPartGdsOC As Boolean
+            Get
+                Return CType(GetValue("AvecPartGdsOC"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecPartGdsOC", value)
+            End Set
+        End Property
+
+        Public Property AvecPartAsdaVerte As Boolean
+            Get
+                Return CType(GetValue("AvecPartAsdaVerte"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecPartAsdaVerte", value)
+            End Set
+        End Property
+
+        Public Property AvecPartAsdaJaune As Boolean
+            Get
+                Return CType(GetValue("AvecPartAsdaJaune"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecPartAsdaJaune", value)
+            End Set
+        End Property
+
+        Public Property AvecPartAsdaVerteJaune As Boolean
+            Get
+                Return CType(GetValue("AvecPartAsdaVerteJaune"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecPartAsdaVerteJaune", value)
+            End Set
+        End Property
+
+        Public Property EstAbonneEstElevageBovin As Boolean
+            Get
+                Return CType(GetValue("EstAbonneEstElevageBovin"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("EstAbonneEstElevageBovin", value)
+            End Set
+        End Property
+
+        Public Property EstAbonneEstElevageOvin As Boolean
+            Get
+                Return CType(GetValue("EstAbonneEstElevageOvin"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("EstAbonneEstElevageOvin", value)
+            End Set
+        End Property
+
+        Public Property EstAbonneSiteNeutreBovin As Boolean
+            Get
+                Return CType(GetValue("EstAbonneSiteNeutreBovin"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("EstAbonneSiteNeutreBovin", value)
+            End Set
+        End Property
+
+        Public Property EstAbonneSiteNeutreOvin As Boolean
+            Get
+                Return CType(GetValue("EstAbonneSiteNeutreOvin"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("EstAbonneSiteNeutreOvin", value)
+            End Set
+        End Property
+
+        Public Property EstAbonneFtp As Boolean
+            Get
+                Return CType(GetValue("EstAbonneFtp"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("EstAbonneFtp", value)
+            End Set
+        End Property
+
+        Public Property AvecAbonnementNotifElectronique As Boolean
+            Get
+                Return CType(GetValue("AvecAbonnementNotifElectronique"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecAbonnementNotifElectronique", value)
+            End Set
+        End Property
+
+        Public Property NombreVeauxCPB As Short
+            Get
+                Return CType(GetValue("NombreVeauxCPB"), Short)
+            End Get
+            Set(value As Short)
+                SetValue("NombreVeauxCPB", value)
+            End Set
+        End Property
+
+        Public Property AvecFactVeauxCPB As Boolean
+            Get
+                Return CType(GetValue("AvecFactVeauxCPB"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecFactVeauxCPB", value)
+            End Set
+        End Property
+
+        Public Property AvecDocumentCirculationOC As Boolean
+            Get
+                Return CType(GetValue("AvecDocumentCirculationOC"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecDocumentCirculationOC", value)
+            End Set
+        End Property
+
+        Public Property NombreDocumentCirculationOC As Integer
+            Get
+                Return CType(GetValue("NombreDocumentCirculationOC"), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue("NombreDocumentCirculationOC", value)
+            End Set
+        End Property
+
+        Public Property NombreCaisseCoupDurVolaille As Decimal
+            Get
+                Return CType(GetValue("NombreCaisseCoupDurVolaille"), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue("NombreCaisseCoupDurVolaille", value)
+            End Set
+        End Property
+
+        Public Property AvecCaisseCoupDurVolaille As Boolean
+            Get
+                Return CType(GetValue("AvecCaisseCoupDurVolaille"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecCaisseCoupDurVolaille", value)
+            End Set
+        End Property
+
+        Public Property NombreBouclesN98 As Short
+            Get
+                Return CType(GetValue("NombreBouclesN98"), Short)
+            End Get
+            Set(value As Short)
+                SetValue("NombreBouclesN98", value)
+            End Set
+        End Property
+
+        Public Property NombreBouclesN10Hdx As Short
+            Get
+                Return CType(GetValue("NombreBouclesN10Hdx"), Short)
+            End Get
+            Set(value As Short)
+                SetValue("NombreBouclesN10Hdx", value)
+            End Set
+        End Property
+
+        Public Property NombreBouclesN10Fdx As Short
+            Get
+                Return CType(GetValue("NombreBouclesN10Fdx"), Short)
+            End Get
+            Set(value As Short)
+                SetValue("NombreBouclesN10Fdx", value)
+            End Set
+        End Property
+
+        Public Property NombreBouclesR2Conv As Short
+            Get
+                Return CType(GetValue("NombreBouclesR2Conv"), Short)
+            End Get
+            Set(value As Short)
+                SetValue("NombreBouclesR2Conv", value)
+            End Set
+        End Property
+
+        Public Property NombreBouclesR2Hdx As Short
+            Get
+                Return CType(GetValue("NombreBouclesR2Hdx"), Short)
+            End Get
+            Set(value As Short)
+                SetValue("NombreBouclesR2Hdx", value)
+            End Set
+        End Property
+
+        Public Property NombreBouclesR2Fdx As Short
+            Get
+                Return CType(GetValue("NombreBouclesR2Fdx"), Short)
+            End Get
+            Set(value As Short)
+                SetValue("NombreBouclesR2Fdx", value)
+            End Set
+        End Property
+
+        Public Property AvecFactBouclesNaissanceBovins As Boolean
+            Get
+                Return CType(GetValue("AvecFactBouclesNaissanceBovins"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecFactBouclesNaissanceBovins", value)
+            End Set
+        End Property
+
+        Public Property AvecFactBouclesN98 As Boolean
+            Get
+                Return CType(GetValue("AvecFactBouclesN98"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecFactBouclesN98", value)
+            End Set
+        End Property
+
+        Public Property AvecFactBouclesN10 As Boolean
+            Get
+                Return CType(GetValue("AvecFactBouclesN10"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecFactBouclesN10", value)
+            End Set
+        End Property
+
+        Public Property AvecFactBouclesR2 As Boolean
+            Get
+                Return CType(GetValue("AvecFactBouclesR2"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecFactBouclesR2", value)
+            End Set
+        End Property
+
+        Public Property AvecFactBouclesR2Conv As Boolean
+            Get
+                Return CType(GetValue("AvecFactBouclesR2Conv"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecFactBouclesR2Conv", value)
+            End Set
+        End Property
+
+        Public Property AvecFactBouclesR2Elec As Boolean
+            Get
+                Return CType(GetValue("AvecFactBouclesR2Elec"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue("AvecFactBouclesR2Elec", value)
+            End Set
+        End Property
+
+        Public Property IdBordereauTransDetteAtm As Integer?
+            Get
+                Return CType(GetValue("IdBordereauTransDetteAtm"), Integer?)
+            End Get
+            Set(value As Integer?)
+                SetValue("IdBordereauTransDetteAtm", value)
+            End Set
+        End Property
+
+        Public Property MontantCvoRetireHT As Decimal?
+            Get
+                Return CType(GetValue("MontantCvoRetireHT"), Decimal?)
+            End Get
+            Set(value As Decimal?)
+                SetValue("MontantCvoRetireHT", value)
+            End Set
+        End Property
+
+#Region " Holder, type, organisme, invoice "
+
+        ''' <summary>The holder billed: its number and kind.</summary>
+        Public Property NumeroTiers As NumeroTiers
+            Get
+                Dim numero As String = CStr(GetValue("NumeroTiers"))
+                If String.IsNullOrEmpty(numero) Then Return Nothing
+                Return New NumeroTiers(numero, CType(CInt(GetValue("TypeTiers")), TypeTiersEnum))
+            End Get
+            Set(value As NumeroTiers)
+                SetValue("NumeroTiers", value?.Numero)
+                If value IsNot Nothing Then SetValue("TypeTiers", CInt(value.TypeTiers))
+                _Tiers = Nothing
+            End Set
+        End Property
+
+        ''' <summary>The holder's number, as the lists show it.</summary>
+        Public ReadOnly Property IdentifiantTiers As String
+            Get
+                Return CStr(GetValue("NumeroTiers"))
+            End Get
+        End Property
+
+        ''' <summary>The herd billed (loaded on first use), or Nothing when the EDE does not know it.</summary>
+        Public ReadOnly Property Tiers As Cheptel
+            Get
+                If _Tiers Is Nothing Then _Tiers = Cheptel.Load(IdentifiantTiers)
+                Return _Tiers
+            End Get
+        End Property
+
+        Public ReadOnly Property TypeCotisation As TypeCotisation
+            Get
+                If _TypeCotisation Is Nothing Then _TypeCotisation = TypeCotisation.Load(IdTypeCotisation)
+                Return _TypeCotisation
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleTypeCotisation As String
+            Get
+                Return TypeCotisation?.Libelle
+            End Get
+        End Property
+
+        Public ReadOnly Property Organisme As Organisme
+            Get
+                Return Organisme.GetOrganisme(CodeOrganisme)
+            End Get
+        End Property
+
+        Public ReadOnly Property CodeEspece As String
+            Get
+                Return TypeCotisation?.CodeEspece
+            End Get
+        End Property
+
+        Public ReadOnly Property Campagne As Integer
+            Get
+                Return If(TypeCotisation Is Nothing, Annee, TypeCotisation.Campagne)
+            End Get
+        End Property
+
+        ''' <summary>The year on two digits ("05"), as the rules by organisme compare it.</summary>
+        Public ReadOnly Property CodeAnnee As String
+            Get
+                Return (Annee Mod 100).ToString("00")
+            End Get
+        End Property
+
+        ''' <summary>The APCA follow-up period the cattle count is averaged on: the year before the campaign.</summary>
+        Public ReadOnly Property PeriodeSuiviApca As String
+            Get
+                Return (Campagne - 1).ToString()
+            End Get
+        End Property
+
+        ''' <summary>The invoice that bills the fee (loaded on first use), or Nothing before it is billed.</summary>
+        Public ReadOnly Property Facture As Facture
+            Get
+                If _Facture Is Nothing AndAlso IdCotisation <> 0 Then _Facture = Facture.LoadCotisation(IdCotisation)
+                Return _Facture
+            End Get
+        End Property
+
+        ''' <summary>The editions of the fee's invoice.</summary>
+        Public ReadOnly Property Editions As List(Of EditHistoViewFact)
+            Get
+                Return If(Facture Is Nothing, New List(Of EditHistoViewFact), Facture.Editions)
+            End Get
+        End Property
+
+        Public ReadOnly Property HasEditionAvisPrelevement As Boolean
+            Get
+                Return Editions.Any(Function(e) e.Modele.Code = ModeleEdition.AvisPrelevement)
+            End Get
+        End Property
+
+        ''' <summary>The mail-merge of the fee's documents (cheque anomaly letter, title detail).</summary>
+        Public ReadOnly Property ModeleBonCotisation As Object
+            Get
+                If _ModeleBonCotisation Is Nothing Then _ModeleBonCotisation = New PublipostageBonCotisation(Annee)
+                Return _ModeleBonCotisation
+            End Get
+        End Property
+
+#End Region
+
+#Region " States "
+
+        Public ReadOnly Property IsReadOnly As Boolean
+            Get
+                Return DataState = DataState.Deleted
+            End Get
+        End Property
+
+        ''' <summary>The fee may be changed; the program keeps no rights by organisme.</summary>
+        Public ReadOnly Property IsAllowedModification As Boolean
+            Get
+                Return True
+            End Get
+        End Property
+
+        Public ReadOnly Property EstFacture As Boolean
+            Get
+                Return TypeFacture = "F"
+            End Get
+        End Property
+
+        Public ReadOnly Property EstPrelevement As Boolean
+            Get
+                Return TypeFacture = "P"
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleTypeFacture As String
+            Get
+                Return If(EstPrelevement, "Prélèvement", "Facture")
+            End Get
+        End Property
+
+        Public ReadOnly Property FactureRestePayer As Decimal
+            Get
+                Return If(Facture Is Nothing, TotalTtc, Facture.RestePayer)
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleStatutPaiement As String
+            Get
+                If FactureAnnule Then Return "Annulée"
+                If FactureRestePayer = 0 Then Return "Payée"
+                Return "Reste à payer : " & FactureRestePayer.ToString("C2")
+            End Get
+        End Property
+
+#End Region
+
+#Region " CVO "
+
+        Public ReadOnly Property HasCvoRetiree As Boolean
+            Get
+                Return MontantCvoRetireHT.HasValue
+            End Get
+        End Property
+
+        Public ReadOnly Property HasDetteCvoTransfereAtm As Boolean
+            Get
+                Return IdBordereauTransDetteAtm.HasValue
+            End Get
+        End Property
+
+        ''' <summary>The debt-transfer slip the CVO debt went on, or Nothing.</summary>
+        Public ReadOnly Property BordereauTransDetteAtm As BordereauTransDetteAtm
+            Get
+                If Not HasDetteCvoTransfereAtm Then Return Nothing
+                Return New BordereauTransDetteAtm With {.IdBordereauTransDetteAtm = IdBordereauTransDetteAtm.Value, .HasEnvois = Lire(
+                    "SELECT COUNT(*) FROM BordereauTransDetteAtmEnvoi WHERE IdBordereauTransDetteAtm = @Id", New SqlParameter("@Id", IdBordereauTransDetteAtm.Value)).Rows(0)(0) > 0}
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleInfoCvoRetiree As String
+            Get
+                Return "La C.V.O de cette cotisation a été retirée."
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleInfoMontantCvoRetiree As String
+            Get
+                Return "Montant C.V.O retiré : " & MontantCvoRetireHT.GetValueOrDefault.ToString("C2") & " HT"
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleInfoTransfertDetteAtm As String
+            Get
+                Return "La dette C.V.O de cette cotisation a été transférée à l'A.T.M (bordereau n°" & IdBordereauTransDetteAtm.GetValueOrDefault & ")."
+            End Get
+        End Property
+
+        ''' <summary>The CVO articles of the fee (bovine, sheep, goat, poultry).</summary>
+        Private ReadOnly Property ArticlesCvo As IEnumerable(Of CotisationArticle)
+            Get
+                Return ArticlesTous.Values.Where(Function(a) a.EstCvo)
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleInfoMontantHorsCvo As String
+            Get
+                Return "Montant hors C.V.O : " & (TotalTtc - ArticlesCvo.Sum(Function(a) a.ReelTtc)).ToString("C2") & " TTC"
+            End Get
+        End Property
+
+        ''' <summary>Why the CVO may not be transferred, or Nothing when it may.</summary>
+        Public ReadOnly Property MotifRefusScinderCvo As String
+            Get
+                If FactureAnnule Then Return "La cotisation est annulée."
+                If HasCvoRetiree OrElse HasDetteCvoTransfereAtm Then Return "La C.V.O a déjà été retirée ou transférée."
+                If Not ArticlesCvo.Any(Function(a) a.ReelHT > 0) Then Return "La cotisation ne porte aucune C.V.O."
+                If FactureRestePayer <= 0 Then Return "La cotisation est payée."
+                Return Nothing
+            End Get
+        End Property
+
+        Public ReadOnly Property CanScinderCvo As Boolean
+            Get
+                Return MotifRefusScinderCvo Is Nothing
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Transfers the unpaid CVO debt to the ATM: the fee is put on the open debt-transfer slip of its
+        ''' organisme and campaign (a new one when there is none) and saved.
+        ''' </summary>
+        Public Function ScinderCvo() As Boolean
+            If Not CanScinderCvo Then Return False
+            Dim cvo As CotisationArticle() = ArticlesCvo.ToArray()
+            Using w = NewLordarenDataWorker.NewInstance
+                Dim t As DataTable = w.GetDataTable(Nothing, CommandType.Text,
+                    "SELECT IdBordereauTransDetteAtm FROM BordereauTransDetteAtm WHERE CodeOrganisme = @Org AND Campagne = @Campagne AND DateValidation IS NULL",
+                    New SqlParameter("@Org", CodeOrganisme), New SqlParameter("@Campagne", Campagne))
+                If t.Rows.Count = 0 Then
+                    t = w.GetDataTable(Nothing, CommandType.Text,
+                        "INSERT INTO BordereauTransDetteAtm (CodeOrganisme, AnneeComptable, Campagne, NumeroOrdre, DateCreation) " &
+                        "SELECT @Org, YEAR(CURDATE()), @Campagne, COALESCE(MAX(NumeroOrdre), 0) + 1, CURDATE() FROM BordereauTransDetteAtm WHERE CodeOrganisme = @Org; SELECT LAST_INSERT_ID()",
+                        New SqlParameter("@Org", CodeOrganisme), New SqlParameter("@Campagne", Campagne))
+                End If
+                Dim idBordereau As Integer = CInt(t.Rows(0)(0))
+                w.ExecuteNonQuery(CommandType.Text,
+                    "INSERT INTO BilanCvoCotisation (IdTypeCotisation, CodeOrganisme, NumeroOrdre, NumeroTiers, Destinataire, Commune, HasTitre, CvoUbe, CvoHT, CvoTVA, IdBordereauTransDetteAtm) " &
+                    "VALUES (@Type, @Org, @Id, @Tiers, @Dest, @Commune, @Titre, @Ube, @HT, @TVA, @Bordereau)",
+                    New SqlParameter("@Type", IdTypeCotisation), New SqlParameter("@Org", CodeOrganisme), New SqlParameter("@Id", IdCotisation),
+                    New SqlParameter("@Tiers", IdentifiantTiers), New SqlParameter("@Dest", If(FactureDestinataire1, "")), New SqlParameter("@Commune", If(FactureCommune, "")),
+                    New SqlParameter("@Titre", Facture IsNot Nothing AndAlso Facture.HasTitre), New SqlParameter("@Ube", cvo.Sum(Function(a) a.Quantite)),
+                    New SqlParameter("@HT", cvo.Sum(Function(a) a.ReelHT)), New SqlParameter("@TVA", cvo.Sum(Function(a) a.ReelTva)), New SqlParameter("@Bordereau", idBordereau))
+                IdBordereauTransDetteAtm = idBordereau
+            End Using
+            Return SaveToDatabase()
+        End Function
+
+        ''' <summary>The CVO the bovine UBE give (article CVOB).</summary>
+        Public ReadOnly Property CvoBovin As Montant
+            Get
+                Return If(ArticlesTous.ContainsKey("CVOB"), ArticlesTous("CVOB").Net, New Montant(0, 0))
+            End Get
+        End Property
+
+        ''' <summary>The flat CVO of the fee's species (unit price of article FIBF or FIOC).</summary>
+        Public ReadOnly Property MontantCvoForfaitHT As Decimal
+            Get
+                For Each code As String In {"FIBF", "FIOC"}
+                    If ArticlesTous.ContainsKey(code) Then Return ArticlesTous(code).PrixUnitaire
+                Next
+                Return 0
+            End Get
+        End Property
+
+        ''' <summary>The sheep and goat CVO the census would give, at the unit prices of articles CVOO and CVOC.</summary>
+        Public ReadOnly Property SimulationCvoOvinCaprinHT As Decimal
+            Get
+                Dim prix = Function(code As String) If(ArticlesTous.ContainsKey(code), ArticlesTous(code).PrixUnitaire, 0D)
+                Return Math.Round(UbeTotalOvins * prix("CVOO") + UbeTotalCaprins * prix("CVOC"), 2)
+            End Get
+        End Property
+
+        Public ReadOnly Property ValeurUbeOvinRepro As Decimal = UbeReproducteurOC
+        Public ReadOnly Property ValeurUbeOvinEngrais As Decimal = UbeEngraisseOC
+        Public ReadOnly Property ValeurUbeCaprinRepro As Decimal = UbeReproducteurOC
+        Public ReadOnly Property ValeurUbeCaprinEngrais As Decimal = UbeEngraisseOC
+
+        Public ReadOnly Property TotalOvinsReproducteurs As Decimal
+            Get
+                Return OvinsLaitReproducteurs + OvinsViandeReproducteurs
+            End Get
+        End Property
+
+        Public ReadOnly Property TotalCaprinsReproducteurs As Decimal
+            Get
+                Return CaprinsLaitReproducteurs + CaprinsViandeReproducteurs
+            End Get
+        End Property
+
+        Public ReadOnly Property TotalReproducteurs As Decimal
+            Get
+                Return TotalOvinsReproducteurs + TotalCaprinsReproducteurs
+            End Get
+        End Property
+
+        Public ReadOnly Property UbeOvinsReproducteurs As Decimal
+            Get
+                Return TotalOvinsReproducteurs * ValeurUbeOvinRepro
+            End Get
+        End Property
+
+        Public ReadOnly Property UbeOvinsEngraissement As Decimal
+            Get
+                Return OvinsEngraissesAnneePassee * ValeurUbeOvinEngrais
+            End Get
+        End Property
+
+        Public ReadOnly Property UbeCaprinsReproducteurs As Decimal
+            Get
+                Return TotalCaprinsReproducteurs * ValeurUbeCaprinRepro
+            End Get
+        End Property
+
+        Public ReadOnly Property UbeCaprinsEngraissement As Decimal
+            Get
+                Return CaprinsEngraissesAnneePassee * ValeurUbeCaprinEngrais
+            End Get
+        End Property
+
+        Public ReadOnly Property UbeTotalOvins As Decimal
+            Get
+                Return UbeOvinsReproducteurs + UbeOvinsEngraissement
+            End Get
+        End Property
+
+        Public ReadOnly Property UbeTotalCaprins As Decimal
+            Get
+                Return UbeCaprinsReproducteurs + UbeCaprinsEngraissement
+            End Get
+        End Property
+
+        Public ReadOnly Property UbeTotalBovins As Decimal
+            Get
+                Return UbeVache + UbeAutreBovins
+            End Get
+        End Property
+
+#End Region
+
+#Region " Ear tags "
+
+        Public ReadOnly Property NombreBouclesN10 As Short
+            Get
+                Return NombreBouclesN10Hdx + NombreBouclesN10Fdx
+            End Get
+        End Property
+
+        Public ReadOnly Property NombreBouclesNaissanceBovins As Short
+            Get
+                Return NombreBouclesN98 + NombreBouclesN10
+            End Get
+        End Property
+
+        Public ReadOnly Property NombreBouclesR2Elec As Short
+            Get
+                Return NombreBouclesR2Hdx + NombreBouclesR2Fdx
+            End Get
+        End Property
+
+        Public ReadOnly Property NombreBouclesR2 As Short
+            Get
+                Return NombreBouclesR2Conv + NombreBouclesR2Elec
+            End Get
+        End Property
+
+#End Region
+
+#Region " Articles and totals "
+
+        ''' <summary>The fee's articles by counting mode (loaded on first use).</summary>
+        Public ReadOnly Property ArticlesTous As CotisationArticleCollection
+            Get
+                If _Articles Is Nothing Then
+                    _Articles = CotisationArticleCollection.Load(Me)
+                End If
+                Return _Articles
+            End Get
+        End Property
+
+        ''' <summary>The poultry placements the fee counts (loaded on first use).</summary>
+        Public ReadOnly Property DetailVolailles As DetailCotisationVolailleCollection
+            Get
+                If _DetailVolailles Is Nothing Then _DetailVolailles = DetailCotisationVolailleCollection.Load(IdCotisation)
+                Return _DetailVolailles
+            End Get
+        End Property
+
+        Public ReadOnly Property TotalHt As Decimal
+            Get
+                Return ArticlesTous.Values.Sum(Function(a) a.ReelHT)
+            End Get
+        End Property
+
+        Public ReadOnly Property TotalTva As Decimal
+            Get
+                Return ArticlesTous.Values.Sum(Function(a) a.ReelTva)
+            End Get
+        End Property
+
+        Public ReadOnly Property TotalTtc As Decimal
+            Get
+                Return TotalHt + TotalTva
+            End Get
+        End Property
+
+        Public ReadOnly Property NombreArticles As Integer
+            Get
+                Return ArticlesTous.Values.Count(Function(a) a.AFacturer)
+            End Get
+        End Property
+
+        ''' <summary>The number each article is billed for, from the fee's figures.</summary>
+        Friend Function QuantiteArticle(code As String) As Decimal
+            Dim si = Function(avec As Boolean, n As Decimal) If(avec, n, 0D)
+            Select Case code
+                Case "LB", "LBHC", "LBCL", "LBAS", "LBGD", "LBFD", "LBCS", "LBC2", "LBRE", "SQ", "SQAS", "SQGD", "SQFD", "SQCS", "SQC2", "SQGA", "SQFM", "SQCD", "SQRE" : Return NombreBovins
+                Case "SQAV" : Return si(AvecPartAsdaVerte, NombreBovins)
+                Case "SQAJ" : Return si(AvecPartAsdaJaune, NombreBovins)
+                Case "SQAX" : Return si(AvecPartAsdaVerteJaune, NombreBovins)
+                Case "SMVT" : Return NombreMouvementPapier
+                Case "REBO", "REMI" : Return NombreTotalN98
+                Case "CVOB" : Return si(AvecCvoBovins, UbeTotalBovins)
+                Case "CVOO" : Return si(AvecCvoOvins, UbeTotalOvins)
+                Case "CIOR" : Return si(AvecCvoOvins, UbeOvinsReproducteurs)
+                Case "CIOE" : Return si(AvecCvoOvins, UbeOvinsEngraissement)
+                Case "CVOC" : Return si(AvecCvoCaprins, UbeTotalCaprins)
+                Case "CICR" : Return si(AvecCvoCaprins, UbeCaprinsReproducteurs)
+                Case "CICE" : Return si(AvecCvoCaprins, UbeCaprinsEngraissement)
+                Case "FIOC" : Return si(AvecForfaitCvoOC OrElse AvecNewForfaitCvoOC, 1)
+                Case "FIBF" : Return si(Not AvecCvoBovins, 1)
+                Case "FIEL" : Return si(AvecAbonnementNotifElectronique, 1)
+                Case "VXCP" : Return si(AvecFactVeauxCPB, NombreVeauxCPB)
+                Case "DOOC" : Return si(AvecDocumentCirculationOC, NombreDocumentCirculationOC)
+                Case "CDVO" : Return si(AvecCaisseCoupDurVolaille, NombreCaisseCoupDurVolaille)
+                Case "OCFM" : Return si(AvecPartFmseOC, TotalReproducteurs)
+                Case "OCGD" : Return si(AvecPartGdsOC, TotalReproducteurs)
+                Case "BNAI" : Return si(AvecFactBouclesNaissanceBovins, NombreBouclesNaissanceBovins)
+                Case "BN98" : Return si(AvecFactBouclesN98, NombreBouclesN98)
+                Case "BN10" : Return si(AvecFactBouclesN10, NombreBouclesN10)
+                Case "N10H" : Return si(AvecFactBouclesN10, NombreBouclesN10Hdx)
+                Case "N10F" : Return si(AvecFactBouclesN10, NombreBouclesN10Fdx)
+                Case "BREB" : Return si(AvecFactBouclesR2, NombreBouclesR2)
+                Case "BR2C" : Return si(AvecFactBouclesR2Conv, NombreBouclesR2Conv)
+                Case "BR2E" : Return si(AvecFactBouclesR2Elec, NombreBouclesR2Elec)
+                Case "R2EH" : Return si(AvecFactBouclesR2Elec, NombreBouclesR2Hdx)
+                Case "R2EF" : Return si(AvecFactBouclesR2Elec, NombreBouclesR2Fdx)
+                Case Else : Return 1
+            End Select
+        End Function
+
+        ''' <summary>An article was ticked or unticked for billing.</summary>
+        Friend Sub ArticleModifie()
+            MarkModified("Articles")
+        End Sub
+
+        ''' <summary>Counts each article again from the fee's figures.</summary>
+        Public Sub RegenererArticles()
+            For Each a As CotisationArticle In ArticlesTous.Values
+                a.Quantite = QuantiteArticle(a.CodeModeDecompte)
+            Next
+            MarkModified("Articles")
+        End Sub
+
+        ''' <summary>The totals follow the articles, counted again from the figures.</summary>
+        Public Sub RecalculTotaux()
+            RegenererArticles()
+        End Sub
+
+        ''' <summary>
+        ''' Bills the fee by direct debit when the holder has an authorisation of the fee's organisme
+        ''' active on the value date (table AutorisationPrelevement), by invoice otherwise; with
+        ''' <paramref name="garderPrelevement"/> a fee already debited stays so.
+        ''' </summary>
+        Public Sub DeterminerPrelevementAuto(garderPrelevement As Boolean)
+            If garderPrelevement AndAlso EstPrelevement Then Return
+            Dim actives As Integer = CInt(Lire("SELECT COUNT(*) FROM AutorisationPrelevement WHERE NumeroTiers = @Tiers AND CodeOrganisme = @Org AND DateDebut <= @Date AND (DateFin IS NULL OR DateFin >= @Date)",
+                                               New SqlParameter("@Tiers", IdentifiantTiers), New SqlParameter("@Org", CodeOrganisme), New SqlParameter("@Date", DateValeur)).Rows(0)(0))
+            TypeFacture = If(actives > 0, "P", "F")
+        End Sub
+
+        ''' <summary>The fee's invoice takes the fee's total and the billed party again.</summary>
+        Public Sub RegenererFacture()
+            If Facture Is Nothing Then Return
+            Using w = NewLordarenDataWorker.NewInstance
+                w.ExecuteNonQuery(CommandType.Text, "UPDATE Facture SET MontantTotal = @Total, Annule = @Annule WHERE IdFacture = @Id",
+                                  New SqlParameter("@Total", TotalTtc), New SqlParameter("@Annule", FactureAnnule), New SqlParameter("@Id", Facture.IdFacture))
+            End Using
+            _Facture = Nothing
+        End Sub
+
+#End Region
+
+#Region " Database "
+
+        Private Shared Function Lire(sql As String, ParamArray parameters As SqlParameter()) As DataTable
+            Using w = NewLordarenDataWorker.NewInstance
+                Return w.GetDataTable(Nothing, CommandType.Text, sql, parameters)
+            End Using
+        End Function
+
+        ''' <summary>A fee read from a row of table Cotisation.</summary>
+        Friend Shared Function FromRow(r As DataRow) As Cotisation
+            Dim c As New Cotisation With {.IdCotisation = CInt(r("IdCotisation"))}
+            c.Lire(r)
+            Return c
+        End Function
+
+        Private Sub Lire(r As DataRow)
+            _Valeurs.Clear()
+            For Each col As String In Colonnes
+                _Valeurs(col) = If(IsDBNull(r(col)), Nothing, r(col))
+            Next
+            _Articles = Nothing
+            _DetailVolailles = Nothing
+            _TypeCotisation = Nothing
+            _Tiers = Nothing
+            _Facture = Nothing
+            MarkLoaded()
+        End Sub
+
+        ''' <summary>The fee of number <paramref name="id"/>, or Nothing.</summary>
+        Public Shared Function GetCotisation(id As Integer) As Cotisation
+            Dim t As DataTable = Lire("SELECT * FROM Cotisation WHERE IdCotisation = @Id", New SqlParameter("@Id", id))
+            Return If(t.Rows.Count = 0, Nothing, FromRow(t.Rows(0)))
+        End Function
+
+        ''' <summary>Reads the fee again from the database; unsaved changes are lost.</summary>
+        Public Sub Reload()
+            Dim t As DataTable = Lire("SELECT * FROM Cotisation WHERE IdCotisation = @Id", New SqlParameter("@Id", IdCotisation))
+            If t.Rows.Count > 0 Then Lire(t.Rows(0))
+        End Sub
+
+        ''' <summary>A copy to work on: changes to it leave this one untouched until saved.</summary>
+        Public Function Copy() As Cotisation
+            Dim c As New Cotisation With {.IdCotisation = IdCotisation, .ObjectId = ObjectId, .ModeSpecial = ModeSpecial, .Selected = Selected}
+            c._Valeurs = New Dictionary(Of String, Object)(_Valeurs)
+            c.CopyDataState(Me)
+            Return c
+        End Function
+
+        Private Function Parametres() As SqlParameter()
+            Return Colonnes.Select(Function(col)
+                                       Dim v As Object = GetValue(col)
+                                       If TypeOf v Is Date AndAlso CDate(v) = Date.MinValue Then v = Nothing
+                                       Return New SqlParameter("@" & col, If(v, DBNull.Value))
+                                   End Function).Concat({New SqlParameter("@IdCotisation", IdCotisation)}).ToArray()
+        End Function
+
+        Protected Overrides Sub Insert()
+            Using w = NewLordarenDataWorker.NewInstance
+                IdCotisation = CInt(w.GetDataTable(Nothing, CommandType.Text,
+                    "INSERT INTO Cotisation (" & String.Join(", ", Colonnes) & ") VALUES (" & String.Join(", ", Colonnes.Select(Function(c) "@" & c)) & "); SELECT LAST_INSERT_ID()",
+                    Parametres()).Rows(0)(0))
+            End Using
+            If _Articles IsNot Nothing Then _Articles.SaveToDatabase(Me)
+        End Sub
+
+        Protected Overrides Sub Update()
+            RegenererArticles()
+            Using w = NewLordarenDataWorker.NewInstance
+                w.ExecuteNonQuery(CommandType.Text, "UPDATE Cotisation SET " & String.Join(", ", Colonnes.Select(Function(c) c & " = @" & c)) & " WHERE IdCotisation = @IdCotisation", Parametres())
+            End Using
+            ArticlesTous.SaveToDatabase(Me)
+            RegenererFacture()
+        End Sub
+
+        Protected Overrides Sub DeleteFromDatabase()
+            Using w = NewLordarenDataWorker.NewInstance
+                For Each table As String In {"CotisationArticle", "DetailCotisationVolaille", "Cotisation"}
+                    w.ExecuteNonQuery(CommandType.Text, "DELETE FROM " & table & " WHERE IdCotisation = @Id", New SqlParameter("@Id", IdCotisation))
+                Next
+            End Using
+        End Sub
+
+#End Region
+
+    End Class
+
+    ''' <summary>An amount before tax, with its tax.</summary>
+    Public Class Montant
+        Public Sub New(ht As Decimal, tva As Decimal)
+            Me.HT = ht
+            Me.Tva = tva
+        End Sub
+        Public ReadOnly Property HT As Decimal
+        Public ReadOnly Property Tva As Decimal
+        Public ReadOnly Property Ttc As Decimal
+            Get
+                Return HT + Tva
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>Tells a fee's lists what a form did to it.</summary>
+    Public Class CotisationUpdatedEventArgs
+        Inherits EventArgs
+        Public Sub New(cotisation As Cotisation, action As ActionRealiseSurObjet)
+            CurrentCotisation = cotisation
+            Me.Action = action
+        End Sub
+        Public ReadOnly Property CurrentCotisation As Cotisation
+        Public ReadOnly Property Action As ActionRealiseSurObjet
     End Class
 
 End Namespace
