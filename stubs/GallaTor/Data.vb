@@ -69,7 +69,7 @@ Namespace GallaTor.Data
         Public ReadOnly Property Count As Integer
     End Class
 
-    ''' <summary>An object that reports the steps of its data work (a data worker, a process).</summary>
+    ''' <summary>Something that reports the steps of its data work (a form connects to it to show them).</summary>
     Public Interface IDataProcessingSource
         Event DataProcessing As EventHandler(Of DataProcessingEventArgs)
     End Interface

@@ -24,11 +24,6 @@ Namespace GallaTor.Extensions
             Return String.Format(Globalization.CultureInfo.InvariantCulture, format, args)
         End Function
 
-        ''' <summary>String.Format with the current culture.</summary>
-        <Extension>
-        Public Function ToFormat(format As String, ParamArray args As Object()) As String
-            Return String.Format(format, args)
-        End Function
 
     End Module
 

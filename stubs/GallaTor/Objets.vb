@@ -169,13 +169,10 @@ Namespace GallaTor.Objets.Core
     ''' <summary>What was done to an object, as told to the lists that show it.</summary>
     Public Enum ActionRealiseSurObjet
         None
-        Aucune = None
         Creation
         Create = Creation
         MiseAJour
         Update = MiseAJour
-        Updated = MiseAJour
-        Modification = MiseAJour
         Suppression
         Delete = Suppression
         Aucune = None

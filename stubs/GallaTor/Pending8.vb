@@ -60,6 +60,13 @@ Namespace GallaTor.Objets.Core
             Return _LockKey
         End Function
 
+        ''' <summary>LockDataStateValue under the name some callers give it.</summary>
+        Public ReadOnly Property LockDateStateValue As Guid
+            Get
+                Return LockDataStateValue()
+            End Get
+        End Property
+
         Public Sub UnlockDataStateValue(key As Guid)
             If key = _LockKey Then _LockKey = Guid.Empty
         End Sub

@@ -13,6 +13,8 @@ Namespace Facturation.Editions
     Public Class PublipostageCotisation
         Implements IBasePublipostage, IEditionRelance
 
+        Public Event DataProcessing As EventHandler(Of GallaTor.Data.DataProcessingEventArgs) Implements GallaTor.Data.IDataProcessingSource.DataProcessing
+
         Private ReadOnly _Modele As ModeleEdition
         Private ReadOnly _Annee As Integer
         Private ReadOnly _Elements As New List(Of Facture)
@@ -32,13 +34,18 @@ Namespace Facturation.Editions
 
         ''' <summary>Prints the letter of each invoice added and records the editions.</summary>
         Public Sub Print()
-            Imprimer(_Modele, _Elements, True)
+            Print(False)
+        End Sub
+
+        ''' <summary>Prints the letter of each invoice added and records the editions, or only shows them when <paramref name="apercu"/>.</summary>
+        Public Sub Print(apercu As Boolean) Implements IBasePublipostage.Print
+            Imprimer(_Modele, _Elements, Not apercu, apercu)
             _Elements.Clear()
         End Sub
 
         Public Sub Reedition(edition As Object) Implements IBasePublipostage.Reedition
             Dim e As EditHistoViewFact = DirectCast(edition, EditHistoViewFact)
-            Imprimer(e.Modele, {e.Facture}, False)
+            Imprimer(e.Modele, {e.Facture}, False, False)
         End Sub
 
         Public Sub AjouterElementRelance(edition As Object) Implements IEditionRelance.AjouterElementRelance
@@ -46,11 +53,11 @@ Namespace Facturation.Editions
         End Sub
 
         Public Sub PrintRelance() Implements IBasePublipostage.PrintRelance
-            Imprimer(ModeleEdition.GetModele(ModeleEdition.Relance), _Relances, True)
+            Imprimer(ModeleEdition.GetModele(ModeleEdition.Relance), _Relances, True, False)
             _Relances.Clear()
         End Sub
 
-        Private Sub Imprimer(modele As ModeleEdition, factures As IEnumerable(Of Facture), enregistrer As Boolean)
+        Private Sub Imprimer(modele As ModeleEdition, factures As IEnumerable(Of Facture), enregistrer As Boolean, apercu As Boolean)
             Dim pages As New Queue(Of Facture)(factures)
             If pages.Count = 0 Then Return
             Using doc As New PrintDocument
@@ -60,7 +67,15 @@ Namespace Facturation.Editions
                                               Dessiner(e.Graphics, modele, pages.Dequeue())
                                               e.HasMorePages = pages.Count > 0
                                           End Sub
-                doc.Print()
+                RaiseEvent DataProcessing(Me, New GallaTor.Data.BeginExecQueryEventArgs(doc.DocumentName))
+                If apercu Then
+                    Using d As New PrintPreviewDialog With {.Document = doc}
+                        d.ShowDialog()
+                    End Using
+                Else
+                    doc.Print()
+                End If
+                RaiseEvent DataProcessing(Me, New GallaTor.Data.EndLoadDataEventArgs(doc.DocumentName, pages.Count))
             End Using
             If Not enregistrer Then Return
             For Each f As Facture In factures

@@ -18,7 +18,27 @@ Namespace Facturation.Objets
         Inherits UpdatableDataEntity
 
         ''' <summary>The columns of table Cotisation besides its key, each a property of the same name.</summary>
-        Private Shared ReadOnly Colonnes As String() = "IdTypeCotisation", "NumeroTiers", "TypeTiers", "CodeOrganisme", "Annee", "TypeFacture", "DateValeur", "CotisationValidee", "FactureAnnule", "DateAnnulation", "UtilisateurAnnulation", "MotifAnnulation", "FactureDestinataire1", "FactureDestinataire2", "FactureComplementAdresse", "FactureAdresseVoie", "FactureDistributionSpeciale", "FactureCodePostal", "FactureCommune", "FacturePays", "CategorieCL", "SectionCL", "AdherentInternet", "DateEditionLivreBovin", "NombreBovins", "NombrePagesLivreBovins", "NombreMouvementPapier", "NombreMouvementElectronique", "NombreMouvementIgnore", "NombreTotalN98", "UbeVache", "UbeAutreBovins", "AvecCvoBovins", "AnneeRecensementOC", "OvinsLaitReproducteurs", "OvinsViandeReproducteurs", "OvinsLaitNesAnneePassee", "OvinsViandeNesAnneePassee", "OvinsEngraissesAnneePassee", "CaprinsLaitReproducteurs", "CaprinsViandeReproducteurs", "CaprinsLaitNesAnneePassee", "CaprinsViandeNesAnneePassee", "CaprinsEngraissesAnneePassee", "AvecCvoOvins", "AvecCvoCaprins", "AvecForfaitCvoOC", "AvecNewForfaitCvoOC", "AvecPartFmseOC", "AvecPartGdsOC", "AvecPartAsdaVerte", "AvecPartAsdaJaune", "AvecPartAsdaVerteJaune", "EstAbonneEstElevageBovin", "EstAbonneEstElevageOvin", "EstAbonneSiteNeutreBovin", "EstAbonneSiteNeutreOvin", "EstAbonneFtp", "AvecAbonnementNotifElectronique", "NombreVeauxCPB", "AvecFactVeauxCPB", "AvecDocumentCirculationOC", "NombreDocumentCirculationOC", "NombreCaisseCoupDurVolaille", "AvecCaisseCoupDurVolaille", "NombreBouclesN98", "NombreBouclesN10Hdx", "NombreBouclesN10Fdx", "NombreBouclesR2Conv", "NombreBouclesR2Hdx", "NombreBouclesR2Fdx", "AvecFactBouclesNaissanceBovins", "AvecFactBouclesN98", "AvecFactBouclesN10", "AvecFactBouclesR2", "AvecFactBouclesR2Conv", "AvecFactBouclesR2Elec", "IdBordereauTransDetteAtm", "MontantCvoRetireHT"
+        Private Shared ReadOnly Colonnes As String() = {
+            "IdTypeCotisation", "NumeroTiers", "TypeTiers", "CodeOrganisme", "Annee", "TypeFacture",
+            "DateValeur", "CotisationValidee", "FactureAnnule", "DateAnnulation", "UtilisateurAnnulation",
+            "MotifAnnulation", "FactureDestinataire1", "FactureDestinataire2", "FactureComplementAdresse",
+            "FactureAdresseVoie", "FactureDistributionSpeciale", "FactureCodePostal", "FactureCommune",
+            "FacturePays", "CategorieCL", "SectionCL", "AdherentInternet", "DateEditionLivreBovin",
+            "NombreBovins", "NombrePagesLivreBovins", "NombreMouvementPapier", "NombreMouvementElectronique",
+            "NombreMouvementIgnore", "NombreTotalN98", "UbeVache", "UbeAutreBovins", "AvecCvoBovins",
+            "AnneeRecensementOC", "OvinsLaitReproducteurs", "OvinsViandeReproducteurs",
+            "OvinsLaitNesAnneePassee", "OvinsViandeNesAnneePassee", "OvinsEngraissesAnneePassee",
+            "CaprinsLaitReproducteurs", "CaprinsViandeReproducteurs", "CaprinsLaitNesAnneePassee",
+            "CaprinsViandeNesAnneePassee", "CaprinsEngraissesAnneePassee", "AvecCvoOvins", "AvecCvoCaprins",
+            "AvecForfaitCvoOC", "AvecNewForfaitCvoOC", "AvecPartFmseOC", "AvecPartGdsOC", "AvecPartAsdaVerte",
+            "AvecPartAsdaJaune", "AvecPartAsdaVerteJaune", "EstAbonneEstElevageBovin",
+            "EstAbonneEstElevageOvin", "EstAbonneSiteNeutreBovin", "EstAbonneSiteNeutreOvin", "EstAbonneFtp",
+            "AvecAbonnementNotifElectronique", "NombreVeauxCPB", "AvecFactVeauxCPB",
+            "AvecDocumentCirculationOC", "NombreDocumentCirculationOC", "NombreCaisseCoupDurVolaille",
+            "AvecCaisseCoupDurVolaille", "NombreBouclesN98", "NombreBouclesN10Hdx", "NombreBouclesN10Fdx",
+            "NombreBouclesR2Conv", "NombreBouclesR2Hdx", "NombreBouclesR2Fdx", "AvecFactBouclesNaissanceBovins",
+            "AvecFactBouclesN98", "AvecFactBouclesN10", "AvecFactBouclesR2", "AvecFactBouclesR2Conv",
+            "AvecFactBouclesR2Elec", "IdBordereauTransDetteAtm", "MontantCvoRetireHT"}
 
         ''' <summary>UBE of one animal: sheep or goat reproducer, fattened sheep or goat.</summary>
         Public Const UbeReproducteurOC As Decimal = 0.15D
@@ -1166,7 +1186,7 @@ Namespace Facturation.Objets
 
         Public ReadOnly Property NombreArticles As Integer
             Get
-                Return ArticlesTous.Values.Count(Function(a) a.AFacturer)
+                Return ArticlesTous.Values.Where(Function(a) a.AFacturer).Count()
             End Get
         End Property
 

@@ -98,10 +98,11 @@ Namespace Facturation.Objets
             Using w = NewLordarenDataWorker.NewInstance
                 For Each r As DataRow In w.GetDataTable(Nothing, CommandType.Text,
                         "SELECT * FROM CotisationArticle WHERE IdCotisation = @Id ORDER BY CodeModeDecompte", New SqlParameter("@Id", cot.IdCotisation)).Rows
-                    result.Add(New CotisationArticle With {
+                    Dim a As New CotisationArticle With {
                         .Parent = cot, .CodeModeDecompte = CStr(r("CodeModeDecompte")), .Libelle = CStr(r("Libelle")),
                         .Quantite = CDec(r("Quantite")), .PrixUnitaire = CDec(r("PrixUnitaire")), .TauxTva = CDec(r("TauxTva")),
-                        .TauxRemise = CDec(r("TauxRemise")), .Facultatif = CBool(r("Facultatif")), .AFacturer = CBool(r("AFacturer"))})
+                        .TauxRemise = CDec(r("TauxRemise")), .Facultatif = CBool(r("Facultatif")), .AFacturer = CBool(r("AFacturer"))}
+                    result.Add(a.CodeModeDecompte, a)
                 Next
             End Using
             Return result

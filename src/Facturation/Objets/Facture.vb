@@ -11,7 +11,7 @@ Namespace Facturation.Objets
     ''' An invoice of an organisme to a holder: its amounts, the title (the public accountant's
     ''' demand for payment) and what it bills: an order, a complement of cotisation, or its own lines.
     ''' </summary>
-    Public Class Facture
+    Partial Public Class Facture
 
         Public Property IdFacture As Integer
         Public Property IdTiers As Integer
@@ -116,7 +116,7 @@ Namespace Facturation.Objets
         ''' <summary>The cotisation that the invoice bills a complement of, or Nothing.</summary>
         Public ReadOnly Property ComplementCotisation As Cotisation
             Get
-                Return If(HasComplementCotisation, New Cotisation With {.IdCotisation = IdCotisation}, Nothing)
+                Return If(HasComplementCotisation, Cotisation.GetCotisation(IdCotisation), Nothing)
             End Get
         End Property
 

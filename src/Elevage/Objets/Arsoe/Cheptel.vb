@@ -10,6 +10,34 @@ Namespace Elevage.Objets.Arsoe
 
         Public Property NumeroCheptel As String
 
+        ''' <summary>The editions of the herd's cattle book.</summary>
+        Public ReadOnly Property EditionsArsoe As EditionsArsoe
+            Get
+                Return New EditionsArsoe(NumeroCheptel)
+            End Get
+        End Property
+
+        ''' <summary>How the herd's movements were notified, year by year.</summary>
+        Public ReadOnly Property StatsTypeNotification As StatsTypeNotification
+            Get
+                Return New StatsTypeNotification(NumeroCheptel)
+            End Get
+        End Property
+
+        ''' <summary>The address the herd's invoices are sent to (table AdresseCheptel, type F), or Nothing.</summary>
+        Public ReadOnly Property AdresseFacturation As InterServices.Objets.IAdresse
+            Get
+                Return InterServices.Objets.Adresse.Load(NewEdeDataWorker.NewInstance, NumeroCheptel, "F")
+            End Get
+        End Property
+
+        ''' <summary>The address the herd's mail is sent to (table AdresseCheptel, type C), or Nothing.</summary>
+        Public ReadOnly Property AdresseCourrier As InterServices.Objets.IAdresse
+            Get
+                Return InterServices.Objets.Adresse.Load(NewEdeDataWorker.NewInstance, NumeroCheptel, "C")
+            End Get
+        End Property
+
         Protected Overrides ReadOnly Property Numero As String
             Get
                 Return NumeroCheptel

@@ -56,6 +56,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
         Inherits IBaseForm
         Sub Init(cotis As Cotisation)
         Property LectureSeule As Boolean
+        Event CotisationUpdated As EventHandler(Of CotisationUpdatedEventArgs)
     End Interface
 
 End Namespace

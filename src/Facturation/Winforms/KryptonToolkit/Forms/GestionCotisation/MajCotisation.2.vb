@@ -54,7 +54,7 @@ Partial Public NotInheritable Class MajCotisation
         Me._ModeSpecial = False
 
         ' This throws before anything is assigned, so a null record leaves the form unbound.
-        ArgumentNullException.ThrowIfNull(cotis, NameOf(cotis))
+        If cotis Is Nothing Then Throw New ArgumentNullException(NameOf(cotis))
 
         ' The bindings and handlers below use the result of Copy, not the cotis instance the
         ' caller passed in.
