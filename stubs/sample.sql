@@ -240,3 +240,57 @@ INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, 
     (31, 2, 'CRAEL', 'COT', 2102, YEAR(CURDATE()), 'Cotisation bovine', 'Titrée', 62.40, 0, NULL, 0, 'T-02102', MAKEDATE(YEAR(CURDATE()), 20), 12),
     (32, 3, 'CRAEL', 'COT', 2103, YEAR(CURDATE()), 'Cotisation bovine', 'Titrée', 55.20, 30.00, LAST_DAY(CURDATE() - INTERVAL 1 MONTH) - INTERVAL 5 DAY, 0, 'T-02103', MAKEDATE(YEAR(CURDATE()), 20), 13),
     (33, 1, 'CRAEL', 'COT', 2104, YEAR(CURDATE()), 'Cotisation bovine', 'Annulée', 25.00, 0, NULL, 1, NULL, NULL, 14);
+-- Gestion cotisation: a bovine fee of EDE67 for the GAEC DU RIED (2026, figures of 2025), billed
+-- by an invoice with its bill printed; the herd's figures each reload button reads; a second fee
+-- not billed yet; the type of cotisation and its articles (until issue 8's types land).
+USE ede;
+
+INSERT INTO Cheptel (NumCheptel, Nom) VALUES ('FR67001001', 'GAEC DU RIED');
+INSERT INTO AdresseCheptel VALUES
+    ('FR67001001', 'F', 'GAEC DU RIED', 'M. et Mme SCHMITT', NULL, '3 rue des Prés', NULL, '67600', 'SELESTAT', 'FRANCE'),
+    ('FR67001001', 'C', 'GAEC DU RIED', NULL, 'Bâtiment B', '5 chemin du Moulin', 'BP 12', '67600', 'SELESTAT', 'FRANCE');
+INSERT INTO HistoArsoeEdit (NumCheptel, Annee, DateHeureEdition, NombreBovinsValide, NombrePages) VALUES
+    ('FR67001001', 2025, '2025-06-30 10:00:00', 78, 3), ('FR67001001', 2025, '2026-01-08 09:30:00', 85, 4);
+INSERT INTO StatTypeNotif VALUES ('FR67001001', 2025, 40, 110, 3);
+INSERT INTO Boucle (NumBoucle, NumCheptel, TypeBoucle, Technologie, DateLivraison, DatePose) VALUES
+    ('FR6700100201', 'FR67001001', '4', 'CONV', '2025-03-01', NULL),
+    ('FR6700100202', 'FR67001001', '4', 'CONV', '2025-03-01', NULL),
+    ('FR6700100203', 'FR67001001', '4', 'CONV', '2025-03-01', '2025-04-12'),
+    ('FR6700100204', 'FR67001001', '4', 'HDX', '2025-05-02', NULL),
+    ('FR6700100205', 'FR67001001', '4', 'HDX', '2025-05-02', NULL),
+    ('FR6700100206', 'FR67001001', '8', 'CONV', '2025-09-15', NULL);
+INSERT INTO ComplementCheptel VALUES ('FR67001001', 'FAIP_VXBOU', 'CRAEL', '2020-01-01', NULL);
+
+USE lordaren;
+
+INSERT INTO MIL_UBE VALUES (2025, 67, '67001001', 0, 0, 0, 0, 0, 0, 60.50, 22.25, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0);
+INSERT INTO AboNotifElec VALUES ('FR67001001', 'EEB', 'Est-Elevage bovins', '2024-01-01', NULL);
+INSERT INTO Utilisateur (Login, Nom, IsGallebexCalnovel) VALUES ('root', 'Administrateur', TRUE)
+    ON DUPLICATE KEY UPDATE IsGallebexCalnovel = TRUE;
+
+INSERT INTO TypeCotisation (IdTypeCotisation, Libelle, CodeEspece, CodeOrganisme, Annee, Campagne, DateRechercheActifOC, CodeDepartementSelection) VALUES
+    (1, 'Cotisation IPG bovins', 'BO', 'EDE67', 2026, 2026, '2025-12-31', '67');
+INSERT INTO TypeCotisationArticle VALUES
+    (1, 'LB', 'Cotisation IPG', 1.50, 0.20, 0), (1, 'CVOB', 'C.V.O bovins', 0.90, 0.20, 0),
+    (1, 'BNAI', 'Boucles de naissance', 0.25, 0.20, 0), (1, 'SMVT', 'Notifications papier', 0.40, 0.20, 0),
+    (1, 'FIEL', 'Forfait notification électronique', 12.00, 0.20, 1);
+
+INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, NumeroTiers, TypeTiers, CodeOrganisme, Annee, TypeFacture, DateValeur,
+                        FactureDestinataire1, FactureAdresseVoie, FactureCodePostal, FactureCommune, FacturePays,
+                        NombreBovins, NombreMouvementPapier, UbeVache, UbeAutreBovins, AvecCvoBovins, NombreBouclesN98) VALUES
+    (1, 1, 'FR67001001', 3, 'EDE67', 2026, 'F', '2026-01-01', 'GAEC DU RIED', '3 rue des Prés', '67600', 'SELESTAT', 'FRANCE',
+     80, 35, 55.00, 20.00, 1, 2),
+    (2, 1, 'FR68002002', 3, 'EDE67', 2026, 'F', '2026-01-01', 'EARL DES PRES', '8 rue Principale', '68000', 'COLMAR', 'FRANCE',
+     25, 0, 0, 0, 0, 0);
+INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva, Facultatif) VALUES
+    (1, 'LB', 'Cotisation IPG', 80, 1.50, 0.20, 0), (1, 'CVOB', 'C.V.O bovins', 75, 0.90, 0.20, 0),
+    (1, 'BNAI', 'Boucles de naissance', 0, 0.25, 0.20, 0), (1, 'SMVT', 'Notifications papier', 35, 0.40, 0.20, 0),
+    (1, 'FIEL', 'Forfait notification électronique', 1, 12.00, 0.20, 1),
+    (2, 'LB', 'Cotisation IPG', 25, 1.50, 0.20, 0), (2, 'CVOB', 'C.V.O bovins', 0, 0.90, 0.20, 0),
+    (2, 'BNAI', 'Boucles de naissance', 0, 0.25, 0.20, 0), (2, 'SMVT', 'Notifications papier', 0, 0.40, 0.20, 0),
+    (2, 'FIEL', 'Forfait notification électronique', 1, 12.00, 0.20, 1);
+INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye,
+                     Annule, NumeroTitre, DateTitre, IdCotisation) VALUES
+    (1, 'EDE67', 'IPG', 1501, 2026, 'Cotisation IPG bovins', 'Titrée', 256.20, 0, 0, 'T26-0200', '2026-02-15', 1);
+INSERT INTO EditionFacture (IdFacture, CodeModele, Rang, DateHeureEdition, Libelle)
+    SELECT IdFacture, 'BONC', 1, '2026-01-20 08:00:00', 'Bon de cotisation 2026' FROM Facture WHERE IdCotisation = 1;

@@ -410,6 +410,291 @@ CREATE TABLE EquarissageCommune (
     DateDebut       DATE       NOT NULL,
     DateFin         DATE       NULL,
     PRIMARY KEY (CodeInsee, DateDebut)
+-- Gestion cotisation: the yearly fees (ExtractCotisation, MajCotisation). On the EDE side, the
+-- figures a fee is counted from: cattle-book editions, notification statistics, ear tags delivered,
+-- sheep and goat censuses, APCA follow-up, ASDA status, circulation documents, CPB contracts, the
+-- herds' addresses and complements. On the program's side, the fee, its articles, its poultry
+-- details, the editions of its invoice, poultry placements, subscriptions, debit authorisations.
+-- ---------------------------------------------------------------------------------------------
+USE ede;
+
+CREATE TABLE HistoArsoeEdit (
+    IdEdit             INT         NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    NumCheptel         VARCHAR(12) NOT NULL,
+    Annee              INT         NOT NULL,
+    DateHeureEdition   DATETIME    NOT NULL,
+    NombreBovinsValide INT         NOT NULL,
+    NombrePages        INT         NOT NULL,
+    Provisoire         BOOLEAN     NOT NULL DEFAULT FALSE
+);
+
+CREATE TABLE StatTypeNotif (
+    NumCheptel         VARCHAR(12) NOT NULL,
+    Annee              INT         NOT NULL,
+    NombrePapier       INT         NOT NULL,
+    NombreElectronique INT         NOT NULL,
+    NombreIgnore       INT         NOT NULL,
+    PRIMARY KEY (NumCheptel, Annee)
+);
+
+-- TypeBoucle 4: birth (N98 conventional, N10 electronic), 8: re-tagging (R2); Technologie CONV, HDX
+-- or FDX; DatePose is null while the tag is not used.
+CREATE TABLE Boucle (
+    NumBoucle     VARCHAR(14) NOT NULL PRIMARY KEY,
+    NumCheptel    VARCHAR(12) NOT NULL,
+    TypeBoucle    CHAR(1)     NOT NULL,
+    Technologie   VARCHAR(4)  NOT NULL,
+    DateLivraison DATE        NOT NULL,
+    DatePose      DATE        NULL
+);
+
+CREATE TABLE RecensementOC (
+    NumCheptel                   VARCHAR(12) NOT NULL,
+    AnneeBdni                    INT         NOT NULL,
+    OvinsLaitReproducteurs       INT         NOT NULL DEFAULT 0,
+    OvinsViandeReproducteurs     INT         NOT NULL DEFAULT 0,
+    OvinsLaitAnneePassee         INT         NOT NULL DEFAULT 0,
+    OvinsViandeAnneePassee       INT         NOT NULL DEFAULT 0,
+    OvinsEngraissesAnneePassee   INT         NOT NULL DEFAULT 0,
+    CaprinsLaitReproducteurs     INT         NOT NULL DEFAULT 0,
+    CaprinsViandeReproducteurs   INT         NOT NULL DEFAULT 0,
+    CaprinsLaitAnneePassee       INT         NOT NULL DEFAULT 0,
+    CaprinsViandeAnneePassee     INT         NOT NULL DEFAULT 0,
+    CaprinsEngraissesAnneePassee INT         NOT NULL DEFAULT 0,
+    PRIMARY KEY (NumCheptel, AnneeBdni)
+);
+
+CREATE TABLE SuiviApca (
+    NumCheptel VARCHAR(12)   NOT NULL,
+    Periode    VARCHAR(10)   NOT NULL,
+    Code       VARCHAR(10)   NOT NULL,
+    Valeur     DECIMAL(10,2) NOT NULL,
+    PRIMARY KEY (NumCheptel, Periode, Code)
+);
+
+CREATE TABLE CheptelAsda (
+    NumCheptel VARCHAR(12) NOT NULL,
+    DateDebut  DATE        NOT NULL,
+    DateFin    DATE        NULL,
+    AsdaVerte  BOOLEAN     NOT NULL,
+    AsdaJaune  BOOLEAN     NOT NULL
+);
+
+-- Support P: paper, E: electronic.
+CREATE TABLE DocumentCircOC (
+    NumDocument  VARCHAR(20) NOT NULL PRIMARY KEY,
+    NumCheptel   VARCHAR(12) NOT NULL,
+    DateDocument DATE        NOT NULL,
+    Support      CHAR(1)     NOT NULL
+);
+
+CREATE TABLE ContratCpb (
+    NumCheptel       VARCHAR(12) NOT NULL,
+    CodeRace         VARCHAR(4)  NOT NULL,
+    DateDebutContrat DATE        NOT NULL,
+    DateFinContrat   DATE        NOT NULL
+);
+
+-- TypeAdresse F: billing, C: mail.
+CREATE TABLE AdresseCheptel (
+    NumCheptel           VARCHAR(12)  NOT NULL,
+    TypeAdresse          CHAR(1)      NOT NULL,
+    Destinataire1        VARCHAR(100) NULL,
+    Destinataire2        VARCHAR(100) NULL,
+    ComplementAdresse    VARCHAR(100) NULL,
+    AdresseVoie          VARCHAR(100) NULL,
+    DistributionSpeciale VARCHAR(100) NULL,
+    CodePostal           VARCHAR(10)  NULL,
+    Commune              VARCHAR(100) NULL,
+    Pays                 VARCHAR(50)  NULL,
+    PRIMARY KEY (NumCheptel, TypeAdresse)
+);
+
+CREATE TABLE ComplementCheptel (
+    NumCheptel     VARCHAR(12) NOT NULL,
+    CodeComplement VARCHAR(20) NOT NULL,
+    CodeOrganisme  VARCHAR(10) NOT NULL,
+    DateDebut      DATE        NOT NULL,
+    DateFin        DATE        NULL
+);
+
+USE lordaren;
+
+-- TypeTiers 3: a herd. TypeFacture F: invoice, P: direct debit.
+CREATE TABLE Cotisation (
+    IdCotisation                    INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdTypeCotisation                INT NOT NULL,
+    NumeroTiers                     VARCHAR(12) NOT NULL,
+    TypeTiers                       INT NOT NULL DEFAULT 1,
+    CodeOrganisme                   VARCHAR(10) NOT NULL,
+    Annee                           INT NOT NULL,
+    TypeFacture                     CHAR(1) NOT NULL DEFAULT 'F',
+    DateValeur                      DATE NOT NULL,
+    CotisationValidee               BOOL NOT NULL DEFAULT 0,
+    FactureAnnule                   BOOL NOT NULL DEFAULT 0,
+    DateAnnulation                  DATE NULL,
+    UtilisateurAnnulation           VARCHAR(50) NULL,
+    MotifAnnulation                 VARCHAR(200) NULL,
+    FactureDestinataire1            VARCHAR(100) NULL,
+    FactureDestinataire2            VARCHAR(100) NULL,
+    FactureComplementAdresse        VARCHAR(100) NULL,
+    FactureAdresseVoie              VARCHAR(100) NULL,
+    FactureDistributionSpeciale     VARCHAR(100) NULL,
+    FactureCodePostal               VARCHAR(10) NULL,
+    FactureCommune                  VARCHAR(100) NULL,
+    FacturePays                     VARCHAR(50) NULL,
+    CategorieCL                     VARCHAR(4) NULL,
+    SectionCL                       VARCHAR(20) NULL,
+    AdherentInternet                BOOL NOT NULL DEFAULT 0,
+    DateEditionLivreBovin           DATE NULL,
+    NombreBovins                    DECIMAL(10,2) NOT NULL DEFAULT 0,
+    NombrePagesLivreBovins          TINYINT UNSIGNED NOT NULL DEFAULT 0,
+    NombreMouvementPapier           INT NOT NULL DEFAULT 0,
+    NombreMouvementElectronique     INT NOT NULL DEFAULT 0,
+    NombreMouvementIgnore           INT NOT NULL DEFAULT 0,
+    NombreTotalN98                  INT NOT NULL DEFAULT 0,
+    UbeVache                        DECIMAL(10,2) NOT NULL DEFAULT 0,
+    UbeAutreBovins                  DECIMAL(10,2) NOT NULL DEFAULT 0,
+    AvecCvoBovins                   BOOL NOT NULL DEFAULT 0,
+    AnneeRecensementOC              INT NULL,
+    OvinsLaitReproducteurs          INT NOT NULL DEFAULT 0,
+    OvinsViandeReproducteurs        INT NOT NULL DEFAULT 0,
+    OvinsLaitNesAnneePassee         INT NOT NULL DEFAULT 0,
+    OvinsViandeNesAnneePassee       INT NOT NULL DEFAULT 0,
+    OvinsEngraissesAnneePassee      INT NOT NULL DEFAULT 0,
+    CaprinsLaitReproducteurs        INT NOT NULL DEFAULT 0,
+    CaprinsViandeReproducteurs      INT NOT NULL DEFAULT 0,
+    CaprinsLaitNesAnneePassee       INT NOT NULL DEFAULT 0,
+    CaprinsViandeNesAnneePassee     INT NOT NULL DEFAULT 0,
+    CaprinsEngraissesAnneePassee    INT NOT NULL DEFAULT 0,
+    AvecCvoOvins                    BOOL NOT NULL DEFAULT 0,
+    AvecCvoCaprins                  BOOL NOT NULL DEFAULT 0,
+    AvecForfaitCvoOC                BOOL NOT NULL DEFAULT 0,
+    AvecNewForfaitCvoOC             BOOL NOT NULL DEFAULT 0,
+    AvecPartFmseOC                  BOOL NOT NULL DEFAULT 0,
+    AvecPartGdsOC                   BOOL NOT NULL DEFAULT 0,
+    AvecPartAsdaVerte               BOOL NOT NULL DEFAULT 0,
+    AvecPartAsdaJaune               BOOL NOT NULL DEFAULT 0,
+    AvecPartAsdaVerteJaune          BOOL NOT NULL DEFAULT 0,
+    EstAbonneEstElevageBovin        BOOL NOT NULL DEFAULT 0,
+    EstAbonneEstElevageOvin         BOOL NOT NULL DEFAULT 0,
+    EstAbonneSiteNeutreBovin        BOOL NOT NULL DEFAULT 0,
+    EstAbonneSiteNeutreOvin         BOOL NOT NULL DEFAULT 0,
+    EstAbonneFtp                    BOOL NOT NULL DEFAULT 0,
+    AvecAbonnementNotifElectronique BOOL NOT NULL DEFAULT 0,
+    NombreVeauxCPB                  SMALLINT NOT NULL DEFAULT 0,
+    AvecFactVeauxCPB                BOOL NOT NULL DEFAULT 0,
+    AvecDocumentCirculationOC       BOOL NOT NULL DEFAULT 0,
+    NombreDocumentCirculationOC     INT NOT NULL DEFAULT 0,
+    NombreCaisseCoupDurVolaille     DECIMAL(10,3) NOT NULL DEFAULT 0,
+    AvecCaisseCoupDurVolaille       BOOL NOT NULL DEFAULT 0,
+    NombreBouclesN98                SMALLINT NOT NULL DEFAULT 0,
+    NombreBouclesN10Hdx             SMALLINT NOT NULL DEFAULT 0,
+    NombreBouclesN10Fdx             SMALLINT NOT NULL DEFAULT 0,
+    NombreBouclesR2Conv             SMALLINT NOT NULL DEFAULT 0,
+    NombreBouclesR2Hdx              SMALLINT NOT NULL DEFAULT 0,
+    NombreBouclesR2Fdx              SMALLINT NOT NULL DEFAULT 0,
+    AvecFactBouclesNaissanceBovins  BOOL NOT NULL DEFAULT 0,
+    AvecFactBouclesN98              BOOL NOT NULL DEFAULT 0,
+    AvecFactBouclesN10              BOOL NOT NULL DEFAULT 0,
+    AvecFactBouclesR2               BOOL NOT NULL DEFAULT 0,
+    AvecFactBouclesR2Conv           BOOL NOT NULL DEFAULT 0,
+    AvecFactBouclesR2Elec           BOOL NOT NULL DEFAULT 0,
+    IdBordereauTransDetteAtm        INT NULL,
+    MontantCvoRetireHT              DECIMAL(10,2) NULL
+);
+
+CREATE TABLE CotisationArticle (
+    IdCotisation     INT           NOT NULL,
+    CodeModeDecompte VARCHAR(4)    NOT NULL,
+    Libelle          VARCHAR(100)  NOT NULL,
+    Quantite         DECIMAL(10,2) NOT NULL DEFAULT 0,
+    PrixUnitaire     DECIMAL(10,4) NOT NULL,
+    TauxTva          DECIMAL(6,4)  NOT NULL,
+    TauxRemise       DECIMAL(6,4)  NOT NULL DEFAULT 0,
+    Facultatif       BOOLEAN       NOT NULL DEFAULT FALSE,
+    AFacturer        BOOLEAN       NOT NULL DEFAULT TRUE,
+    PRIMARY KEY (IdCotisation, CodeModeDecompte)
+);
+
+CREATE TABLE DetailCotisationVolaille (
+    IdDetail         INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdCotisation     INT           NOT NULL,
+    CodeTypeVolaille VARCHAR(10)   NOT NULL,
+    DateDebutPeriode DATE          NOT NULL,
+    DateFinPeriode   DATE          NOT NULL,
+    Quantite         DECIMAL(12,2) NOT NULL
+);
+
+CREATE TABLE CvoListeVolaille (
+    IdPlacement      INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    NumeroTiers      VARCHAR(12)   NOT NULL,
+    CodeTypeVolaille VARCHAR(10)   NOT NULL,
+    DateMiseEnPlace  DATE          NOT NULL,
+    Quantite         DECIMAL(12,2) NOT NULL
+);
+
+-- CodeModele BONC bill, RELA reminder, ANCH cheque anomaly letter, DTIT title detail, AVPR debit notice.
+CREATE TABLE EditionFacture (
+    IdEdition        INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdFacture        INT          NOT NULL,
+    CodeModele       VARCHAR(4)   NOT NULL,
+    Rang             INT          NOT NULL,
+    DateHeureEdition DATETIME     NOT NULL,
+    Libelle          VARCHAR(100) NULL,
+    CodeReponse      VARCHAR(10)  NULL
+);
+
+-- CodeService EEB / EEO: Est-Elevage bovine / ovine, SNB / SNO: neutral site, FTP: herd software.
+CREATE TABLE AboNotifElec (
+    NumeroTiers    VARCHAR(12)  NOT NULL,
+    CodeService    VARCHAR(4)   NOT NULL,
+    LibelleService VARCHAR(100) NOT NULL,
+    DateDebut      DATE         NOT NULL,
+    DateFin        DATE         NULL
+);
+
+CREATE TABLE AutorisationPrelevement (
+    NumeroTiers   VARCHAR(12) NOT NULL,
+    CodeOrganisme VARCHAR(10) NOT NULL,
+    DateDebut     DATE        NOT NULL,
+    DateFin       DATE        NULL
+);
+
+-- The users who may switch a fee to the special mode.
+CREATE TABLE IF NOT EXISTS Utilisateur (
+    Login      VARCHAR(50)  NOT NULL PRIMARY KEY,
+    Nom        VARCHAR(100) NOT NULL,
+    IsVelbeTro BOOLEAN      NOT NULL DEFAULT FALSE
+);
+ALTER TABLE Utilisateur ADD COLUMN IF NOT EXISTS IsGallebexCalnovel BOOLEAN NOT NULL DEFAULT FALSE;
+
+-- TEMPORARY (issue 8 writes the types of cotisation): what a fee reads of its type.
+CREATE TABLE TypeCotisation (
+    IdTypeCotisation             INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    Libelle                      VARCHAR(100) NOT NULL,
+    CodeEspece                   VARCHAR(2)   NOT NULL,
+    CodeOrganisme                VARCHAR(10)  NOT NULL,
+    Annee                        INT          NOT NULL,
+    Campagne                     INT          NOT NULL,
+    CodeModeSelection            VARCHAR(2)   NOT NULL DEFAULT 'LB',
+    NombreBovinsArrondi          BOOLEAN      NOT NULL DEFAULT FALSE,
+    OnlyActifsDateJourTraitement BOOLEAN      NOT NULL DEFAULT FALSE,
+    DateRechercheActifOC         DATE         NOT NULL,
+    CodeDepartementSelection     VARCHAR(2)   NOT NULL DEFAULT '68'
+);
+CREATE TABLE TypeCotisationArticle (
+    IdTypeCotisation INT           NOT NULL,
+    CodeModeDecompte VARCHAR(4)    NOT NULL,
+    Libelle          VARCHAR(100)  NOT NULL,
+    PrixUnitaire     DECIMAL(10,4) NOT NULL,
+    TauxTva          DECIMAL(6,4)  NOT NULL,
+    Facultatif       BOOLEAN       NOT NULL DEFAULT FALSE
+);
+CREATE TABLE TypeCotisationCoupDurVolaille (
+    IdTypeCotisation    INT          NOT NULL,
+    TypeVolaille        VARCHAR(10)  NOT NULL,
+    LibelleTypeVolaille VARCHAR(100) NOT NULL
 );
 
 -- ---------------------------------------------------------------------------------------------

@@ -5,6 +5,7 @@ Imports Lordaren.Core.Entities
 Imports Lordaren.Elevage.Objets.Arsoe
 Imports Lordaren.Facturation.Editions
 Imports Lordaren.InterServices.Objets
+Imports GallaTor.Data.SqlServer
 Imports Microsoft.Data.SqlClient
 
 Namespace Facturation.Objets
@@ -61,16 +62,22 @@ Namespace Facturation.Objets
             End Get
         End Property
 
-        Private Function GetValue(name As String) As Object
+        Private Function GetValeur(name As String) As Object
             Dim v As Object = Nothing
             _Valeurs.TryGetValue(name, v)
             Return v
         End Function
 
-        Private Sub SetValue(name As String, value As Object)
-            If Object.Equals(GetValue(name), value) Then Return
+        Private Sub SetValeur(name As String, value As Object)
+            If Object.Equals(GetValeur(name), value) Then Return
             _Valeurs(name) = value
-            MarkModified(name)
+            Modifie(name)
+        End Sub
+
+        ''' <summary>The fee changed: it is marked modified and the bound controls are told.</summary>
+        Private Sub Modifie(name As String)
+            MarkModified()
+            If RaisePropertyChangeEvents Then OnPropertyChanged(name)
         End Sub
 
         ''' <summary>The special mode (a passing holder): the address stays editable once validated. Not saved.</summary>
@@ -78,694 +85,694 @@ Namespace Facturation.Objets
 
         Public Property IdTypeCotisation As Integer
             Get
-                Return CType(GetValue("IdTypeCotisation"), Integer)
+                Return CType(GetValeur("IdTypeCotisation"), Integer)
             End Get
             Set(value As Integer)
-                SetValue("IdTypeCotisation", value)
+                SetValeur("IdTypeCotisation", value)
             End Set
         End Property
 
         Public Property CodeOrganisme As String
             Get
-                Return CType(GetValue("CodeOrganisme"), String)
+                Return CType(GetValeur("CodeOrganisme"), String)
             End Get
             Set(value As String)
-                SetValue("CodeOrganisme", value)
+                SetValeur("CodeOrganisme", value)
             End Set
         End Property
 
         Public Property Annee As Integer
             Get
-                Return CType(GetValue("Annee"), Integer)
+                Return CType(GetValeur("Annee"), Integer)
             End Get
             Set(value As Integer)
-                SetValue("Annee", value)
+                SetValeur("Annee", value)
             End Set
         End Property
 
         Public Property TypeFacture As String
             Get
-                Return CType(GetValue("TypeFacture"), String)
+                Return CType(GetValeur("TypeFacture"), String)
             End Get
             Set(value As String)
-                SetValue("TypeFacture", value)
+                SetValeur("TypeFacture", value)
             End Set
         End Property
 
         Public Property DateValeur As Date
             Get
-                Return CType(GetValue("DateValeur"), Date)
+                Return CType(GetValeur("DateValeur"), Date)
             End Get
             Set(value As Date)
-                SetValue("DateValeur", value)
+                SetValeur("DateValeur", value)
             End Set
         End Property
 
         Public Property CotisationValidee As Boolean
             Get
-                Return CType(GetValue("CotisationValidee"), Boolean)
+                Return CType(GetValeur("CotisationValidee"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("CotisationValidee", value)
+                SetValeur("CotisationValidee", value)
             End Set
         End Property
 
         Public Property FactureAnnule As Boolean
             Get
-                Return CType(GetValue("FactureAnnule"), Boolean)
+                Return CType(GetValeur("FactureAnnule"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("FactureAnnule", value)
+                SetValeur("FactureAnnule", value)
             End Set
         End Property
 
         Public Property DateAnnulation As Date
             Get
-                Return CType(GetValue("DateAnnulation"), Date)
+                Return CType(GetValeur("DateAnnulation"), Date)
             End Get
             Set(value As Date)
-                SetValue("DateAnnulation", value)
+                SetValeur("DateAnnulation", value)
             End Set
         End Property
 
         Public Property UtilisateurAnnulation As String
             Get
-                Return CType(GetValue("UtilisateurAnnulation"), String)
+                Return CType(GetValeur("UtilisateurAnnulation"), String)
             End Get
             Set(value As String)
-                SetValue("UtilisateurAnnulation", value)
+                SetValeur("UtilisateurAnnulation", value)
             End Set
         End Property
 
         Public Property MotifAnnulation As String
             Get
-                Return CType(GetValue("MotifAnnulation"), String)
+                Return CType(GetValeur("MotifAnnulation"), String)
             End Get
             Set(value As String)
-                SetValue("MotifAnnulation", value)
+                SetValeur("MotifAnnulation", value)
             End Set
         End Property
 
         Public Property FactureDestinataire1 As String
             Get
-                Return CType(GetValue("FactureDestinataire1"), String)
+                Return CType(GetValeur("FactureDestinataire1"), String)
             End Get
             Set(value As String)
-                SetValue("FactureDestinataire1", value)
+                SetValeur("FactureDestinataire1", value)
             End Set
         End Property
 
         Public Property FactureDestinataire2 As String
             Get
-                Return CType(GetValue("FactureDestinataire2"), String)
+                Return CType(GetValeur("FactureDestinataire2"), String)
             End Get
             Set(value As String)
-                SetValue("FactureDestinataire2", value)
+                SetValeur("FactureDestinataire2", value)
             End Set
         End Property
 
         Public Property FactureComplementAdresse As String
             Get
-                Return CType(GetValue("FactureComplementAdresse"), String)
+                Return CType(GetValeur("FactureComplementAdresse"), String)
             End Get
             Set(value As String)
-                SetValue("FactureComplementAdresse", value)
+                SetValeur("FactureComplementAdresse", value)
             End Set
         End Property
 
         Public Property FactureAdresseVoie As String
             Get
-                Return CType(GetValue("FactureAdresseVoie"), String)
+                Return CType(GetValeur("FactureAdresseVoie"), String)
             End Get
             Set(value As String)
-                SetValue("FactureAdresseVoie", value)
+                SetValeur("FactureAdresseVoie", value)
             End Set
         End Property
 
         Public Property FactureDistributionSpeciale As String
             Get
-                Return CType(GetValue("FactureDistributionSpeciale"), String)
+                Return CType(GetValeur("FactureDistributionSpeciale"), String)
             End Get
             Set(value As String)
-                SetValue("FactureDistributionSpeciale", value)
+                SetValeur("FactureDistributionSpeciale", value)
             End Set
         End Property
 
         Public Property FactureCodePostal As String
             Get
-                Return CType(GetValue("FactureCodePostal"), String)
+                Return CType(GetValeur("FactureCodePostal"), String)
             End Get
             Set(value As String)
-                SetValue("FactureCodePostal", value)
+                SetValeur("FactureCodePostal", value)
             End Set
         End Property
 
         Public Property FactureCommune As String
             Get
-                Return CType(GetValue("FactureCommune"), String)
+                Return CType(GetValeur("FactureCommune"), String)
             End Get
             Set(value As String)
-                SetValue("FactureCommune", value)
+                SetValeur("FactureCommune", value)
             End Set
         End Property
 
         Public Property FacturePays As String
             Get
-                Return CType(GetValue("FacturePays"), String)
+                Return CType(GetValeur("FacturePays"), String)
             End Get
             Set(value As String)
-                SetValue("FacturePays", value)
+                SetValeur("FacturePays", value)
             End Set
         End Property
 
         Public Property CategorieCL As String
             Get
-                Return CType(GetValue("CategorieCL"), String)
+                Return CType(GetValeur("CategorieCL"), String)
             End Get
             Set(value As String)
-                SetValue("CategorieCL", value)
+                SetValeur("CategorieCL", value)
             End Set
         End Property
 
         Public Property SectionCL As String
             Get
-                Return CType(GetValue("SectionCL"), String)
+                Return CType(GetValeur("SectionCL"), String)
             End Get
             Set(value As String)
-                SetValue("SectionCL", value)
+                SetValeur("SectionCL", value)
             End Set
         End Property
 
         Public Property AdherentInternet As Boolean
             Get
-                Return CType(GetValue("AdherentInternet"), Boolean)
+                Return CType(GetValeur("AdherentInternet"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AdherentInternet", value)
+                SetValeur("AdherentInternet", value)
             End Set
         End Property
 
         Public Property DateEditionLivreBovin As Date
             Get
-                Return CType(GetValue("DateEditionLivreBovin"), Date)
+                Return CType(GetValeur("DateEditionLivreBovin"), Date)
             End Get
             Set(value As Date)
-                SetValue("DateEditionLivreBovin", value)
+                SetValeur("DateEditionLivreBovin", value)
             End Set
         End Property
 
         Public Property NombreBovins As Decimal
             Get
-                Return CType(GetValue("NombreBovins"), Decimal)
+                Return CType(GetValeur("NombreBovins"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("NombreBovins", value)
+                SetValeur("NombreBovins", value)
             End Set
         End Property
 
         Public Property NombrePagesLivreBovins As Byte
             Get
-                Return CType(GetValue("NombrePagesLivreBovins"), Byte)
+                Return CType(GetValeur("NombrePagesLivreBovins"), Byte)
             End Get
             Set(value As Byte)
-                SetValue("NombrePagesLivreBovins", value)
+                SetValeur("NombrePagesLivreBovins", value)
             End Set
         End Property
 
         Public Property NombreMouvementPapier As Integer
             Get
-                Return CType(GetValue("NombreMouvementPapier"), Integer)
+                Return CType(GetValeur("NombreMouvementPapier"), Integer)
             End Get
             Set(value As Integer)
-                SetValue("NombreMouvementPapier", value)
+                SetValeur("NombreMouvementPapier", value)
             End Set
         End Property
 
         Public Property NombreMouvementElectronique As Integer
             Get
-                Return CType(GetValue("NombreMouvementElectronique"), Integer)
+                Return CType(GetValeur("NombreMouvementElectronique"), Integer)
             End Get
             Set(value As Integer)
-                SetValue("NombreMouvementElectronique", value)
+                SetValeur("NombreMouvementElectronique", value)
             End Set
         End Property
 
         Public Property NombreMouvementIgnore As Integer
             Get
-                Return CType(GetValue("NombreMouvementIgnore"), Integer)
+                Return CType(GetValeur("NombreMouvementIgnore"), Integer)
             End Get
             Set(value As Integer)
-                SetValue("NombreMouvementIgnore", value)
+                SetValeur("NombreMouvementIgnore", value)
             End Set
         End Property
 
         Public Property NombreTotalN98 As Integer
             Get
-                Return CType(GetValue("NombreTotalN98"), Integer)
+                Return CType(GetValeur("NombreTotalN98"), Integer)
             End Get
             Set(value As Integer)
-                SetValue("NombreTotalN98", value)
+                SetValeur("NombreTotalN98", value)
             End Set
         End Property
 
         Public Property UbeVache As Decimal
             Get
-                Return CType(GetValue("UbeVache"), Decimal)
+                Return CType(GetValeur("UbeVache"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("UbeVache", value)
+                SetValeur("UbeVache", value)
             End Set
         End Property
 
         Public Property UbeAutreBovins As Decimal
             Get
-                Return CType(GetValue("UbeAutreBovins"), Decimal)
+                Return CType(GetValeur("UbeAutreBovins"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("UbeAutreBovins", value)
+                SetValeur("UbeAutreBovins", value)
             End Set
         End Property
 
         Public Property AvecCvoBovins As Boolean
             Get
-                Return CType(GetValue("AvecCvoBovins"), Boolean)
+                Return CType(GetValeur("AvecCvoBovins"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecCvoBovins", value)
+                SetValeur("AvecCvoBovins", value)
             End Set
         End Property
 
         Public Property AnneeRecensementOC As Integer?
             Get
-                Return CType(GetValue("AnneeRecensementOC"), Integer?)
+                Return CType(GetValeur("AnneeRecensementOC"), Integer?)
             End Get
             Set(value As Integer?)
-                SetValue("AnneeRecensementOC", value)
+                SetValeur("AnneeRecensementOC", value)
             End Set
         End Property
 
         Public Property OvinsLaitReproducteurs As Decimal
             Get
-                Return CType(GetValue("OvinsLaitReproducteurs"), Decimal)
+                Return CType(GetValeur("OvinsLaitReproducteurs"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("OvinsLaitReproducteurs", value)
+                SetValeur("OvinsLaitReproducteurs", value)
             End Set
         End Property
 
         Public Property OvinsViandeReproducteurs As Decimal
             Get
-                Return CType(GetValue("OvinsViandeReproducteurs"), Decimal)
+                Return CType(GetValeur("OvinsViandeReproducteurs"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("OvinsViandeReproducteurs", value)
+                SetValeur("OvinsViandeReproducteurs", value)
             End Set
         End Property
 
         Public Property OvinsLaitNesAnneePassee As Decimal
             Get
-                Return CType(GetValue("OvinsLaitNesAnneePassee"), Decimal)
+                Return CType(GetValeur("OvinsLaitNesAnneePassee"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("OvinsLaitNesAnneePassee", value)
+                SetValeur("OvinsLaitNesAnneePassee", value)
             End Set
         End Property
 
         Public Property OvinsViandeNesAnneePassee As Decimal
             Get
-                Return CType(GetValue("OvinsViandeNesAnneePassee"), Decimal)
+                Return CType(GetValeur("OvinsViandeNesAnneePassee"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("OvinsViandeNesAnneePassee", value)
+                SetValeur("OvinsViandeNesAnneePassee", value)
             End Set
         End Property
 
         Public Property OvinsEngraissesAnneePassee As Decimal
             Get
-                Return CType(GetValue("OvinsEngraissesAnneePassee"), Decimal)
+                Return CType(GetValeur("OvinsEngraissesAnneePassee"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("OvinsEngraissesAnneePassee", value)
+                SetValeur("OvinsEngraissesAnneePassee", value)
             End Set
         End Property
 
         Public Property CaprinsLaitReproducteurs As Decimal
             Get
-                Return CType(GetValue("CaprinsLaitReproducteurs"), Decimal)
+                Return CType(GetValeur("CaprinsLaitReproducteurs"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("CaprinsLaitReproducteurs", value)
+                SetValeur("CaprinsLaitReproducteurs", value)
             End Set
         End Property
 
         Public Property CaprinsViandeReproducteurs As Decimal
             Get
-                Return CType(GetValue("CaprinsViandeReproducteurs"), Decimal)
+                Return CType(GetValeur("CaprinsViandeReproducteurs"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("CaprinsViandeReproducteurs", value)
+                SetValeur("CaprinsViandeReproducteurs", value)
             End Set
         End Property
 
         Public Property CaprinsLaitNesAnneePassee As Decimal
             Get
-                Return CType(GetValue("CaprinsLaitNesAnneePassee"), Decimal)
+                Return CType(GetValeur("CaprinsLaitNesAnneePassee"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("CaprinsLaitNesAnneePassee", value)
+                SetValeur("CaprinsLaitNesAnneePassee", value)
             End Set
         End Property
 
         Public Property CaprinsViandeNesAnneePassee As Decimal
             Get
-                Return CType(GetValue("CaprinsViandeNesAnneePassee"), Decimal)
+                Return CType(GetValeur("CaprinsViandeNesAnneePassee"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("CaprinsViandeNesAnneePassee", value)
+                SetValeur("CaprinsViandeNesAnneePassee", value)
             End Set
         End Property
 
         Public Property CaprinsEngraissesAnneePassee As Decimal
             Get
-                Return CType(GetValue("CaprinsEngraissesAnneePassee"), Decimal)
+                Return CType(GetValeur("CaprinsEngraissesAnneePassee"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("CaprinsEngraissesAnneePassee", value)
+                SetValeur("CaprinsEngraissesAnneePassee", value)
             End Set
         End Property
 
         Public Property AvecCvoOvins As Boolean
             Get
-                Return CType(GetValue("AvecCvoOvins"), Boolean)
+                Return CType(GetValeur("AvecCvoOvins"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecCvoOvins", value)
+                SetValeur("AvecCvoOvins", value)
             End Set
         End Property
 
         Public Property AvecCvoCaprins As Boolean
             Get
-                Return CType(GetValue("AvecCvoCaprins"), Boolean)
+                Return CType(GetValeur("AvecCvoCaprins"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecCvoCaprins", value)
+                SetValeur("AvecCvoCaprins", value)
             End Set
         End Property
 
         Public Property AvecForfaitCvoOC As Boolean
             Get
-                Return CType(GetValue("AvecForfaitCvoOC"), Boolean)
+                Return CType(GetValeur("AvecForfaitCvoOC"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecForfaitCvoOC", value)
+                SetValeur("AvecForfaitCvoOC", value)
             End Set
         End Property
 
         Public Property AvecNewForfaitCvoOC As Boolean
             Get
-                Return CType(GetValue("AvecNewForfaitCvoOC"), Boolean)
+                Return CType(GetValeur("AvecNewForfaitCvoOC"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecNewForfaitCvoOC", value)
+                SetValeur("AvecNewForfaitCvoOC", value)
             End Set
         End Property
 
         Public Property AvecPartFmseOC As Boolean
             Get
-                Return CType(GetValue("AvecPartFmseOC"), Boolean)
+                Return CType(GetValeur("AvecPartFmseOC"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecPartFmseOC", value)
+                SetValeur("AvecPartFmseOC", value)
             End Set
         End Property
 
         Public Property AvecPartGdsOC As Boolean
             Get
-                Return CType(GetValue("AvecPartGdsOC"), Boolean)
+                Return CType(GetValeur("AvecPartGdsOC"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecPartGdsOC", value)
+                SetValeur("AvecPartGdsOC", value)
             End Set
         End Property
 
         Public Property AvecPartAsdaVerte As Boolean
             Get
-                Return CType(GetValue("AvecPartAsdaVerte"), Boolean)
+                Return CType(GetValeur("AvecPartAsdaVerte"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecPartAsdaVerte", value)
+                SetValeur("AvecPartAsdaVerte", value)
             End Set
         End Property
 
         Public Property AvecPartAsdaJaune As Boolean
             Get
-                Return CType(GetValue("AvecPartAsdaJaune"), Boolean)
+                Return CType(GetValeur("AvecPartAsdaJaune"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecPartAsdaJaune", value)
+                SetValeur("AvecPartAsdaJaune", value)
             End Set
         End Property
 
         Public Property AvecPartAsdaVerteJaune As Boolean
             Get
-                Return CType(GetValue("AvecPartAsdaVerteJaune"), Boolean)
+                Return CType(GetValeur("AvecPartAsdaVerteJaune"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecPartAsdaVerteJaune", value)
+                SetValeur("AvecPartAsdaVerteJaune", value)
             End Set
         End Property
 
         Public Property EstAbonneEstElevageBovin As Boolean
             Get
-                Return CType(GetValue("EstAbonneEstElevageBovin"), Boolean)
+                Return CType(GetValeur("EstAbonneEstElevageBovin"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("EstAbonneEstElevageBovin", value)
+                SetValeur("EstAbonneEstElevageBovin", value)
             End Set
         End Property
 
         Public Property EstAbonneEstElevageOvin As Boolean
             Get
-                Return CType(GetValue("EstAbonneEstElevageOvin"), Boolean)
+                Return CType(GetValeur("EstAbonneEstElevageOvin"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("EstAbonneEstElevageOvin", value)
+                SetValeur("EstAbonneEstElevageOvin", value)
             End Set
         End Property
 
         Public Property EstAbonneSiteNeutreBovin As Boolean
             Get
-                Return CType(GetValue("EstAbonneSiteNeutreBovin"), Boolean)
+                Return CType(GetValeur("EstAbonneSiteNeutreBovin"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("EstAbonneSiteNeutreBovin", value)
+                SetValeur("EstAbonneSiteNeutreBovin", value)
             End Set
         End Property
 
         Public Property EstAbonneSiteNeutreOvin As Boolean
             Get
-                Return CType(GetValue("EstAbonneSiteNeutreOvin"), Boolean)
+                Return CType(GetValeur("EstAbonneSiteNeutreOvin"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("EstAbonneSiteNeutreOvin", value)
+                SetValeur("EstAbonneSiteNeutreOvin", value)
             End Set
         End Property
 
         Public Property EstAbonneFtp As Boolean
             Get
-                Return CType(GetValue("EstAbonneFtp"), Boolean)
+                Return CType(GetValeur("EstAbonneFtp"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("EstAbonneFtp", value)
+                SetValeur("EstAbonneFtp", value)
             End Set
         End Property
 
         Public Property AvecAbonnementNotifElectronique As Boolean
             Get
-                Return CType(GetValue("AvecAbonnementNotifElectronique"), Boolean)
+                Return CType(GetValeur("AvecAbonnementNotifElectronique"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecAbonnementNotifElectronique", value)
+                SetValeur("AvecAbonnementNotifElectronique", value)
             End Set
         End Property
 
         Public Property NombreVeauxCPB As Short
             Get
-                Return CType(GetValue("NombreVeauxCPB"), Short)
+                Return CType(GetValeur("NombreVeauxCPB"), Short)
             End Get
             Set(value As Short)
-                SetValue("NombreVeauxCPB", value)
+                SetValeur("NombreVeauxCPB", value)
             End Set
         End Property
 
         Public Property AvecFactVeauxCPB As Boolean
             Get
-                Return CType(GetValue("AvecFactVeauxCPB"), Boolean)
+                Return CType(GetValeur("AvecFactVeauxCPB"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecFactVeauxCPB", value)
+                SetValeur("AvecFactVeauxCPB", value)
             End Set
         End Property
 
         Public Property AvecDocumentCirculationOC As Boolean
             Get
-                Return CType(GetValue("AvecDocumentCirculationOC"), Boolean)
+                Return CType(GetValeur("AvecDocumentCirculationOC"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecDocumentCirculationOC", value)
+                SetValeur("AvecDocumentCirculationOC", value)
             End Set
         End Property
 
         Public Property NombreDocumentCirculationOC As Integer
             Get
-                Return CType(GetValue("NombreDocumentCirculationOC"), Integer)
+                Return CType(GetValeur("NombreDocumentCirculationOC"), Integer)
             End Get
             Set(value As Integer)
-                SetValue("NombreDocumentCirculationOC", value)
+                SetValeur("NombreDocumentCirculationOC", value)
             End Set
         End Property
 
         Public Property NombreCaisseCoupDurVolaille As Decimal
             Get
-                Return CType(GetValue("NombreCaisseCoupDurVolaille"), Decimal)
+                Return CType(GetValeur("NombreCaisseCoupDurVolaille"), Decimal)
             End Get
             Set(value As Decimal)
-                SetValue("NombreCaisseCoupDurVolaille", value)
+                SetValeur("NombreCaisseCoupDurVolaille", value)
             End Set
         End Property
 
         Public Property AvecCaisseCoupDurVolaille As Boolean
             Get
-                Return CType(GetValue("AvecCaisseCoupDurVolaille"), Boolean)
+                Return CType(GetValeur("AvecCaisseCoupDurVolaille"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecCaisseCoupDurVolaille", value)
+                SetValeur("AvecCaisseCoupDurVolaille", value)
             End Set
         End Property
 
         Public Property NombreBouclesN98 As Short
             Get
-                Return CType(GetValue("NombreBouclesN98"), Short)
+                Return CType(GetValeur("NombreBouclesN98"), Short)
             End Get
             Set(value As Short)
-                SetValue("NombreBouclesN98", value)
+                SetValeur("NombreBouclesN98", value)
             End Set
         End Property
 
         Public Property NombreBouclesN10Hdx As Short
             Get
-                Return CType(GetValue("NombreBouclesN10Hdx"), Short)
+                Return CType(GetValeur("NombreBouclesN10Hdx"), Short)
             End Get
             Set(value As Short)
-                SetValue("NombreBouclesN10Hdx", value)
+                SetValeur("NombreBouclesN10Hdx", value)
             End Set
         End Property
 
         Public Property NombreBouclesN10Fdx As Short
             Get
-                Return CType(GetValue("NombreBouclesN10Fdx"), Short)
+                Return CType(GetValeur("NombreBouclesN10Fdx"), Short)
             End Get
             Set(value As Short)
-                SetValue("NombreBouclesN10Fdx", value)
+                SetValeur("NombreBouclesN10Fdx", value)
             End Set
         End Property
 
         Public Property NombreBouclesR2Conv As Short
             Get
-                Return CType(GetValue("NombreBouclesR2Conv"), Short)
+                Return CType(GetValeur("NombreBouclesR2Conv"), Short)
             End Get
             Set(value As Short)
-                SetValue("NombreBouclesR2Conv", value)
+                SetValeur("NombreBouclesR2Conv", value)
             End Set
         End Property
 
         Public Property NombreBouclesR2Hdx As Short
             Get
-                Return CType(GetValue("NombreBouclesR2Hdx"), Short)
+                Return CType(GetValeur("NombreBouclesR2Hdx"), Short)
             End Get
             Set(value As Short)
-                SetValue("NombreBouclesR2Hdx", value)
+                SetValeur("NombreBouclesR2Hdx", value)
             End Set
         End Property
 
         Public Property NombreBouclesR2Fdx As Short
             Get
-                Return CType(GetValue("NombreBouclesR2Fdx"), Short)
+                Return CType(GetValeur("NombreBouclesR2Fdx"), Short)
             End Get
             Set(value As Short)
-                SetValue("NombreBouclesR2Fdx", value)
+                SetValeur("NombreBouclesR2Fdx", value)
             End Set
         End Property
 
         Public Property AvecFactBouclesNaissanceBovins As Boolean
             Get
-                Return CType(GetValue("AvecFactBouclesNaissanceBovins"), Boolean)
+                Return CType(GetValeur("AvecFactBouclesNaissanceBovins"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecFactBouclesNaissanceBovins", value)
+                SetValeur("AvecFactBouclesNaissanceBovins", value)
             End Set
         End Property
 
         Public Property AvecFactBouclesN98 As Boolean
             Get
-                Return CType(GetValue("AvecFactBouclesN98"), Boolean)
+                Return CType(GetValeur("AvecFactBouclesN98"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecFactBouclesN98", value)
+                SetValeur("AvecFactBouclesN98", value)
             End Set
         End Property
 
         Public Property AvecFactBouclesN10 As Boolean
             Get
-                Return CType(GetValue("AvecFactBouclesN10"), Boolean)
+                Return CType(GetValeur("AvecFactBouclesN10"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecFactBouclesN10", value)
+                SetValeur("AvecFactBouclesN10", value)
             End Set
         End Property
 
         Public Property AvecFactBouclesR2 As Boolean
             Get
-                Return CType(GetValue("AvecFactBouclesR2"), Boolean)
+                Return CType(GetValeur("AvecFactBouclesR2"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecFactBouclesR2", value)
+                SetValeur("AvecFactBouclesR2", value)
             End Set
         End Property
 
         Public Property AvecFactBouclesR2Conv As Boolean
             Get
-                Return CType(GetValue("AvecFactBouclesR2Conv"), Boolean)
+                Return CType(GetValeur("AvecFactBouclesR2Conv"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecFactBouclesR2Conv", value)
+                SetValeur("AvecFactBouclesR2Conv", value)
             End Set
         End Property
 
         Public Property AvecFactBouclesR2Elec As Boolean
             Get
-                Return CType(GetValue("AvecFactBouclesR2Elec"), Boolean)
+                Return CType(GetValeur("AvecFactBouclesR2Elec"), Boolean)
             End Get
             Set(value As Boolean)
-                SetValue("AvecFactBouclesR2Elec", value)
+                SetValeur("AvecFactBouclesR2Elec", value)
             End Set
         End Property
 
         Public Property IdBordereauTransDetteAtm As Integer?
             Get
-                Return CType(GetValue("IdBordereauTransDetteAtm"), Integer?)
+                Return CType(GetValeur("IdBordereauTransDetteAtm"), Integer?)
             End Get
             Set(value As Integer?)
-                SetValue("IdBordereauTransDetteAtm", value)
+                SetValeur("IdBordereauTransDetteAtm", value)
             End Set
         End Property
 
         Public Property MontantCvoRetireHT As Decimal?
             Get
-                Return CType(GetValue("MontantCvoRetireHT"), Decimal?)
+                Return CType(GetValeur("MontantCvoRetireHT"), Decimal?)
             End Get
             Set(value As Decimal?)
-                SetValue("MontantCvoRetireHT", value)
+                SetValeur("MontantCvoRetireHT", value)
             End Set
         End Property
 
@@ -774,13 +781,13 @@ Namespace Facturation.Objets
         ''' <summary>The holder billed: its number and kind.</summary>
         Public Property NumeroTiers As NumeroTiers
             Get
-                Dim numero As String = CStr(GetValue("NumeroTiers"))
+                Dim numero As String = CStr(GetValeur("NumeroTiers"))
                 If String.IsNullOrEmpty(numero) Then Return Nothing
-                Return New NumeroTiers(numero, CType(CInt(GetValue("TypeTiers")), TypeTiersEnum))
+                Return New NumeroTiers(numero, CType(CInt(GetValeur("TypeTiers")), TypeTiersEnum))
             End Get
             Set(value As NumeroTiers)
-                SetValue("NumeroTiers", value?.Numero)
-                If value IsNot Nothing Then SetValue("TypeTiers", CInt(value.TypeTiers))
+                SetValeur("NumeroTiers", value?.Numero)
+                If value IsNot Nothing Then SetValeur("TypeTiers", CInt(value.TypeTiers))
                 _Tiers = Nothing
             End Set
         End Property
@@ -788,7 +795,7 @@ Namespace Facturation.Objets
         ''' <summary>The holder's number, as the lists show it.</summary>
         Public ReadOnly Property IdentifiantTiers As String
             Get
-                Return CStr(GetValue("NumeroTiers"))
+                Return CStr(GetValeur("NumeroTiers"))
             End Get
         End Property
 
@@ -1231,7 +1238,7 @@ Namespace Facturation.Objets
 
         ''' <summary>An article was ticked or unticked for billing.</summary>
         Friend Sub ArticleModifie()
-            MarkModified("Articles")
+            Modifie("Articles")
         End Sub
 
         ''' <summary>Counts each article again from the fee's figures.</summary>
@@ -1239,7 +1246,7 @@ Namespace Facturation.Objets
             For Each a As CotisationArticle In ArticlesTous.Values
                 a.Quantite = QuantiteArticle(a.CodeModeDecompte)
             Next
-            MarkModified("Articles")
+            Modifie("Articles")
         End Sub
 
         ''' <summary>The totals follow the articles, counted again from the figures.</summary>
@@ -1296,7 +1303,7 @@ Namespace Facturation.Objets
             _TypeCotisation = Nothing
             _Tiers = Nothing
             _Facture = Nothing
-            MarkLoaded()
+            AcceptChanges()
         End Sub
 
         ''' <summary>The fee of number <paramref name="id"/>, or Nothing.</summary>
@@ -1305,52 +1312,58 @@ Namespace Facturation.Objets
             Return If(t.Rows.Count = 0, Nothing, FromRow(t.Rows(0)))
         End Function
 
-        ''' <summary>Reads the fee again from the database; unsaved changes are lost.</summary>
-        Public Sub Reload()
-            Dim t As DataTable = Lire("SELECT * FROM Cotisation WHERE IdCotisation = @Id", New SqlParameter("@Id", IdCotisation))
+        Protected Overrides Function NewDataWorker() As SqlDataWorker
+            Return NewLordarenDataWorker.NewInstance
+        End Function
+
+        Protected Overrides Sub Fetch(worker As SqlDataWorker)
+            Dim t As DataTable = worker.GetDataTable(Nothing, CommandType.Text, "SELECT * FROM Cotisation WHERE IdCotisation = @Id", New SqlParameter("@Id", IdCotisation))
             If t.Rows.Count > 0 Then Lire(t.Rows(0))
         End Sub
 
         ''' <summary>A copy to work on: changes to it leave this one untouched until saved.</summary>
-        Public Function Copy() As Cotisation
-            Dim c As New Cotisation With {.IdCotisation = IdCotisation, .ObjectId = ObjectId, .ModeSpecial = ModeSpecial, .Selected = Selected}
+        Public Shadows Function Copy() As Cotisation
+            Dim c As Cotisation = DirectCast(MyBase.Copy(), Cotisation)
             c._Valeurs = New Dictionary(Of String, Object)(_Valeurs)
-            c.CopyDataState(Me)
+            c._Articles = Nothing
+            c._DetailVolailles = Nothing
+            c._Facture = Nothing
             Return c
         End Function
 
         Private Function Parametres() As SqlParameter()
             Return Colonnes.Select(Function(col)
-                                       Dim v As Object = GetValue(col)
+                                       Dim v As Object = GetValeur(col)
                                        If TypeOf v Is Date AndAlso CDate(v) = Date.MinValue Then v = Nothing
                                        Return New SqlParameter("@" & col, If(v, DBNull.Value))
                                    End Function).Concat({New SqlParameter("@IdCotisation", IdCotisation)}).ToArray()
         End Function
 
-        Protected Overrides Sub Insert()
-            Using w = NewLordarenDataWorker.NewInstance
-                IdCotisation = CInt(w.GetDataTable(Nothing, CommandType.Text,
-                    "INSERT INTO Cotisation (" & String.Join(", ", Colonnes) & ") VALUES (" & String.Join(", ", Colonnes.Select(Function(c) "@" & c)) & "); SELECT LAST_INSERT_ID()",
-                    Parametres()).Rows(0)(0))
-            End Using
-            If _Articles IsNot Nothing Then _Articles.SaveToDatabase(Me)
+        Protected Overrides Sub Insert(worker As SqlDataWorker)
+            IdCotisation = CInt(worker.GetDataTable(Nothing, CommandType.Text,
+                "INSERT INTO Cotisation (" & String.Join(", ", Colonnes) & ") VALUES (" & String.Join(", ", Colonnes.Select(Function(c) "@" & c)) & "); SELECT LAST_INSERT_ID()",
+                Parametres()).Rows(0)(0))
         End Sub
 
-        Protected Overrides Sub Update()
+        Protected Overrides Sub Update(worker As SqlDataWorker)
             RegenererArticles()
-            Using w = NewLordarenDataWorker.NewInstance
-                w.ExecuteNonQuery(CommandType.Text, "UPDATE Cotisation SET " & String.Join(", ", Colonnes.Select(Function(c) c & " = @" & c)) & " WHERE IdCotisation = @IdCotisation", Parametres())
-            End Using
-            ArticlesTous.SaveToDatabase(Me)
-            RegenererFacture()
+            worker.ExecuteNonQuery(CommandType.Text, "UPDATE Cotisation SET " & String.Join(", ", Colonnes.Select(Function(c) c & " = @" & c)) & " WHERE IdCotisation = @IdCotisation", Parametres())
+            If Facture IsNot Nothing Then
+                worker.ExecuteNonQuery(CommandType.Text, "UPDATE Facture SET MontantTotal = @Total, Annule = @Annule WHERE IdFacture = @Id",
+                                       New SqlParameter("@Total", TotalTtc), New SqlParameter("@Annule", FactureAnnule), New SqlParameter("@Id", Facture.IdFacture))
+                _Facture = Nothing
+            End If
         End Sub
 
-        Protected Overrides Sub DeleteFromDatabase()
-            Using w = NewLordarenDataWorker.NewInstance
-                For Each table As String In {"CotisationArticle", "DetailCotisationVolaille", "Cotisation"}
-                    w.ExecuteNonQuery(CommandType.Text, "DELETE FROM " & table & " WHERE IdCotisation = @Id", New SqlParameter("@Id", IdCotisation))
-                Next
-            End Using
+        ''' <summary>The articles are written after the fee (a new fee has its number then).</summary>
+        Protected Overrides Sub SaveChildren(worker As SqlDataWorker)
+            If _Articles IsNot Nothing Then _Articles.SaveToDatabase(Me, worker)
+        End Sub
+
+        Protected Overrides Sub DeleteRow(worker As SqlDataWorker)
+            For Each table As String In {"CotisationArticle", "DetailCotisationVolaille", "Cotisation"}
+                worker.ExecuteNonQuery(CommandType.Text, "DELETE FROM " & table & " WHERE IdCotisation = @Id", New SqlParameter("@Id", IdCotisation))
+            Next
         End Sub
 
 #End Region

@@ -109,8 +109,7 @@ Namespace Facturation.Objets
         End Function
 
         ''' <summary>Writes the articles of <paramref name="cot"/> in place of those stored.</summary>
-        Public Sub SaveToDatabase(cot As Cotisation)
-            Using w = NewLordarenDataWorker.NewInstance
+        Public Sub SaveToDatabase(cot As Cotisation, w As GallaTor.Data.SqlServer.SqlDataWorker)
                 w.ExecuteNonQuery(CommandType.Text, "DELETE FROM CotisationArticle WHERE IdCotisation = @Id", New SqlParameter("@Id", cot.IdCotisation))
                 For Each a As CotisationArticle In Values
                     w.ExecuteNonQuery(CommandType.Text,
@@ -120,7 +119,6 @@ Namespace Facturation.Objets
                         New SqlParameter("@Quantite", a.Quantite), New SqlParameter("@Prix", a.PrixUnitaire), New SqlParameter("@Tva", a.TauxTva),
                         New SqlParameter("@Remise", a.TauxRemise), New SqlParameter("@Facultatif", a.Facultatif), New SqlParameter("@AFacturer", a.AFacturer))
                 Next
-            End Using
         End Sub
 
     End Class

@@ -73,6 +73,17 @@ Partial Public NotInheritable Class MajCotisation
     ''' panel at a time, and the section panels, each in a page of the hidden tab control until
     ''' For_Load moves it into the header group.
     ''' </summary>
+    ''' <summary>
+    ''' The editions and the poultry details of the fee shown, read again each time the fee's source
+    ''' is reset (a source chained by DataMember to a single object fails under Mono).
+    ''' </summary>
+    Private Sub LierListesCotisation()
+        Dim cot As Lordaren.Facturation.Objets.Cotisation = TryCast(Me.dBindCotisation.Current, Lordaren.Facturation.Objets.Cotisation)
+        If cot Is Nothing Then Return
+        Me.dBindEditions.DataSource = cot.Editions
+        Me.dBindDetailVolaille.DataSource = cot.DetailVolailles
+    End Sub
+
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As New System.ComponentModel.ComponentResourceManager(GetType(MajCotisation))
@@ -326,10 +337,10 @@ Partial Public NotInheritable Class MajCotisation
         ' Sources: the fee, its article, and the lists the fee carries.
         Me.dBindCotisation.DataSource = GetType(Lordaren.Facturation.Objets.Cotisation)
         Me.dBindArticle.DataSource = GetType(Lordaren.Facturation.Objets.CotisationArticle)
-        Me.dBindEditions.DataSource = Me.dBindCotisation
-        Me.dBindEditions.DataMember = "Editions"
-        Me.dBindDetailVolaille.DataSource = Me.dBindCotisation
-        Me.dBindDetailVolaille.DataMember = "DetailVolailles"
+        Me.dBindEditions.DataSource = GetType(Lordaren.Facturation.Objets.EditHistoViewFact)
+        Me.dBindDetailVolaille.DataSource = GetType(Lordaren.Facturation.Objets.DetailCotisationVolaille)
+        AddHandler Me.dBindCotisation.CurrentChanged, Sub(s, e) Me.LierListesCotisation()
+        AddHandler Me.dBindCotisation.ListChanged, Sub(s, e) If e.ListChangedType = System.ComponentModel.ListChangedType.Reset Then Me.LierListesCotisation()
         ' The three header buttons, each tied to its command.
         Me.cmdModeFacture.Text = "Passer en facture"
         Me.btnSpecForcerFacture.Text = "Passer en facture"
