@@ -410,6 +410,9 @@ CREATE TABLE EquarissageCommune (
     DateDebut       DATE       NOT NULL,
     DateFin         DATE       NULL,
     PRIMARY KEY (CodeInsee, DateDebut)
+);
+
+-- ---------------------------------------------------------------------------------------------
 -- Gestion cotisation: the yearly fees (ExtractCotisation, MajCotisation). On the EDE side, the
 -- figures a fee is counted from: cattle-book editions, notification statistics, ear tags delivered,
 -- sheep and goat censuses, APCA follow-up, ASDA status, circulation documents, CPB contracts, the

@@ -92,6 +92,10 @@ Namespace InterServices.Objets
 
         Public ReadOnly Property Numero As String
         Public ReadOnly Property TypeTiers As TypeTiersEnum
+
+        Public Overrides Function ToString() As String
+            Return Numero
+        End Function
     End Class
 
     ''' <summary>What is known of a holder's herd.</summary>

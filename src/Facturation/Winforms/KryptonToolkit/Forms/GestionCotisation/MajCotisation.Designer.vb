@@ -74,12 +74,33 @@ Partial Public NotInheritable Class MajCotisation
     ''' For_Load moves it into the header group.
     ''' </summary>
     ''' <summary>
+    ''' A reset of the fee's source binds its lists again; a change of the fee is read again by the
+    ''' controls bound to it (Mono's bindings don't follow a change of the current item by themselves).
+    ''' </summary>
+    Private Sub dBindCotisation_ListesEtLiaisons(sender As Object, e As System.ComponentModel.ListChangedEventArgs)
+        If e.ListChangedType = System.ComponentModel.ListChangedType.Reset Then Me.LierListesCotisation()
+        If e.ListChangedType = System.ComponentModel.ListChangedType.ItemChanged Then Me.RelireLiaisons(Me)
+    End Sub
+
+    Private Sub RelireLiaisons(parent As Control)
+        For Each c As Control In parent.Controls
+            For Each b As Binding In c.DataBindings
+                If b.DataSource Is Me.dBindCotisation Then b.ReadValue()
+            Next
+            Me.RelireLiaisons(c)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The editions and the poultry details of the fee shown, read again each time the fee's source
     ''' is reset (a source chained by DataMember to a single object fails under Mono).
     ''' </summary>
     Private Sub LierListesCotisation()
         Dim cot As Lordaren.Facturation.Objets.Cotisation = TryCast(Me.dBindCotisation.Current, Lordaren.Facturation.Objets.Cotisation)
         If cot Is Nothing Then Return
+        ' Back to the first row first: Mono's grid keeps its row index over a shorter list.
+        If Me.dBindEditions.Count > 0 Then Me.dBindEditions.Position = 0
+        If Me.dBindDetailVolaille.Count > 0 Then Me.dBindDetailVolaille.Position = 0
         Me.dBindEditions.DataSource = cot.Editions
         Me.dBindDetailVolaille.DataSource = cot.DetailVolailles
     End Sub
@@ -340,7 +361,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.dBindEditions.DataSource = GetType(Lordaren.Facturation.Objets.EditHistoViewFact)
         Me.dBindDetailVolaille.DataSource = GetType(Lordaren.Facturation.Objets.DetailCotisationVolaille)
         AddHandler Me.dBindCotisation.CurrentChanged, Sub(s, e) Me.LierListesCotisation()
-        AddHandler Me.dBindCotisation.ListChanged, Sub(s, e) If e.ListChangedType = System.ComponentModel.ListChangedType.Reset Then Me.LierListesCotisation()
+        AddHandler Me.dBindCotisation.ListChanged, AddressOf Me.dBindCotisation_ListesEtLiaisons
         ' The three header buttons, each tied to its command.
         Me.cmdModeFacture.Text = "Passer en facture"
         Me.btnSpecForcerFacture.Text = "Passer en facture"
@@ -479,6 +500,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.dGrid_Editions.Location = New System.Drawing.Point(8, 33)
         Me.dGrid_Editions.Size = New System.Drawing.Size(460, 120)
         Me.dGrid_Editions.AutoGenerateColumns = False
+        Me.dGrid_Editions.AllowUserToAddRows = False
         Me.dGrid_Editions.ReadOnly = True
         Me.Col_LblTypeEdition.Name = "Col_LblTypeEdition"
         Me.Col_LblTypeEdition.DataPropertyName = "LibelleTypeEdition"
@@ -971,6 +993,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.dGridNotifAboNotifElec.Location = New System.Drawing.Point(8, 210)
         Me.dGridNotifAboNotifElec.Size = New System.Drawing.Size(460, 120)
         Me.dGridNotifAboNotifElec.AutoGenerateColumns = False
+        Me.dGridNotifAboNotifElec.AllowUserToAddRows = False
         Me.dGridNotifAboNotifElec.ReadOnly = True
         Me.DataGridViewTextBoxColumn1.Name = "DataGridViewTextBoxColumn1"
         Me.DataGridViewTextBoxColumn1.DataPropertyName = "LibelleService"
@@ -998,6 +1021,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.dgwContratCpb.Location = New System.Drawing.Point(8, 33)
         Me.dgwContratCpb.Size = New System.Drawing.Size(460, 120)
         Me.dgwContratCpb.AutoGenerateColumns = False
+        Me.dgwContratCpb.AllowUserToAddRows = False
         Me.dgwContratCpb.ReadOnly = True
         Me.CodeRace.Name = "CodeRace"
         Me.CodeRace.DataPropertyName = "CodeRace"
@@ -1083,6 +1107,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.dGridVolailles.Location = New System.Drawing.Point(8, 4)
         Me.dGridVolailles.Size = New System.Drawing.Size(460, 120)
         Me.dGridVolailles.AutoGenerateColumns = False
+        Me.dGridVolailles.AllowUserToAddRows = False
         Me.dGridVolailles.ReadOnly = True
         Me.CodeTypeVolaille.Name = "CodeTypeVolaille"
         Me.CodeTypeVolaille.DataPropertyName = "CodeTypeVolaille"
