@@ -513,6 +513,12 @@ CREATE TABLE AdresseCheptel (
     PRIMARY KEY (NumCheptel, TypeAdresse)
 );
 
+-- A herd's dairy category (CPL milk, CPV meat, CPLV both); a herd with none is HCP.
+CREATE TABLE CategorieCheptel (
+    NumCheptel VARCHAR(12) NOT NULL PRIMARY KEY,
+    Categorie  VARCHAR(4)  NOT NULL
+);
+
 CREATE TABLE ComplementCheptel (
     NumCheptel     VARCHAR(12) NOT NULL,
     CodeComplement VARCHAR(20) NOT NULL,

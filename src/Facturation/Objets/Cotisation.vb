@@ -1286,6 +1286,44 @@ Namespace Facturation.Objets
             End Using
         End Function
 
+        ''' <summary>
+        ''' A new fee of <paramref name="type"/> for <paramref name="cheptel"/>: billed to the herd's billing
+        ''' address (its name when it has none), with the type's articles at their prices, counted from the
+        ''' bovines present in the herd on <paramref name="dateRecherche"/>.
+        ''' </summary>
+        Public Shared Function Nouvelle(type As TypeCotisation, cheptel As Cheptel, dateRecherche As Date) As Cotisation
+            Dim c As New Cotisation With {.IdTypeCotisation = type.IdTypeCotisation, .NumeroTiers = cheptel.NumeroTiers, .CodeOrganisme = type.CodeOrganisme,
+                                          .Annee = type.Annee, .TypeFacture = "F", .DateValeur = Date.Today}
+            c._TypeCotisation = type
+            c._Tiers = cheptel
+            Dim adr As IAdresse = cheptel.AdresseFacturation
+            If adr Is Nothing Then
+                c.FactureDestinataire1 = cheptel.Denomination
+            Else
+                c.FactureDestinataire1 = adr.Destinataire1
+                c.FactureDestinataire2 = adr.Destinataire2
+                c.FactureComplementAdresse = adr.ComplementAdresse
+                c.FactureAdresseVoie = adr.AdresseVoie
+                c.FactureDistributionSpeciale = adr.DistributionSpeciale
+                c.FactureCodePostal = adr.CodePostal
+                c.FactureCommune = adr.Commune
+                c.FacturePays = adr.Pays
+            End If
+            Using w = Lordaren.Data.NewEdeDataWorker.NewInstance
+                c.NombreBovins = CDec(w.GetDataTable(Nothing, CommandType.Text,
+                    "SELECT COUNT(DISTINCT NumBovin) FROM Presence WHERE NumCheptel = @Num AND DateEntree <= @Date AND (DateSortie IS NULL OR DateSortie > @Date)",
+                    New SqlParameter("@Num", cheptel.NumeroCheptel), New SqlParameter("@Date", dateRecherche)).Rows(0)(0))
+            End Using
+            c._Articles = New CotisationArticleCollection
+            For Each a As TypeCotisationArticle In type.Articles
+                c._Articles.Add(a.ModeDecompte.ValRef, New CotisationArticle With {.Parent = c, .CodeModeDecompte = a.ModeDecompte.ValRef, .Libelle = a.ModeDecompte.Libelle,
+                                                                                 .PrixUnitaire = a.PrixUnitaire, .TauxTva = a.TauxTva, .Facultatif = a.Facultatif})
+            Next
+            c.DeterminerPrelevementAuto(False)
+            c.RegenererArticles()
+            Return c
+        End Function
+
         ''' <summary>A fee read from a row of table Cotisation.</summary>
         Friend Shared Function FromRow(r As DataRow) As Cotisation
             Dim c As New Cotisation With {.IdCotisation = CInt(r("IdCotisation"))}
