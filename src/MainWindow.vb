@@ -5,6 +5,7 @@ Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.ControleLaitier
 Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Ipg
 Imports Lordaren.Elevage.Winforms.KryptonToolkit.Forms.Statistiques
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Compta
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Extractions
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
@@ -66,6 +67,7 @@ Public Class MainWindow
         Return New ServiceCollection() _
             .AddSingleton(Of GestIpgRuntimeSettings)(Function(p) New GestIpgRuntimeSettings(User.Load(Environment.UserName))) _
             .AddTransient(Of IBilanBoucBovinElecUIWorker, BilanBoucBovinElecUIWorker)() _
+            .AddSingleton(Of BaseMajFormLoader)(Function(p) New ElevageMajFormLoader(p)) _
             .BuildServiceProvider()
     End Function
 
