@@ -245,7 +245,7 @@ INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, 
 -- not billed yet; the type of cotisation and its articles (until issue 8's types land).
 USE ede;
 
-INSERT INTO Cheptel (NumCheptel, Nom) VALUES ('FR67001001', 'GAEC DU RIED');
+INSERT IGNORE INTO Cheptel (NumCheptel, Nom) VALUES ('FR67001001', 'GAEC DU RIED');
 INSERT INTO AdresseCheptel VALUES
     ('FR67001001', 'F', 'GAEC DU RIED', 'M. et Mme SCHMITT', NULL, '3 rue des Prés', NULL, '67600', 'SELESTAT', 'FRANCE'),
     ('FR67001001', 'C', 'GAEC DU RIED', NULL, 'Bâtiment B', '5 chemin du Moulin', 'BP 12', '67600', 'SELESTAT', 'FRANCE');
@@ -289,10 +289,12 @@ INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite
     (2, 'LB', 'Cotisation IPG', 25, 1.50, 0.20, 0), (2, 'CVOB', 'C.V.O bovins', 0, 0.90, 0.20, 0),
     (2, 'BNAI', 'Boucles de naissance', 0, 0.25, 0.20, 0), (2, 'SMVT', 'Notifications papier', 0, 0.40, 0.20, 0),
     (2, 'FIEL', 'Forfait notification électronique', 1, 12.00, 0.20, 1);
-INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination) VALUES (10, 'FR68002002', 'EARL DES PRES');
+INSERT IGNORE INTO Tiers (NumeroTiers, TypeTiers, Denomination) VALUES ('FR67001001', 3, 'GAEC DU RIED'), ('FR68002002', 3, 'EARL DES PRES');
 INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye,
-                     Annule, NumeroTitre, DateTitre, IdCotisation) VALUES
-    (1, 'EDE67', 'IPG', 1501, 2026, 'Cotisation IPG bovins', 'Titrée', 256.20, 0, 0, 'T26-0200', '2026-02-15', 1),
-    (10, 'EDE67', 'IPG', 1502, 2026, 'Cotisation IPG bovins', 'Emise', 59.40, 0, 0, NULL, NULL, 2);
+                     Annule, NumeroTitre, DateTitre, IdCotisation)
+    SELECT IdTiers, 'EDE67', 'COT', 1501, 2026, 'Cotisation IPG bovins', 'Titrée', 256.20, 0, 0, 'T26-0200', '2026-02-15', 1
+    FROM Tiers WHERE NumeroTiers = 'FR67001001'
+    UNION ALL SELECT IdTiers, 'EDE67', 'COT', 1502, 2026, 'Cotisation IPG bovins', 'Emise', 59.40, 0, 0, NULL, NULL, 2
+    FROM Tiers WHERE NumeroTiers = 'FR68002002';
 INSERT INTO EditionFacture (IdFacture, CodeModele, Rang, DateHeureEdition, Libelle)
     SELECT IdFacture, 'BONC', 1, '2026-01-20 08:00:00', 'Bon de cotisation 2026' FROM Facture WHERE IdCotisation = 1;

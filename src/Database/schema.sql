@@ -670,14 +670,6 @@ CREATE TABLE AutorisationPrelevement (
     DateFin       DATE        NULL
 );
 
--- The users who may switch a fee to the special mode.
-CREATE TABLE IF NOT EXISTS Utilisateur (
-    Login      VARCHAR(50)  NOT NULL PRIMARY KEY,
-    Nom        VARCHAR(100) NOT NULL,
-    IsVelbeTro BOOLEAN      NOT NULL DEFAULT FALSE
-);
-ALTER TABLE Utilisateur ADD COLUMN IF NOT EXISTS IsGallebexCalnovel BOOLEAN NOT NULL DEFAULT FALSE;
-
 -- TEMPORARY (issue 8 writes the types of cotisation): what a fee reads of its type.
 CREATE TABLE TypeCotisation (
     IdTypeCotisation             INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
@@ -751,7 +743,9 @@ USE lordaren;
 CREATE TABLE Utilisateur (
     Login      VARCHAR(50)  NOT NULL PRIMARY KEY,
     Nom        VARCHAR(100) NOT NULL,
-    IsVelbeTro BOOLEAN      NOT NULL DEFAULT FALSE
+    IsVelbeTro BOOLEAN      NOT NULL DEFAULT FALSE,
+    -- May switch a fee to the special mode (MajCotisation).
+    IsGallebexCalnovel BOOLEAN NOT NULL DEFAULT FALSE
 );
 
 -- DureeJournaliere: the hours an agent owes per working day.

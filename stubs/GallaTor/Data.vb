@@ -69,11 +69,6 @@ Namespace GallaTor.Data
         Public ReadOnly Property Count As Integer
     End Class
 
-    ''' <summary>Something that reports the steps of its data work (a form connects to it to show them).</summary>
-    Public Interface IDataProcessingSource
-        Event DataProcessing As EventHandler(Of DataProcessingEventArgs)
-    End Interface
-
     ''' <summary>A store that can run its work in one transaction.</summary>
     Public Interface IDatabaseTransaction
         ReadOnly Property IsTransactionRunning As Boolean

@@ -57,6 +57,17 @@ Namespace Elevage.Editions
             _Bilans.Clear()
         End Sub
 
+        ''' <summary>Prints again the list of the herd <paramref name="edition"/> (a BilanBoucBovinElec).</summary>
+        Public Sub Reedition(edition As Object) Implements IBasePublipostage.Reedition
+            Ajouter(DirectCast(edition, BilanBoucBovinElec))
+            Print(False)
+        End Sub
+
+        ''' <summary>The lists carry no reminder of their own: the herds added are printed as they are.</summary>
+        Public Sub PrintRelance() Implements IBasePublipostage.PrintRelance
+            Print(False)
+        End Sub
+
         ''' <summary>Draws the herd's list from tag <paramref name="premiere"/> on; gives the next tag to draw, or -1 when the list is done.</summary>
         Private Shared Function ImprimerPage(e As PrintPageEventArgs, bilan As BilanBoucBovinElec, boucles As List(Of BoucleBovinElec), premiere As Integer) As Integer
             Dim g As Graphics = e.Graphics
