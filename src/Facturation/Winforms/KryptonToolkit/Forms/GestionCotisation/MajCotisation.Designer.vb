@@ -454,6 +454,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.Btn_RechargerAdresseCour.Text = "Recharger adresse courrier"
         Me.panAdresse.Controls.Add(Me.Btn_RechargerAdresseCour)
         Me.panAdresse.Size = New System.Drawing.Size(580, 333)
+        Me.panAdresse.AutoScroll = True
         Me.TabPage1.Controls.Add(Me.panAdresse)
         Me.tabPanels.TabPages.Add(Me.TabPage1)
         Me.TabPage2 = New System.Windows.Forms.TabPage()
@@ -487,6 +488,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.txtMotifAnnulation.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.dBindCotisation, "MotifAnnulation", True, System.Windows.Forms.DataSourceUpdateMode.OnValidation))
         Me.panAnnulation.Controls.Add(Me.txtMotifAnnulation)
         Me.panAnnulation.Size = New System.Drawing.Size(580, 168)
+        Me.panAnnulation.AutoScroll = True
         Me.TabPage2.Controls.Add(Me.panAnnulation)
         Me.tabPanels.TabPages.Add(Me.TabPage2)
         Me.TabPage3 = New System.Windows.Forms.TabPage()
@@ -546,6 +548,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnImprDetailTitre.Text = "Imprimer détail titre"
         Me.panEditions.Controls.Add(Me.btnImprDetailTitre)
         Me.panEditions.Size = New System.Drawing.Size(580, 321)
+        Me.panEditions.AutoScroll = True
         Me.TabPage3.Controls.Add(Me.panEditions)
         Me.tabPanels.TabPages.Add(Me.TabPage3)
         Me.TabPage4 = New System.Windows.Forms.TabPage()
@@ -583,6 +586,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.panElevageVeauxBoucherie.Size = New System.Drawing.Size(460, 30)
         Me.panLivreBovins.Controls.Add(Me.panElevageVeauxBoucherie)
         Me.panLivreBovins.Size = New System.Drawing.Size(580, 190)
+        Me.panLivreBovins.AutoScroll = True
         Me.TabPage4.Controls.Add(Me.panLivreBovins)
         Me.tabPanels.TabPages.Add(Me.TabPage4)
         Me.TabPage5 = New System.Windows.Forms.TabPage()
@@ -616,6 +620,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.Btn_Actualiser_NotifMvt.Text = "Actualiser Notif Mvt"
         Me.panStatNotif.Controls.Add(Me.Btn_Actualiser_NotifMvt)
         Me.panStatNotif.Size = New System.Drawing.Size(580, 156)
+        Me.panStatNotif.AutoScroll = True
         Me.TabPage5.Controls.Add(Me.panStatNotif)
         Me.tabPanels.TabPages.Add(Me.TabPage5)
         Me.TabPage6 = New System.Windows.Forms.TabPage()
@@ -627,6 +632,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.txtQuantiteRemise.DataBindings.Add(New System.Windows.Forms.Binding("Value", Me.dBindArticle, "Quantite", True, System.Windows.Forms.DataSourceUpdateMode.OnValidation))
         Me.panRemise.Controls.Add(Me.txtQuantiteRemise)
         Me.panRemise.Size = New System.Drawing.Size(580, 37)
+        Me.panRemise.AutoScroll = True
         Me.TabPage6.Controls.Add(Me.panRemise)
         Me.tabPanels.TabPages.Add(Me.TabPage6)
         Me.TabPage7 = New System.Windows.Forms.TabPage()
@@ -658,6 +664,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnRechargerStockN98.Text = "Recharger Stock N98"
         Me.panRemboursementN98.Controls.Add(Me.btnRechargerStockN98)
         Me.panRemboursementN98.Size = New System.Drawing.Size(580, 156)
+        Me.panRemboursementN98.AutoScroll = True
         Me.TabPage7.Controls.Add(Me.panRemboursementN98)
         Me.tabPanels.TabPages.Add(Me.TabPage7)
         Me.TabPage8 = New System.Windows.Forms.TabPage()
@@ -722,12 +729,14 @@ Partial Public NotInheritable Class MajCotisation
         Me.lblMessageCVOForfaitBovin.Text = "Message CVOForfait Bovin"
         Me.panCvoBovins.Controls.Add(Me.lblMessageCVOForfaitBovin)
         Me.panCvoBovins.Size = New System.Drawing.Size(580, 341)
+        Me.panCvoBovins.AutoScroll = True
         Me.TabPage8.Controls.Add(Me.panCvoBovins)
         Me.tabPanels.TabPages.Add(Me.TabPage8)
         Me.TabPage9 = New System.Windows.Forms.TabPage()
         Me.panCvoForfaitBovin.Name = "panCvoForfaitBovin"
         Me.panCvoForfaitBovin.Controls.Add(New System.Windows.Forms.Label With {.Text = "Forfait C.V.O bovins", .Location = New System.Drawing.Point(8, 4), .AutoSize = True})
         Me.panCvoForfaitBovin.Size = New System.Drawing.Size(580, 34)
+        Me.panCvoForfaitBovin.AutoScroll = True
         Me.TabPage9.Controls.Add(Me.panCvoForfaitBovin)
         Me.tabPanels.TabPages.Add(Me.TabPage9)
         Me.TabPage10 = New System.Windows.Forms.TabPage()
@@ -738,6 +747,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.lblExplicationForfaitOC.Text = "Explication Forfait OC"
         Me.panForfaitElevageOC.Controls.Add(Me.lblExplicationForfaitOC)
         Me.panForfaitElevageOC.Size = New System.Drawing.Size(580, 60)
+        Me.panForfaitElevageOC.AutoScroll = True
         Me.TabPage10.Controls.Add(Me.panForfaitElevageOC)
         Me.tabPanels.TabPages.Add(Me.TabPage10)
         Me.TabPage11 = New System.Windows.Forms.TabPage()
@@ -810,6 +820,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.txtUbeOvinsEngr.DataBindings.Add(New System.Windows.Forms.Binding("Value", Me.dBindCotisation, "UbeOvinsEngraissement", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.panCvoOvins.Controls.Add(Me.txtUbeOvinsEngr)
         Me.panCvoOvins.Size = New System.Drawing.Size(580, 356)
+        Me.panCvoOvins.AutoScroll = True
         Me.TabPage11.Controls.Add(Me.panCvoOvins)
         Me.tabPanels.TabPages.Add(Me.TabPage11)
         Me.TabPage12 = New System.Windows.Forms.TabPage()
@@ -882,6 +893,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.txtUbeCaprinsEngr.DataBindings.Add(New System.Windows.Forms.Binding("Value", Me.dBindCotisation, "UbeCaprinsEngraissement", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.panCvoCaprins.Controls.Add(Me.txtUbeCaprinsEngr)
         Me.panCvoCaprins.Size = New System.Drawing.Size(580, 356)
+        Me.panCvoCaprins.AutoScroll = True
         Me.TabPage12.Controls.Add(Me.panCvoCaprins)
         Me.tabPanels.TabPages.Add(Me.TabPage12)
         Me.TabPage13 = New System.Windows.Forms.TabPage()
@@ -903,6 +915,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnAppliquerCvoForfaitOC.Text = "Appliquer Cvo Forfait OC"
         Me.panCvoForfaitOC.Controls.Add(Me.btnAppliquerCvoForfaitOC)
         Me.panCvoForfaitOC.Size = New System.Drawing.Size(580, 101)
+        Me.panCvoForfaitOC.AutoScroll = True
         Me.TabPage13.Controls.Add(Me.panCvoForfaitOC)
         Me.tabPanels.TabPages.Add(Me.TabPage13)
         Me.TabPage14 = New System.Windows.Forms.TabPage()
@@ -924,6 +937,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.lblMessageCVOForfaitOvinsCaprins.Text = "Message CVOForfait Ovins Caprins"
         Me.panCvoForfaitOC_2015.Controls.Add(Me.lblMessageCVOForfaitOvinsCaprins)
         Me.panCvoForfaitOC_2015.Size = New System.Drawing.Size(580, 109)
+        Me.panCvoForfaitOC_2015.AutoScroll = True
         Me.TabPage14.Controls.Add(Me.panCvoForfaitOC_2015)
         Me.tabPanels.TabPages.Add(Me.TabPage14)
         Me.TabPage15 = New System.Windows.Forms.TabPage()
@@ -945,6 +959,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnRechargerSuiviAPCA.Text = "Recharger Suivi APCA"
         Me.panNbBovinsSuiviAPCA.Controls.Add(Me.btnRechargerSuiviAPCA)
         Me.panNbBovinsSuiviAPCA.Size = New System.Drawing.Size(580, 98)
+        Me.panNbBovinsSuiviAPCA.AutoScroll = True
         Me.TabPage15.Controls.Add(Me.panNbBovinsSuiviAPCA)
         Me.tabPanels.TabPages.Add(Me.TabPage15)
         Me.TabPage16 = New System.Windows.Forms.TabPage()
@@ -1008,6 +1023,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.dGridNotifAboNotifElec.DataSource = Me.dBindServiceNotifElec
         Me.panForfNotElec.Controls.Add(Me.dGridNotifAboNotifElec)
         Me.panForfNotElec.Size = New System.Drawing.Size(580, 338)
+        Me.panForfNotElec.AutoScroll = True
         Me.TabPage16.Controls.Add(Me.panForfNotElec)
         Me.tabPanels.TabPages.Add(Me.TabPage16)
         Me.TabPage17 = New System.Windows.Forms.TabPage()
@@ -1036,6 +1052,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.dgwContratCpb.DataSource = Me.dBindContratCpb
         Me.panCotisCPB.Controls.Add(Me.dgwContratCpb)
         Me.panCotisCPB.Size = New System.Drawing.Size(580, 161)
+        Me.panCotisCPB.AutoScroll = True
         Me.TabPage17.Controls.Add(Me.panCotisCPB)
         Me.tabPanels.TabPages.Add(Me.TabPage17)
         Me.TabPage18 = New System.Windows.Forms.TabPage()
@@ -1057,6 +1074,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnReloadVeauxCPB.Text = "Reload Veaux CPB"
         Me.panFacturationVeauxCPB.Controls.Add(Me.btnReloadVeauxCPB)
         Me.panFacturationVeauxCPB.Size = New System.Drawing.Size(580, 98)
+        Me.panFacturationVeauxCPB.AutoScroll = True
         Me.TabPage18.Controls.Add(Me.panFacturationVeauxCPB)
         Me.tabPanels.TabPages.Add(Me.TabPage18)
         Me.TabPage19 = New System.Windows.Forms.TabPage()
@@ -1083,12 +1101,14 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnRechargeDocCircOC.Text = "Recharge Doc Circ OC"
         Me.panDocCircOC.Controls.Add(Me.btnRechargeDocCircOC)
         Me.panDocCircOC.Size = New System.Drawing.Size(580, 127)
+        Me.panDocCircOC.AutoScroll = True
         Me.TabPage19.Controls.Add(Me.panDocCircOC)
         Me.tabPanels.TabPages.Add(Me.TabPage19)
         Me.TabPage20 = New System.Windows.Forms.TabPage()
         Me.panForfaitElevageBovin.Name = "panForfaitElevageBovin"
         Me.panForfaitElevageBovin.Controls.Add(New System.Windows.Forms.Label With {.Text = "Forfait élevage bovins", .Location = New System.Drawing.Point(8, 4), .AutoSize = True})
         Me.panForfaitElevageBovin.Size = New System.Drawing.Size(580, 34)
+        Me.panForfaitElevageBovin.AutoScroll = True
         Me.TabPage20.Controls.Add(Me.panForfaitElevageBovin)
         Me.tabPanels.TabPages.Add(Me.TabPage20)
         Me.TabPage21 = New System.Windows.Forms.TabPage()
@@ -1099,6 +1119,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.lblExplicationForfaitElevageVolailles.Text = "Explication Forfait Elevage Volailles"
         Me.panForfaitElevageVolaille.Controls.Add(Me.lblExplicationForfaitElevageVolailles)
         Me.panForfaitElevageVolaille.Size = New System.Drawing.Size(580, 60)
+        Me.panForfaitElevageVolaille.AutoScroll = True
         Me.TabPage21.Controls.Add(Me.panForfaitElevageVolaille)
         Me.tabPanels.TabPages.Add(Me.TabPage21)
         Me.TabPage22 = New System.Windows.Forms.TabPage()
@@ -1134,6 +1155,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnRechargerDetailVolailles.Text = "Recharger Detail Volailles"
         Me.panCvoVolaille.Controls.Add(Me.btnRechargerDetailVolailles)
         Me.panCvoVolaille.Size = New System.Drawing.Size(580, 258)
+        Me.panCvoVolaille.AutoScroll = True
         Me.TabPage22.Controls.Add(Me.panCvoVolaille)
         Me.tabPanels.TabPages.Add(Me.TabPage22)
         Me.TabPage23 = New System.Windows.Forms.TabPage()
@@ -1204,6 +1226,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnRechargerRecensementOC.Text = "Recharger Recensement OC"
         Me.panRecensementOC.Controls.Add(Me.btnRechargerRecensementOC)
         Me.panRecensementOC.Size = New System.Drawing.Size(580, 330)
+        Me.panRecensementOC.AutoScroll = True
         Me.TabPage23.Controls.Add(Me.panRecensementOC)
         Me.tabPanels.TabPages.Add(Me.TabPage23)
         Me.TabPage24 = New System.Windows.Forms.TabPage()
@@ -1214,6 +1237,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.lblExplicationCaisseCoupDurVolailles.Text = "Explication Caisse Coup Dur Volailles"
         Me.panCaisseCoupDurVolailles.Controls.Add(Me.lblExplicationCaisseCoupDurVolailles)
         Me.panCaisseCoupDurVolailles.Size = New System.Drawing.Size(580, 60)
+        Me.panCaisseCoupDurVolailles.AutoScroll = True
         Me.TabPage24.Controls.Add(Me.panCaisseCoupDurVolailles)
         Me.tabPanels.TabPages.Add(Me.TabPage24)
         Me.TabPage25 = New System.Windows.Forms.TabPage()
@@ -1259,6 +1283,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnReloadFacturationBouclesNaisBovin.Text = "Reload Facturation Boucles Nais Bovin"
         Me.panFacturationBouclesNaisBovin.Controls.Add(Me.btnReloadFacturationBouclesNaisBovin)
         Me.panFacturationBouclesNaisBovin.Size = New System.Drawing.Size(580, 214)
+        Me.panFacturationBouclesNaisBovin.AutoScroll = True
         Me.TabPage25.Controls.Add(Me.panFacturationBouclesNaisBovin)
         Me.tabPanels.TabPages.Add(Me.TabPage25)
         Me.TabPage26 = New System.Windows.Forms.TabPage()
@@ -1280,6 +1305,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnReloadFacturationBouclesN98.Text = "Reload Facturation Boucles N98"
         Me.panFacturationBouclesN98.Controls.Add(Me.btnReloadFacturationBouclesN98)
         Me.panFacturationBouclesN98.Size = New System.Drawing.Size(580, 98)
+        Me.panFacturationBouclesN98.AutoScroll = True
         Me.TabPage26.Controls.Add(Me.panFacturationBouclesN98)
         Me.tabPanels.TabPages.Add(Me.TabPage26)
         Me.TabPage27 = New System.Windows.Forms.TabPage()
@@ -1313,6 +1339,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnReloadFacturationN10.Text = "Reload Facturation N10"
         Me.panFacturationBouclesN10.Controls.Add(Me.btnReloadFacturationN10)
         Me.panFacturationBouclesN10.Size = New System.Drawing.Size(580, 156)
+        Me.panFacturationBouclesN10.AutoScroll = True
         Me.TabPage27.Controls.Add(Me.panFacturationBouclesN10)
         Me.tabPanels.TabPages.Add(Me.TabPage27)
         Me.TabPage28 = New System.Windows.Forms.TabPage()
@@ -1358,6 +1385,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnReloadFacturationR2.Text = "Reload Facturation R2"
         Me.panFacturationBouclesR2.Controls.Add(Me.btnReloadFacturationR2)
         Me.panFacturationBouclesR2.Size = New System.Drawing.Size(580, 214)
+        Me.panFacturationBouclesR2.AutoScroll = True
         Me.TabPage28.Controls.Add(Me.panFacturationBouclesR2)
         Me.tabPanels.TabPages.Add(Me.TabPage28)
         Me.TabPage29 = New System.Windows.Forms.TabPage()
@@ -1379,6 +1407,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnReloadFacturationR2Conv.Text = "Reload Facturation R2Conv"
         Me.panFacturationBouclesR2Conv.Controls.Add(Me.btnReloadFacturationR2Conv)
         Me.panFacturationBouclesR2Conv.Size = New System.Drawing.Size(580, 98)
+        Me.panFacturationBouclesR2Conv.AutoScroll = True
         Me.TabPage29.Controls.Add(Me.panFacturationBouclesR2Conv)
         Me.tabPanels.TabPages.Add(Me.TabPage29)
         Me.TabPage30 = New System.Windows.Forms.TabPage()
@@ -1412,6 +1441,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnReloadFacturationR2Elec.Text = "Reload Facturation R2Elec"
         Me.panFacturationBouclesR2Elec.Controls.Add(Me.btnReloadFacturationR2Elec)
         Me.panFacturationBouclesR2Elec.Size = New System.Drawing.Size(580, 156)
+        Me.panFacturationBouclesR2Elec.AutoScroll = True
         Me.TabPage30.Controls.Add(Me.panFacturationBouclesR2Elec)
         Me.tabPanels.TabPages.Add(Me.TabPage30)
         Me.panElevageVeauxBoucherie.Name = "panElevageVeauxBoucherie"
@@ -1456,22 +1486,22 @@ Partial Public NotInheritable Class MajCotisation
         Me.panFacturer.Controls.Add(Me.chkAFacturer)
         Me.lblNombrePrix.Name = "lblNombrePrix"
         Me.lblNombrePrix.Location = New System.Drawing.Point(102, 4)
-        Me.lblNombrePrix.Size = New System.Drawing.Size(160, 24)
+        Me.lblNombrePrix.Size = New System.Drawing.Size(250, 24)
         Me.panFacturer.Controls.Add(Me.lblNombrePrix)
         Me.lblTotalHT.Name = "lblTotalHT"
-        Me.lblTotalHT.Location = New System.Drawing.Point(266, 4)
+        Me.lblTotalHT.Location = New System.Drawing.Point(360, 4)
         Me.lblTotalHT.Size = New System.Drawing.Size(80, 24)
         Me.panFacturer.Controls.Add(Me.lblTotalHT)
         Me.lblTotalTva.Name = "lblTotalTva"
-        Me.lblTotalTva.Location = New System.Drawing.Point(350, 4)
+        Me.lblTotalTva.Location = New System.Drawing.Point(444, 4)
         Me.lblTotalTva.Size = New System.Drawing.Size(80, 24)
         Me.panFacturer.Controls.Add(Me.lblTotalTva)
         Me.lblTotalTtc.Name = "lblTotalTtc"
-        Me.lblTotalTtc.Location = New System.Drawing.Point(434, 4)
+        Me.lblTotalTtc.Location = New System.Drawing.Point(528, 4)
         Me.lblTotalTtc.Size = New System.Drawing.Size(80, 24)
         Me.panFacturer.Controls.Add(Me.lblTotalTtc)
         Me.lblTauxTva.Name = "lblTauxTva"
-        Me.lblTauxTva.Location = New System.Drawing.Point(518, 4)
+        Me.lblTauxTva.Location = New System.Drawing.Point(612, 4)
         Me.lblTauxTva.Size = New System.Drawing.Size(80, 24)
         Me.panFacturer.Controls.Add(Me.lblTauxTva)
         Me.lblArticleFacultatif.Name = "lblArticleFacultatif"
@@ -1503,7 +1533,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.txtAnnee.Location = New System.Drawing.Point(308, 4)
         Me.txtAnnee.Size = New System.Drawing.Size(150, 25)
         Me.txtAnnee.LabelText = "Année"
-        Me.txtAnnee.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.dBindCotisation, "CodeAnnee", True, System.Windows.Forms.DataSourceUpdateMode.Never))
+        Me.txtAnnee.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.dBindCotisation, "Annee", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.KryptonPanel1.Controls.Add(Me.txtAnnee)
         Me.txtOrganisme.Name = "txtOrganisme"
         Me.txtOrganisme.Location = New System.Drawing.Point(462, 4)
