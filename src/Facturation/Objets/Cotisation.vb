@@ -1316,7 +1316,7 @@ Namespace Facturation.Objets
             End Using
             c._Articles = New CotisationArticleCollection
             For Each a As TypeCotisationArticle In type.Articles
-                c._Articles.Add(a.ModeDecompte.ValRef, New CotisationArticle With {.Parent = c, .CodeModeDecompte = a.ModeDecompte.ValRef, .Libelle = a.ModeDecompte.Libelle,
+                c._Articles.Add(a.ModeDecompte.ValRef, New CotisationArticle With {.Parent = c, .CodeModeDecompte = a.ModeDecompte.ValRef, .Libelle = a.ModeDecompte.LibRef,
                                                                                  .PrixUnitaire = a.PrixUnitaire, .TauxTva = a.TauxTva, .Facultatif = a.Facultatif})
             Next
             c.DeterminerPrelevementAuto(False)

@@ -4,11 +4,6 @@ Imports Microsoft.Data.SqlClient
 
 Namespace Facturation.Objets
 
-    Public Class RefFacturationDivers
-        Public Property ValRef As String
-        Public Property Libelle As String
-    End Class
-
     Public Class TypeCotisationArticle
         Public Property ModeDecompte As RefFacturationDivers
         Public Property PrixUnitaire As Decimal
@@ -47,7 +42,7 @@ Namespace Facturation.Objets
                     .OnlyActifsDateJourTraitement = CBool(r("OnlyActifsDateJourTraitement")), .DateRechercheActifOC = CDate(r("DateRechercheActifOC")),
                     .CodeDepartementSelection = CStr(r("CodeDepartementSelection"))}
                 For Each a As DataRow In w.GetDataTable(Nothing, CommandType.Text, "SELECT * FROM TypeCotisationArticle WHERE IdTypeCotisation = @Id ORDER BY CodeModeDecompte", New SqlParameter("@Id", id)).Rows
-                    tc.Articles.Add(New TypeCotisationArticle With {.ModeDecompte = New RefFacturationDivers With {.ValRef = CStr(a("CodeModeDecompte")), .Libelle = CStr(a("Libelle"))},
+                    tc.Articles.Add(New TypeCotisationArticle With {.ModeDecompte = New RefFacturationDivers("COTDEC", CStr(a("CodeModeDecompte")), CStr(a("Libelle"))),
                         .PrixUnitaire = CDec(a("PrixUnitaire")), .TauxTva = CDec(a("TauxTva")), .Facultatif = CBool(a("Facultatif"))})
                 Next
                 For Each d As DataRow In w.GetDataTable(Nothing, CommandType.Text, "SELECT * FROM TypeCotisationCoupDurVolaille WHERE IdTypeCotisation = @Id", New SqlParameter("@Id", id)).Rows
