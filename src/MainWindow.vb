@@ -8,7 +8,6 @@ Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Compta
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Extractions
-Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 Imports Microsoft.Extensions.DependencyInjection
 
 ''' <summary>

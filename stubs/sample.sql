@@ -242,7 +242,7 @@ INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, 
     (33, 1, 'CRAEL', 'COT', 2104, YEAR(CURDATE()), 'Cotisation bovine', 'Annulée', 25.00, 0, NULL, 1, NULL, NULL, 14);
 -- Gestion cotisation: a bovine fee of EDE67 for the GAEC DU RIED (2026, figures of 2025), billed
 -- by an invoice with its bill printed; the herd's figures each reload button reads; a second fee
--- not billed yet; the type of cotisation and its articles (until issue 8's types land).
+-- not titled yet; the type of cotisation, its articles and their tariffs.
 USE ede;
 
 INSERT IGNORE INTO Cheptel (NumCheptel, Nom) VALUES ('FR67001001', 'GAEC DU RIED'), ('FR67005005', 'EARL DES PRES');
@@ -268,33 +268,36 @@ INSERT INTO AboNotifElec VALUES ('FR67001001', 'EEB', 'Est-Elevage bovins', '202
 INSERT INTO Utilisateur (Login, Nom, IsGallebexCalnovel) VALUES ('root', 'Administrateur', TRUE)
     ON DUPLICATE KEY UPDATE IsGallebexCalnovel = TRUE;
 
-INSERT INTO TypeCotisation (IdTypeCotisation, Libelle, CodeEspece, CodeOrganisme, Annee, Campagne, DateRechercheActifOC, CodeDepartementSelection) VALUES
-    (1, 'Cotisation IPG bovins', 'BO', 'EDE67', 2026, 2026, '2025-12-31', '67');
-INSERT INTO TypeCotisationArticle VALUES
-    (1, 'LB', 'Cotisation IPG', 1.50, 0.20, 0), (1, 'CVOB', 'C.V.O bovins', 0.90, 0.20, 0),
-    (1, 'BNAI', 'Boucles de naissance', 0.25, 0.20, 0), (1, 'SMVT', 'Notifications papier', 0.40, 0.20, 0),
-    (1, 'FIEL', 'Forfait notification électronique', 12.00, 0.20, 1);
+INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('EDE67', 'CA67');
+INSERT INTO TarifArticle (IdTarifArticle, CodeOrganisme, LibelleReference, PrixHT, DateDebut) VALUES
+    (101, 'EDE67', 'Cotisation IPG par bovin', 1.50, '2020-01-01'), (102, 'EDE67', 'C.V.O par UBE bovin', 0.90, '2020-01-01'),
+    (103, 'EDE67', 'Boucle de naissance', 0.25, '2020-01-01'), (104, 'EDE67', 'Mouvement notifié sur papier', 0.40, '2020-01-01'),
+    (105, 'EDE67', 'Forfait notification électronique', 12.00, '2020-01-01');
+INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection, DateRechercheActifOC) VALUES
+    (101, 2026, 'EDE67', 'BO', 'Cotisation IPG bovins', 'LB', 'AL', '2025-12-31');
+INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle, Facultatif) VALUES
+    (101, 'LB', 101, 0), (101, 'CVOB', 102, 0), (101, 'BNAI', 103, 0), (101, 'SMVT', 104, 0), (101, 'FIEL', 105, 1);
 
 INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, NumeroTiers, TypeTiers, CodeOrganisme, Annee, TypeFacture, DateValeur,
                         FactureDestinataire1, FactureAdresseVoie, FactureCodePostal, FactureCommune, FacturePays,
                         NombreBovins, NombreMouvementPapier, UbeVache, UbeAutreBovins, AvecCvoBovins, NombreBouclesN98) VALUES
-    (1, 1, 'FR67001001', 3, 'EDE67', 2026, 'F', '2026-01-01', 'GAEC DU RIED', '3 rue des Prés', '67600', 'SELESTAT', 'FRANCE',
+    (101, 101, 'FR67001001', 3, 'EDE67', 2026, 'F', '2026-01-01', 'GAEC DU RIED', '3 rue des Prés', '67600', 'SELESTAT', 'FRANCE',
      80, 35, 55.00, 20.00, 1, 2),
-    (2, 1, 'FR67005005', 3, 'EDE67', 2026, 'F', '2026-01-01', 'EARL DES PRES', '8 rue Principale', '67000', 'STRASBOURG', 'FRANCE',
+    (102, 101, 'FR67005005', 3, 'EDE67', 2026, 'F', '2026-01-01', 'EARL DES PRES', '8 rue Principale', '67000', 'STRASBOURG', 'FRANCE',
      25, 0, 0, 0, 0, 0);
 INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva, Facultatif) VALUES
-    (1, 'LB', 'Cotisation IPG', 80, 1.50, 0.20, 0), (1, 'CVOB', 'C.V.O bovins', 75, 0.90, 0.20, 0),
-    (1, 'BNAI', 'Boucles de naissance', 0, 0.25, 0.20, 0), (1, 'SMVT', 'Notifications papier', 35, 0.40, 0.20, 0),
-    (1, 'FIEL', 'Forfait notification électronique', 1, 12.00, 0.20, 1),
-    (2, 'LB', 'Cotisation IPG', 25, 1.50, 0.20, 0), (2, 'CVOB', 'C.V.O bovins', 0, 0.90, 0.20, 0),
-    (2, 'BNAI', 'Boucles de naissance', 0, 0.25, 0.20, 0), (2, 'SMVT', 'Notifications papier', 0, 0.40, 0.20, 0),
-    (2, 'FIEL', 'Forfait notification électronique', 1, 12.00, 0.20, 1);
+    (101, 'LB', 'Cot. IPG', 80, 1.50, 0.20, 0), (101, 'CVOB', 'C.V.O Bovins', 75, 0.90, 0.20, 0),
+    (101, 'BNAI', 'Facturation boucles nais.', 0, 0.25, 0.20, 0), (101, 'SMVT', 'Facturation mouvements', 35, 0.40, 0.20, 0),
+    (101, 'FIEL', 'Forfait Notif. Elect.', 1, 12.00, 0.20, 1),
+    (102, 'LB', 'Cot. IPG', 25, 1.50, 0.20, 0), (102, 'CVOB', 'C.V.O Bovins', 0, 0.90, 0.20, 0),
+    (102, 'BNAI', 'Facturation boucles nais.', 0, 0.25, 0.20, 0), (102, 'SMVT', 'Facturation mouvements', 0, 0.40, 0.20, 0),
+    (102, 'FIEL', 'Forfait Notif. Elect.', 1, 12.00, 0.20, 1);
 INSERT IGNORE INTO Tiers (NumeroTiers, TypeTiers, Denomination) VALUES ('FR67001001', 3, 'GAEC DU RIED'), ('FR67005005', 3, 'EARL DES PRES');
 INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye,
                      Annule, NumeroTitre, DateTitre, IdCotisation)
-    SELECT IdTiers, 'EDE67', 'COT', 1501, 2026, 'Cotisation IPG bovins', 'Titrée', 256.20, 0, 0, 'T26-0200', '2026-02-15', 1
+    SELECT IdTiers, 'EDE67', 'COT', 1501, 2026, 'Cotisation IPG bovins', 'Titrée', 256.20, 0, 0, 'T26-0200', '2026-02-15', 101
     FROM Tiers WHERE NumeroTiers = 'FR67001001'
-    UNION ALL SELECT IdTiers, 'EDE67', 'COT', 1502, 2026, 'Cotisation IPG bovins', 'Emise', 59.40, 0, 0, NULL, NULL, 2
+    UNION ALL SELECT IdTiers, 'EDE67', 'COT', 1502, 2026, 'Cotisation IPG bovins', 'Emise', 59.40, 0, 0, NULL, NULL, 102
     FROM Tiers WHERE NumeroTiers = 'FR67005005';
 INSERT INTO EditionFacture (IdFacture, CodeModele, Rang, DateHeureEdition, Libelle)
-    SELECT IdFacture, 'BONC', 1, '2026-01-20 08:00:00', 'Bon de cotisation 2026' FROM Facture WHERE IdCotisation = 1;
+    SELECT IdFacture, 'BONC', 1, '2026-01-20 08:00:00', 'Bon de cotisation 2026' FROM Facture WHERE IdCotisation = 101;

@@ -527,176 +527,6 @@ CREATE TABLE ComplementCheptel (
     DateFin        DATE        NULL
 );
 
-USE lordaren;
-
--- TypeTiers 3: a herd. TypeFacture F: invoice, P: direct debit.
-CREATE TABLE Cotisation (
-    IdCotisation                    INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
-    IdTypeCotisation                INT NOT NULL,
-    NumeroTiers                     VARCHAR(12) NOT NULL,
-    TypeTiers                       INT NOT NULL DEFAULT 1,
-    CodeOrganisme                   VARCHAR(10) NOT NULL,
-    Annee                           INT NOT NULL,
-    TypeFacture                     CHAR(1) NOT NULL DEFAULT 'F',
-    DateValeur                      DATE NOT NULL,
-    CotisationValidee               BOOL NOT NULL DEFAULT 0,
-    FactureAnnule                   BOOL NOT NULL DEFAULT 0,
-    DateAnnulation                  DATE NULL,
-    UtilisateurAnnulation           VARCHAR(50) NULL,
-    MotifAnnulation                 VARCHAR(200) NULL,
-    FactureDestinataire1            VARCHAR(100) NULL,
-    FactureDestinataire2            VARCHAR(100) NULL,
-    FactureComplementAdresse        VARCHAR(100) NULL,
-    FactureAdresseVoie              VARCHAR(100) NULL,
-    FactureDistributionSpeciale     VARCHAR(100) NULL,
-    FactureCodePostal               VARCHAR(10) NULL,
-    FactureCommune                  VARCHAR(100) NULL,
-    FacturePays                     VARCHAR(50) NULL,
-    CategorieCL                     VARCHAR(4) NULL,
-    SectionCL                       VARCHAR(20) NULL,
-    AdherentInternet                BOOL NOT NULL DEFAULT 0,
-    DateEditionLivreBovin           DATE NULL,
-    NombreBovins                    DECIMAL(10,2) NOT NULL DEFAULT 0,
-    NombrePagesLivreBovins          TINYINT UNSIGNED NOT NULL DEFAULT 0,
-    NombreMouvementPapier           INT NOT NULL DEFAULT 0,
-    NombreMouvementElectronique     INT NOT NULL DEFAULT 0,
-    NombreMouvementIgnore           INT NOT NULL DEFAULT 0,
-    NombreTotalN98                  INT NOT NULL DEFAULT 0,
-    UbeVache                        DECIMAL(10,2) NOT NULL DEFAULT 0,
-    UbeAutreBovins                  DECIMAL(10,2) NOT NULL DEFAULT 0,
-    AvecCvoBovins                   BOOL NOT NULL DEFAULT 0,
-    AnneeRecensementOC              INT NULL,
-    OvinsLaitReproducteurs          INT NOT NULL DEFAULT 0,
-    OvinsViandeReproducteurs        INT NOT NULL DEFAULT 0,
-    OvinsLaitNesAnneePassee         INT NOT NULL DEFAULT 0,
-    OvinsViandeNesAnneePassee       INT NOT NULL DEFAULT 0,
-    OvinsEngraissesAnneePassee      INT NOT NULL DEFAULT 0,
-    CaprinsLaitReproducteurs        INT NOT NULL DEFAULT 0,
-    CaprinsViandeReproducteurs      INT NOT NULL DEFAULT 0,
-    CaprinsLaitNesAnneePassee       INT NOT NULL DEFAULT 0,
-    CaprinsViandeNesAnneePassee     INT NOT NULL DEFAULT 0,
-    CaprinsEngraissesAnneePassee    INT NOT NULL DEFAULT 0,
-    AvecCvoOvins                    BOOL NOT NULL DEFAULT 0,
-    AvecCvoCaprins                  BOOL NOT NULL DEFAULT 0,
-    AvecForfaitCvoOC                BOOL NOT NULL DEFAULT 0,
-    AvecNewForfaitCvoOC             BOOL NOT NULL DEFAULT 0,
-    AvecPartFmseOC                  BOOL NOT NULL DEFAULT 0,
-    AvecPartGdsOC                   BOOL NOT NULL DEFAULT 0,
-    AvecPartAsdaVerte               BOOL NOT NULL DEFAULT 0,
-    AvecPartAsdaJaune               BOOL NOT NULL DEFAULT 0,
-    AvecPartAsdaVerteJaune          BOOL NOT NULL DEFAULT 0,
-    EstAbonneEstElevageBovin        BOOL NOT NULL DEFAULT 0,
-    EstAbonneEstElevageOvin         BOOL NOT NULL DEFAULT 0,
-    EstAbonneSiteNeutreBovin        BOOL NOT NULL DEFAULT 0,
-    EstAbonneSiteNeutreOvin         BOOL NOT NULL DEFAULT 0,
-    EstAbonneFtp                    BOOL NOT NULL DEFAULT 0,
-    AvecAbonnementNotifElectronique BOOL NOT NULL DEFAULT 0,
-    NombreVeauxCPB                  SMALLINT NOT NULL DEFAULT 0,
-    AvecFactVeauxCPB                BOOL NOT NULL DEFAULT 0,
-    AvecDocumentCirculationOC       BOOL NOT NULL DEFAULT 0,
-    NombreDocumentCirculationOC     INT NOT NULL DEFAULT 0,
-    NombreCaisseCoupDurVolaille     DECIMAL(10,3) NOT NULL DEFAULT 0,
-    AvecCaisseCoupDurVolaille       BOOL NOT NULL DEFAULT 0,
-    NombreBouclesN98                SMALLINT NOT NULL DEFAULT 0,
-    NombreBouclesN10Hdx             SMALLINT NOT NULL DEFAULT 0,
-    NombreBouclesN10Fdx             SMALLINT NOT NULL DEFAULT 0,
-    NombreBouclesR2Conv             SMALLINT NOT NULL DEFAULT 0,
-    NombreBouclesR2Hdx              SMALLINT NOT NULL DEFAULT 0,
-    NombreBouclesR2Fdx              SMALLINT NOT NULL DEFAULT 0,
-    AvecFactBouclesNaissanceBovins  BOOL NOT NULL DEFAULT 0,
-    AvecFactBouclesN98              BOOL NOT NULL DEFAULT 0,
-    AvecFactBouclesN10              BOOL NOT NULL DEFAULT 0,
-    AvecFactBouclesR2               BOOL NOT NULL DEFAULT 0,
-    AvecFactBouclesR2Conv           BOOL NOT NULL DEFAULT 0,
-    AvecFactBouclesR2Elec           BOOL NOT NULL DEFAULT 0,
-    IdBordereauTransDetteAtm        INT NULL,
-    MontantCvoRetireHT              DECIMAL(10,2) NULL
-);
-
-CREATE TABLE CotisationArticle (
-    IdCotisation     INT           NOT NULL,
-    CodeModeDecompte VARCHAR(4)    NOT NULL,
-    Libelle          VARCHAR(100)  NOT NULL,
-    Quantite         DECIMAL(10,2) NOT NULL DEFAULT 0,
-    PrixUnitaire     DECIMAL(10,4) NOT NULL,
-    TauxTva          DECIMAL(6,4)  NOT NULL,
-    TauxRemise       DECIMAL(6,4)  NOT NULL DEFAULT 0,
-    Facultatif       BOOLEAN       NOT NULL DEFAULT FALSE,
-    AFacturer        BOOLEAN       NOT NULL DEFAULT TRUE,
-    PRIMARY KEY (IdCotisation, CodeModeDecompte)
-);
-
-CREATE TABLE DetailCotisationVolaille (
-    IdDetail         INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
-    IdCotisation     INT           NOT NULL,
-    CodeTypeVolaille VARCHAR(10)   NOT NULL,
-    DateDebutPeriode DATE          NOT NULL,
-    DateFinPeriode   DATE          NOT NULL,
-    Quantite         DECIMAL(12,2) NOT NULL
-);
-
-CREATE TABLE CvoListeVolaille (
-    IdPlacement      INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
-    NumeroTiers      VARCHAR(12)   NOT NULL,
-    CodeTypeVolaille VARCHAR(10)   NOT NULL,
-    DateMiseEnPlace  DATE          NOT NULL,
-    Quantite         DECIMAL(12,2) NOT NULL
-);
-
--- CodeModele BONC bill, RELA reminder, ANCH cheque anomaly letter, DTIT title detail, AVPR debit notice.
-CREATE TABLE EditionFacture (
-    IdEdition        INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
-    IdFacture        INT          NOT NULL,
-    CodeModele       VARCHAR(4)   NOT NULL,
-    Rang             INT          NOT NULL,
-    DateHeureEdition DATETIME     NOT NULL,
-    Libelle          VARCHAR(100) NULL,
-    CodeReponse      VARCHAR(10)  NULL
-);
-
--- CodeService EEB / EEO: Est-Elevage bovine / ovine, SNB / SNO: neutral site, FTP: herd software.
-CREATE TABLE AboNotifElec (
-    NumeroTiers    VARCHAR(12)  NOT NULL,
-    CodeService    VARCHAR(4)   NOT NULL,
-    LibelleService VARCHAR(100) NOT NULL,
-    DateDebut      DATE         NOT NULL,
-    DateFin        DATE         NULL
-);
-
-CREATE TABLE AutorisationPrelevement (
-    NumeroTiers   VARCHAR(12) NOT NULL,
-    CodeOrganisme VARCHAR(10) NOT NULL,
-    DateDebut     DATE        NOT NULL,
-    DateFin       DATE        NULL
-);
-
--- TEMPORARY (issue 8 writes the types of cotisation): what a fee reads of its type.
-CREATE TABLE TypeCotisation (
-    IdTypeCotisation             INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
-    Libelle                      VARCHAR(100) NOT NULL,
-    CodeEspece                   VARCHAR(2)   NOT NULL,
-    CodeOrganisme                VARCHAR(10)  NOT NULL,
-    Annee                        INT          NOT NULL,
-    Campagne                     INT          NOT NULL,
-    CodeModeSelection            VARCHAR(2)   NOT NULL DEFAULT 'LB',
-    NombreBovinsArrondi          BOOLEAN      NOT NULL DEFAULT FALSE,
-    OnlyActifsDateJourTraitement BOOLEAN      NOT NULL DEFAULT FALSE,
-    DateRechercheActifOC         DATE         NOT NULL,
-    CodeDepartementSelection     VARCHAR(2)   NOT NULL DEFAULT '68'
-);
-CREATE TABLE TypeCotisationArticle (
-    IdTypeCotisation INT           NOT NULL,
-    CodeModeDecompte VARCHAR(4)    NOT NULL,
-    Libelle          VARCHAR(100)  NOT NULL,
-    PrixUnitaire     DECIMAL(10,4) NOT NULL,
-    TauxTva          DECIMAL(6,4)  NOT NULL,
-    Facultatif       BOOLEAN       NOT NULL DEFAULT FALSE
-);
-CREATE TABLE TypeCotisationCoupDurVolaille (
-    IdTypeCotisation    INT          NOT NULL,
-    TypeVolaille        VARCHAR(10)  NOT NULL,
-    LibelleTypeVolaille VARCHAR(100) NOT NULL
-);
 
 -- ---------------------------------------------------------------------------------------------
 -- IPG: the departments, and the anomalies OCTAGRI finds on herds (the holders are in Tiers) with
@@ -912,10 +742,89 @@ CREATE TABLE TypeCotisationCoupDurVolaille (
     FOREIGN KEY (IdTypeCotisation) REFERENCES TypeCotisation (IdTypeCotisation) ON DELETE CASCADE
 );
 
--- A fee of a breeder; a type with fees can't be deleted.
+-- A fee of a holder for a type (a type with fees can't be deleted); TypeTiers 3: a herd; TypeFacture
+-- F: invoice, P: direct debit.
 CREATE TABLE Cotisation (
-    IdCotisation     INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
-    IdTypeCotisation INT NOT NULL,
+    IdCotisation                    INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdTypeCotisation                INT NOT NULL,
+    NumeroTiers                     VARCHAR(12) NOT NULL DEFAULT '',
+    TypeTiers                       INT NOT NULL DEFAULT 1,
+    CodeOrganisme                   VARCHAR(10) NOT NULL DEFAULT '',
+    Annee                           INT NOT NULL DEFAULT 0,
+    TypeFacture                     CHAR(1) NOT NULL DEFAULT 'F',
+    DateValeur                      DATE NULL,
+    CotisationValidee               BOOL NOT NULL DEFAULT 0,
+    FactureAnnule                   BOOL NOT NULL DEFAULT 0,
+    DateAnnulation                  DATE NULL,
+    UtilisateurAnnulation           VARCHAR(50) NULL,
+    MotifAnnulation                 VARCHAR(200) NULL,
+    FactureDestinataire1            VARCHAR(100) NULL,
+    FactureDestinataire2            VARCHAR(100) NULL,
+    FactureComplementAdresse        VARCHAR(100) NULL,
+    FactureAdresseVoie              VARCHAR(100) NULL,
+    FactureDistributionSpeciale     VARCHAR(100) NULL,
+    FactureCodePostal               VARCHAR(10) NULL,
+    FactureCommune                  VARCHAR(100) NULL,
+    FacturePays                     VARCHAR(50) NULL,
+    CategorieCL                     VARCHAR(4) NULL,
+    SectionCL                       VARCHAR(20) NULL,
+    AdherentInternet                BOOL NOT NULL DEFAULT 0,
+    DateEditionLivreBovin           DATE NULL,
+    NombreBovins                    DECIMAL(10,2) NOT NULL DEFAULT 0,
+    NombrePagesLivreBovins          TINYINT UNSIGNED NOT NULL DEFAULT 0,
+    NombreMouvementPapier           INT NOT NULL DEFAULT 0,
+    NombreMouvementElectronique     INT NOT NULL DEFAULT 0,
+    NombreMouvementIgnore           INT NOT NULL DEFAULT 0,
+    NombreTotalN98                  INT NOT NULL DEFAULT 0,
+    UbeVache                        DECIMAL(10,2) NOT NULL DEFAULT 0,
+    UbeAutreBovins                  DECIMAL(10,2) NOT NULL DEFAULT 0,
+    AvecCvoBovins                   BOOL NOT NULL DEFAULT 0,
+    AnneeRecensementOC              INT NULL,
+    OvinsLaitReproducteurs          INT NOT NULL DEFAULT 0,
+    OvinsViandeReproducteurs        INT NOT NULL DEFAULT 0,
+    OvinsLaitNesAnneePassee         INT NOT NULL DEFAULT 0,
+    OvinsViandeNesAnneePassee       INT NOT NULL DEFAULT 0,
+    OvinsEngraissesAnneePassee      INT NOT NULL DEFAULT 0,
+    CaprinsLaitReproducteurs        INT NOT NULL DEFAULT 0,
+    CaprinsViandeReproducteurs      INT NOT NULL DEFAULT 0,
+    CaprinsLaitNesAnneePassee       INT NOT NULL DEFAULT 0,
+    CaprinsViandeNesAnneePassee     INT NOT NULL DEFAULT 0,
+    CaprinsEngraissesAnneePassee    INT NOT NULL DEFAULT 0,
+    AvecCvoOvins                    BOOL NOT NULL DEFAULT 0,
+    AvecCvoCaprins                  BOOL NOT NULL DEFAULT 0,
+    AvecForfaitCvoOC                BOOL NOT NULL DEFAULT 0,
+    AvecNewForfaitCvoOC             BOOL NOT NULL DEFAULT 0,
+    AvecPartFmseOC                  BOOL NOT NULL DEFAULT 0,
+    AvecPartGdsOC                   BOOL NOT NULL DEFAULT 0,
+    AvecPartAsdaVerte               BOOL NOT NULL DEFAULT 0,
+    AvecPartAsdaJaune               BOOL NOT NULL DEFAULT 0,
+    AvecPartAsdaVerteJaune          BOOL NOT NULL DEFAULT 0,
+    EstAbonneEstElevageBovin        BOOL NOT NULL DEFAULT 0,
+    EstAbonneEstElevageOvin         BOOL NOT NULL DEFAULT 0,
+    EstAbonneSiteNeutreBovin        BOOL NOT NULL DEFAULT 0,
+    EstAbonneSiteNeutreOvin         BOOL NOT NULL DEFAULT 0,
+    EstAbonneFtp                    BOOL NOT NULL DEFAULT 0,
+    AvecAbonnementNotifElectronique BOOL NOT NULL DEFAULT 0,
+    NombreVeauxCPB                  SMALLINT NOT NULL DEFAULT 0,
+    AvecFactVeauxCPB                BOOL NOT NULL DEFAULT 0,
+    AvecDocumentCirculationOC       BOOL NOT NULL DEFAULT 0,
+    NombreDocumentCirculationOC     INT NOT NULL DEFAULT 0,
+    NombreCaisseCoupDurVolaille     DECIMAL(10,3) NOT NULL DEFAULT 0,
+    AvecCaisseCoupDurVolaille       BOOL NOT NULL DEFAULT 0,
+    NombreBouclesN98                SMALLINT NOT NULL DEFAULT 0,
+    NombreBouclesN10Hdx             SMALLINT NOT NULL DEFAULT 0,
+    NombreBouclesN10Fdx             SMALLINT NOT NULL DEFAULT 0,
+    NombreBouclesR2Conv             SMALLINT NOT NULL DEFAULT 0,
+    NombreBouclesR2Hdx              SMALLINT NOT NULL DEFAULT 0,
+    NombreBouclesR2Fdx              SMALLINT NOT NULL DEFAULT 0,
+    AvecFactBouclesNaissanceBovins  BOOL NOT NULL DEFAULT 0,
+    AvecFactBouclesN98              BOOL NOT NULL DEFAULT 0,
+    AvecFactBouclesN10              BOOL NOT NULL DEFAULT 0,
+    AvecFactBouclesR2               BOOL NOT NULL DEFAULT 0,
+    AvecFactBouclesR2Conv           BOOL NOT NULL DEFAULT 0,
+    AvecFactBouclesR2Elec           BOOL NOT NULL DEFAULT 0,
+    IdBordereauTransDetteAtm        INT NULL,
+    MontantCvoRetireHT              DECIMAL(10,2) NULL,
     FOREIGN KEY (IdTypeCotisation) REFERENCES TypeCotisation (IdTypeCotisation)
 );
 
@@ -940,3 +849,130 @@ CREATE TABLE VersionListeCompta (
     NumeroVersion      INT      NOT NULL,
     DateEditionVersion DATETIME NOT NULL
 );
+-- Gestion cotisation (continued): what a fee carries on the program's side.
+USE lordaren;
+
+
+CREATE TABLE CotisationArticle (
+    IdCotisation     INT           NOT NULL,
+    CodeModeDecompte VARCHAR(4)    NOT NULL,
+    Libelle          VARCHAR(100)  NOT NULL,
+    Quantite         DECIMAL(10,2) NOT NULL DEFAULT 0,
+    PrixUnitaire     DECIMAL(10,4) NOT NULL,
+    TauxTva          DECIMAL(6,4)  NOT NULL,
+    TauxRemise       DECIMAL(6,4)  NOT NULL DEFAULT 0,
+    Facultatif       BOOLEAN       NOT NULL DEFAULT FALSE,
+    AFacturer        BOOLEAN       NOT NULL DEFAULT TRUE,
+    PRIMARY KEY (IdCotisation, CodeModeDecompte)
+);
+
+CREATE TABLE DetailCotisationVolaille (
+    IdDetail         INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdCotisation     INT           NOT NULL,
+    CodeTypeVolaille VARCHAR(10)   NOT NULL,
+    DateDebutPeriode DATE          NOT NULL,
+    DateFinPeriode   DATE          NOT NULL,
+    Quantite         DECIMAL(12,2) NOT NULL
+);
+
+CREATE TABLE CvoListeVolaille (
+    IdPlacement      INT           NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    NumeroTiers      VARCHAR(12)   NOT NULL,
+    CodeTypeVolaille VARCHAR(10)   NOT NULL,
+    DateMiseEnPlace  DATE          NOT NULL,
+    Quantite         DECIMAL(12,2) NOT NULL
+);
+
+-- CodeModele BONC bill, RELA reminder, ANCH cheque anomaly letter, DTIT title detail, AVPR debit notice.
+CREATE TABLE EditionFacture (
+    IdEdition        INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    IdFacture        INT          NOT NULL,
+    CodeModele       VARCHAR(4)   NOT NULL,
+    Rang             INT          NOT NULL,
+    DateHeureEdition DATETIME     NOT NULL,
+    Libelle          VARCHAR(100) NULL,
+    CodeReponse      VARCHAR(10)  NULL
+);
+
+-- CodeService EEB / EEO: Est-Elevage bovine / ovine, SNB / SNO: neutral site, FTP: herd software.
+CREATE TABLE AboNotifElec (
+    NumeroTiers    VARCHAR(12)  NOT NULL,
+    CodeService    VARCHAR(4)   NOT NULL,
+    LibelleService VARCHAR(100) NOT NULL,
+    DateDebut      DATE         NOT NULL,
+    DateFin        DATE         NULL
+);
+
+CREATE TABLE AutorisationPrelevement (
+    NumeroTiers   VARCHAR(12) NOT NULL,
+    CodeOrganisme VARCHAR(10) NOT NULL,
+    DateDebut     DATE        NOT NULL,
+    DateFin       DATE        NULL
+);
+
+-- The counting modes the fee's sections know (MajCotisation), beside the general ones.
+INSERT IGNORE INTO RefFacturationDivers (TypeRef, ValRef, LibRef, Ordre) VALUES
+    ('COTDEC', 'LB', 'Cot. IPG', 100),
+    ('COTDEC', 'LBHC', 'Cot. IPG (Hors CL)', 101),
+    ('COTDEC', 'LBCL', 'Cot. IPG (CL)', 102),
+    ('COTDEC', 'LBAS', 'Cot. GDS (Part ASDA)', 103),
+    ('COTDEC', 'LBGD', 'Cot. GDS (Part GDS)', 104),
+    ('COTDEC', 'LBFD', 'Cot. GDS (Part FDSEA)', 105),
+    ('COTDEC', 'LBCS', 'Cot. GDS (Part Caisse Sol.)', 106),
+    ('COTDEC', 'LBC2', 'Cot. GDS (Part Caisse Sol. 2)', 107),
+    ('COTDEC', 'FIAS', 'Cot. Forfait. (Part ASDA)', 108),
+    ('COTDEC', 'FIGD', 'Cot. Forfait. (Part GDS)', 109),
+    ('COTDEC', 'FIFD', 'Cot. Forfait. (Part FDSEA)', 110),
+    ('COTDEC', 'FICS', 'Cot. Forfait. (Part Caisse Sol.)', 111),
+    ('COTDEC', 'FIED', 'Cot. Forfait. (Part EDE)', 112),
+    ('COTDEC', 'FIIP', 'Cot. IPG Forfait.', 113),
+    ('COTDEC', 'LBRE', 'Remise IPG (Notif. elect.)', 114),
+    ('COTDEC', 'REMI', 'Remise exceptionnelle', 115),
+    ('COTDEC', 'REBO', 'Remboursement N98', 116),
+    ('COTDEC', 'CVOB', 'C.V.O Bovins', 117),
+    ('COTDEC', 'FIBF', 'C.V.O Bovins - Forfait', 118),
+    ('COTDEC', 'FIOC', 'Forfait Elevage O/C', 119),
+    ('COTDEC', 'CVOO', 'C.V.O Ovins', 120),
+    ('COTDEC', 'CIOR', 'C.V.O Ovins Repro.', 121),
+    ('COTDEC', 'CIOE', 'C.V.O Ovins Engr.', 122),
+    ('COTDEC', 'CVOC', 'C.V.O Caprins', 123),
+    ('COTDEC', 'CICR', 'C.V.O Caprins Repro.', 124),
+    ('COTDEC', 'CICE', 'C.V.O Caprins Engr.', 125),
+    ('COTDEC', 'FIRT', 'C.V.O Forfait', 126),
+    ('COTDEC', 'FIOF', 'C.V.O Forfait 2015', 127),
+    ('COTDEC', 'SQ', 'Cot. IPG (Suivi APCA)', 128),
+    ('COTDEC', 'SQAS', 'Cot. GDS Suivi APCA (Part ASDA)', 129),
+    ('COTDEC', 'SQGD', 'Cot. GDS Suivi APCA (Part GDS)', 130),
+    ('COTDEC', 'SQFD', 'Cot. GDS Suivi APCA (Part FDSEA)', 131),
+    ('COTDEC', 'SQCS', 'Cot. GDS Suivi APCA (Part Caisse Sol.)', 132),
+    ('COTDEC', 'SQC2', 'Cot. GDS Suivi APCA (Part Caisse Sol. 2)', 133),
+    ('COTDEC', 'SQGA', 'Cot. GDS (GDS/ASDA/Recherche)', 134),
+    ('COTDEC', 'SQFM', 'Cot. GDS (FMSE)', 135),
+    ('COTDEC', 'SQCD', 'Cot. GDS (Caisse coup dur)', 136),
+    ('COTDEC', 'SQRE', 'Remise IPG Suivi APCA (Notif. elect.)', 137),
+    ('COTDEC', 'FIEL', 'Forfait Notif. Elect.', 138),
+    ('COTDEC', 'FICP', 'Cotisation CPB', 139),
+    ('COTDEC', 'VXCP', 'Naissances CPB', 140),
+    ('COTDEC', 'DOOC', 'Documents circulation', 141),
+    ('COTDEC', 'FIEB', 'Forfait élevage bovins', 142),
+    ('COTDEC', 'FIBG', 'Forfait élevage bovins GDS', 143),
+    ('COTDEC', 'FIVO', 'Forfait élevage volailles', 144),
+    ('COTDEC', 'CVOV', 'C.V.O Volailles', 145),
+    ('COTDEC', 'CDVO', 'Volailles - Coup Dur', 146),
+    ('COTDEC', 'OCFM', 'Ovi./Cap. - Part FMSE', 147),
+    ('COTDEC', 'OCGD', 'Ovi./Cap. - Part GDS', 148),
+    ('COTDEC', 'FIOG', 'Forfait Elevage O/C GDS', 149),
+    ('COTDEC', 'SQAV', 'Cot. GDS (Part ASDA Verte)', 150),
+    ('COTDEC', 'SQAJ', 'Cot. GDS (Part ASDA Jaune)', 151),
+    ('COTDEC', 'SQAX', 'Cot. GDS (Part ASDA Verte et Jaune)', 152),
+    ('COTDEC', 'SMVT', 'Facturation mouvements', 153),
+    ('COTDEC', 'BNAI', 'Facturation boucles nais.', 154),
+    ('COTDEC', 'BN98', 'Facturation boucles N98', 155),
+    ('COTDEC', 'BN10', 'Facturation boucles N10', 156),
+    ('COTDEC', 'N10H', 'Facturation boucles N10 HDX', 157),
+    ('COTDEC', 'N10F', 'Facturation boucles N10 FDX', 158),
+    ('COTDEC', 'BREB', 'Facturation boucles R2', 159),
+    ('COTDEC', 'BR2C', 'Facturation boucles R2 Conv.', 160),
+    ('COTDEC', 'BR2E', 'Facturation boucles R2 Elec.', 161),
+    ('COTDEC', 'R2EH', 'Facturation boucles R2 HDX', 162),
+    ('COTDEC', 'R2EF', 'Facturation boucles R2 FDX', 163);

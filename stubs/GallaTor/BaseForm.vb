@@ -25,13 +25,6 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
         Private ReadOnly _BanniereTexte As New Label With {.Dock = DockStyle.Fill}
         Private ReadOnly _BanniereImage As New PictureBox With {.Dock = DockStyle.Left, .Width = 48}
 
-        ''' <summary>True once the form is loaded.</summary>
-        Protected ReadOnly Property Loaded As Boolean
-            Get
-                Return Created
-            End Get
-        End Property
-
         ''' <summary>True while a designer hosts the form (never at run time).</summary>
         Protected ReadOnly Property IsDesignerHosted As Boolean
             Get

@@ -33,6 +33,30 @@ Namespace GallaTor.Objets.References
             End Get
         End Property
 
+        ''' <summary>The last day of the year (31 December).</summary>
+        Public ReadOnly Property DernierJour As Date
+            Get
+                Return New Date(AnneeNumber, 12, 31)
+            End Get
+        End Property
+
+        ''' <summary>A year counts as its number: a campaign less one is the year before.</summary>
+        Public Shared Widening Operator CType(annee As Annee) As Integer
+            Return annee.AnneeNumber
+        End Operator
+
+        Public Shared Operator -(annee As Annee, n As Integer) As Integer
+            Return annee.AnneeNumber - n
+        End Operator
+
+        Public Shared Operator >=(annee As Annee, n As Integer) As Boolean
+            Return annee.AnneeNumber >= n
+        End Operator
+
+        Public Shared Operator <=(annee As Annee, n As Integer) As Boolean
+            Return annee.AnneeNumber <= n
+        End Operator
+
         Public ReadOnly Property Notation4Chiffres As String
             Get
                 Return AnneeNumber.ToString("0000", Globalization.CultureInfo.InvariantCulture)

@@ -45,6 +45,9 @@ Namespace Facturation.Objets
         Public Const UbeReproducteurOC As Decimal = 0.15D
         Public Const UbeEngraisseOC As Decimal = 0.05D
 
+        ''' <summary>The VAT rate the articles of a new fee are billed at.</summary>
+        Public Const TauxTvaNormal As Decimal = 0.2D
+
         Private _Valeurs As New Dictionary(Of String, Object)
         Private _Articles As CotisationArticleCollection
         Private _DetailVolailles As DetailCotisationVolailleCollection
@@ -809,7 +812,16 @@ Namespace Facturation.Objets
 
         Public ReadOnly Property TypeCotisation As TypeCotisation
             Get
-                If _TypeCotisation Is Nothing Then _TypeCotisation = TypeCotisation.Load(IdTypeCotisation)
+                If _TypeCotisation Is Nothing AndAlso IdTypeCotisation <> 0 Then
+                    Using w = NewLordarenDataWorker.NewInstance
+                        Dim t As DataTable = w.GetDataTable(Nothing, CommandType.Text, TypeCotisation.SelectSql & "WHERE t.IdTypeCotisation = @Id",
+                                                            New SqlParameter("@Id", IdTypeCotisation))
+                        If t.Rows.Count > 0 Then
+                            _TypeCotisation = New TypeCotisation
+                            _TypeCotisation.Charger(t.Rows(0), w)
+                        End If
+                    End Using
+                End If
                 Return _TypeCotisation
             End Get
         End Property
@@ -834,7 +846,7 @@ Namespace Facturation.Objets
 
         Public ReadOnly Property Campagne As Integer
             Get
-                Return If(TypeCotisation Is Nothing, Annee, TypeCotisation.Campagne)
+                Return If(TypeCotisation Is Nothing, Annee, CInt(TypeCotisation.Campagne))
             End Get
         End Property
 
@@ -1293,7 +1305,7 @@ Namespace Facturation.Objets
         ''' </summary>
         Public Shared Function Nouvelle(type As TypeCotisation, cheptel As Cheptel, dateRecherche As Date) As Cotisation
             Dim c As New Cotisation With {.IdTypeCotisation = type.IdTypeCotisation, .NumeroTiers = cheptel.NumeroTiers, .CodeOrganisme = type.CodeOrganisme,
-                                          .Annee = type.Annee, .TypeFacture = "F", .DateValeur = Date.Today}
+                                          .Annee = type.Campagne, .TypeFacture = "F", .DateValeur = Date.Today}
             c._TypeCotisation = type
             c._Tiers = cheptel
             Dim adr As IAdresse = cheptel.AdresseFacturation
@@ -1317,7 +1329,8 @@ Namespace Facturation.Objets
             c._Articles = New CotisationArticleCollection
             For Each a As TypeCotisationArticle In type.Articles
                 c._Articles.Add(a.ModeDecompte.ValRef, New CotisationArticle With {.Parent = c, .CodeModeDecompte = a.ModeDecompte.ValRef, .Libelle = a.ModeDecompte.LibRef,
-                                                                                 .PrixUnitaire = a.PrixUnitaire, .TauxTva = a.TauxTva, .Facultatif = a.Facultatif})
+                                                                                 .PrixUnitaire = a.TarifMontantHT, .TauxTva = TauxTvaNormal, .Facultatif = a.Facultatif,
+                                                                                 .AFacturer = Not a.Facultatif OrElse a.FacultatifActiveDefaut})
             Next
             c.DeterminerPrelevementAuto(False)
             c.RegenererArticles()

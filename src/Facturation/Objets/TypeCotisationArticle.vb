@@ -54,6 +54,15 @@ Namespace Facturation.Objets
         End Property
 
         ''' <summary>The amount of the price, as read with the article.</summary>
+        ''' <summary>The counting mode as a billing reference (code and label, list COTDEC).</summary>
+        <Browsable(False)>
+        Public ReadOnly Property ModeDecompte As RefFacturationDivers
+            Get
+                Dim modes = DictionarySpecialized.CotisationModeDecompteDictionary.NewInstance()
+                Return If(modes.ContainsKey(If(CodeModeDecompte, "")), modes(CodeModeDecompte), New RefFacturationDivers("COTDEC", CodeModeDecompte, CodeModeDecompte))
+            End Get
+        End Property
+
         Public ReadOnly Property TarifMontantHT As Decimal
             Get
                 Return _TarifMontantHT
@@ -170,6 +179,15 @@ Namespace Facturation.Objets
             Set(value As String)
                 SetValue(_TypeVolaille, value)
             End Set
+        End Property
+
+        ''' <summary>The kind's label (list ESPVOL), or its code when the list lacks it.</summary>
+        <Browsable(False)>
+        Public ReadOnly Property LibelleTypeVolaille As String
+            Get
+                Dim especes = DictionarySpecialized.EspeceAtmVolailleDictionary.NewInstance()
+                Return If(especes.ContainsKey(If(_TypeVolaille, "")), especes(_TypeVolaille).LibRef, _TypeVolaille)
+            End Get
         End Property
 
         Friend Sub Charger(r As DataRow)

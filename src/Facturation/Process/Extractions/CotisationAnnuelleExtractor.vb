@@ -68,7 +68,7 @@ Namespace Facturation.Process.Extractions
 
         ''' <summary>The herds are counted as they stand at the end of the year before the campaign.</summary>
         Private Shared Function DateRecherche(type As TypeCotisation) As Date
-            Return If(type.CodeEspece = "OC" AndAlso type.DateRechercheActifOC <> Date.MinValue, type.DateRechercheActifOC, New Date(type.Annee - 1, 12, 31))
+            Return If(type.CodeEspece = "OC" AndAlso type.DateRechercheActifOC <> Date.MinValue, type.DateRechercheActifOC, New Date(type.Campagne - 1, 12, 31))
         End Function
 
         Private Shared Function NumerosAvecCotisation(type As TypeCotisation) As HashSet(Of String)
