@@ -1344,11 +1344,15 @@ Namespace Facturation.Objets
             Return c
         End Function
 
-        Private Sub Lire(r As DataRow)
+        Private Sub LireValeurs(r As DataRow)
             _Valeurs.Clear()
             For Each col As String In Colonnes
                 _Valeurs(col) = If(IsDBNull(r(col)), Nothing, r(col))
             Next
+        End Sub
+
+        Private Sub Lire(r As DataRow)
+            LireValeurs(r)
             _Articles = Nothing
             _DetailVolailles = Nothing
             _TypeCotisation = Nothing
@@ -1390,10 +1394,13 @@ Namespace Facturation.Objets
                                    End Function).Concat({New SqlParameter("@IdCotisation", IdCotisation)}).ToArray()
         End Function
 
+        ''' <summary>The figures a new fee has not been given take the table's defaults.</summary>
         Protected Overrides Sub Insert(worker As SqlDataWorker)
+            Dim cols As String() = Colonnes.Where(Function(c) GetValeur(c) IsNot Nothing).ToArray()
             IdCotisation = CInt(worker.GetDataTable(Nothing, CommandType.Text,
-                "INSERT INTO Cotisation (" & String.Join(", ", Colonnes) & ") VALUES (" & String.Join(", ", Colonnes.Select(Function(c) "@" & c)) & "); SELECT LAST_INSERT_ID()",
+                "INSERT INTO Cotisation (" & String.Join(", ", cols) & ") VALUES (" & String.Join(", ", cols.Select(Function(c) "@" & c)) & "); SELECT LAST_INSERT_ID()",
                 Parametres()).Rows(0)(0))
+            LireValeurs(worker.GetDataTable(Nothing, CommandType.Text, "SELECT * FROM Cotisation WHERE IdCotisation = @Id", New SqlParameter("@Id", IdCotisation)).Rows(0))
         End Sub
 
         Protected Overrides Sub Update(worker As SqlDataWorker)

@@ -6,20 +6,13 @@ Imports Microsoft.Data.SqlClient
 
 Namespace Facturation.Objets
 
-    ''' <summary>The departments a list of fees may be restricted to (by the herd's number).</summary>
-    Public Enum Departement
-        Aucun
-        BasRhin
-        HautRhin
-    End Enum
-
     ''' <summary>A list of fees, a user ticking those to act on.</summary>
     Public Class CotisationCollection
         Inherits EntityCollection(Of Cotisation)
 
         ''' <summary>
         ''' The fees of <paramref name="type"/> for <paramref name="annee"/>, by holder; restricted to the
-        ''' herds of <paramref name="dept"/> (unless Aucun), and by state: validated, cancelled, billed by
+        ''' herds of <paramref name="dept"/> (unless None or AllFrance), and by state: validated, cancelled, billed by
         ''' direct debit, titled (UseDefault: either). The four flags read at once what the fees carry
         ''' (articles, invoice, poultry details, herd) instead of on first use.
         ''' </summary>
@@ -29,14 +22,14 @@ Namespace Facturation.Objets
             Dim filtre = Function(colonne As String, t As TriState) If(t = TriState.True, " AND " & colonne, If(t = TriState.False, " AND NOT " & colonne, ""))
             Dim sql As String = "SELECT c.* FROM Cotisation c LEFT JOIN Facture f ON f.IdCotisation = c.IdCotisation " &
                                 "WHERE c.IdTypeCotisation = @Type AND c.Annee = @Annee" &
-                                If(dept = Departement.Aucun, "", " AND SUBSTRING(c.NumeroTiers, 3, 2) = @Dept") &
+                                If(dept <= Departement.None, "", " AND SUBSTRING(c.NumeroTiers, 3, 2) = @Dept") &
                                 filtre("c.CotisationValidee", validee) & filtre("c.FactureAnnule", annulee) &
                                 filtre("(c.TypeFacture = 'P')", prelevement) & filtre("(f.NumeroTitre IS NOT NULL)", titree) &
                                 " ORDER BY c.NumeroTiers, c.IdCotisation"
             Dim result As New CotisationCollection
             Using w = NewLordarenDataWorker.NewInstance
                 For Each r As DataRow In w.GetDataTable(handler, CommandType.Text, sql, New SqlParameter("@Type", type.IdTypeCotisation),
-                                                        New SqlParameter("@Annee", annee.AnneeNumber), New SqlParameter("@Dept", If(dept = Departement.BasRhin, "67", "68"))).Rows
+                                                        New SqlParameter("@Annee", annee.AnneeNumber), New SqlParameter("@Dept", CInt(dept).ToString("00"))).Rows
                     Dim c As Cotisation = Cotisation.FromRow(r)
                     Dim lu As Object
                     If avecArticles Then lu = c.ArticlesTous
