@@ -258,15 +258,6 @@ Namespace Facturation.Objets
             End Set
         End Property
 
-        ''' <summary>The label of the departments selected (list COTDEP), or their code when the list lacks it.</summary>
-        <Browsable(False)>
-        Public ReadOnly Property LibelleDepartementSelection As String
-            Get
-                Dim depts = DictionarySpecialized.CotisationDeptSelectionDictionary.NewInstance()
-                Return If(depts.ContainsKey(If(CodeDepartementSelection, "")), depts(CodeDepartementSelection).LibRef, CodeDepartementSelection)
-            End Get
-        End Property
-
         Public Property CodeDepartementSelection As String
             Get
                 Return _CodeDepartementSelection
