@@ -58,6 +58,7 @@ Public Class MainWindow
         Entree(gestionCotisation, "CotisationBilanPeriode", "Bilan et extractions par bordereau", Function(s) New CotisationBilanPeriode(s))
         Entree(gestionCotisation, "CotisationPrintListe", "Impression des listes", Function(s) New CotisationPrintListe(s))
         Entree(gestionCotisation, "FactListeCompta", "Liste pour comptabilité", Function(s) New FactListeCompta(s))
+        Entree(gestionCotisation, "GestBordereaux", "Gestion des bordereaux", Function(s) New GestBordereaux(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub

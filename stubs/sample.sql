@@ -301,3 +301,19 @@ INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, Type
     FROM Tiers WHERE NumeroTiers = 'FR67005005';
 INSERT INTO EditionFacture (IdFacture, CodeModele, Rang, DateHeureEdition, Libelle)
     SELECT IdFacture, 'BONC', 1, '2026-01-20 08:00:00', 'Bon de cotisation 2026' FROM Facture WHERE IdCotisation = 101;
+
+-- Gestion cotisation, payment slips: the CRAEL's accounting (no cash since 2013) in MUSE from 2011;
+-- two more unpaid fees of its bovine type; fee 2102 paid by cheque and validated, waiting for a
+-- slip; fee 2103's rest paid by transfer, held by slip 1 of this year (not validated yet).
+USE lordaren;
+UPDATE Comptabilite SET EstComptabiliteCAQuarelia = 1 WHERE IdComptabilite = 'CAA';
+INSERT INTO OrganismeParametre (IdOrganisme, EstGds, IdComptabilite) VALUES ('CRAEL', 0, 'CAA'), ('GDS67', 1, NULL), ('GDS68', 1, NULL);
+INSERT INTO OrganismeOptionsComptabilite (IdOrganisme, DateDebut, EstComptabiliteMuse, UsesOctagri) VALUES ('CRAEL', '2011-01-01', 1, 0);
+INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, Departement, CategorieEleveur) VALUES (131, 1, 68, 'HCP'), (132, 1, 68, 'CPL');
+INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, Annule, IdCotisation) VALUES
+    (131, 3, 'CRAEL', 'COT', 2105, YEAR(CURDATE()), 'Cotisation bovine', 'Emise', 36.00, 0, 0, 131),
+    (132, 2, 'CRAEL', 'COT', 2106, YEAR(CURDATE()), 'Cotisation bovine', 'Emise', 41.60, 0, 0, 132);
+INSERT INTO Bordereau (IdBordereau, CodeOrganisme, AnneeComptable, NumeroOrdre, DateEmission, IdTypeCotisation, CodeTypeBordereau, Description) VALUES
+    (1, 'CRAEL', YEAR(CURDATE()), 1, CURDATE() - INTERVAL 5 DAY, 1, 'V', 'Virements reçus');
+UPDATE Facture SET PaiementCodeTypeValidation = 'C', PaiementDateValidation = CURDATE() - INTERVAL 2 DAY, PaiementMontantPayeValidation = 62.40 WHERE IdFacture = 31;
+UPDATE Facture SET PaiementCodeTypeValidation = 'V', PaiementDateValidation = CURDATE() - INTERVAL 6 DAY, PaiementMontantPayeValidation = 25.20, IdBordereau = 1 WHERE IdFacture = 32;

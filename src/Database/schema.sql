@@ -976,3 +976,47 @@ INSERT IGNORE INTO RefFacturationDivers (TypeRef, ValRef, LibRef, Ordre) VALUES
     ('COTDEC', 'BR2E', 'Facturation boucles R2 Elec.', 161),
     ('COTDEC', 'R2EH', 'Facturation boucles R2 HDX', 162),
     ('COTDEC', 'R2EF', 'Facturation boucles R2 FDX', 163);
+
+-- ---------------------------------------------------------------------------------------------
+-- Gestion cotisation, payment slips: the payment of a fee validated in a mode (references FATYPA)
+-- before it joins a slip; the slips (bordereaux) of an organisme's accounting year, each holding
+-- the payments of one type of fee validated in one mode; validating a slip books its payments.
+-- The organismes' parameters (GDS, accounting) and accounting options (from a day on).
+-- ---------------------------------------------------------------------------------------------
+USE lordaren;
+
+INSERT INTO RefFacturationDivers (TypeRef, ValRef, LibRef, Ordre) VALUES
+    ('FATYPA', 'C', 'Chèque', 1), ('FATYPA', 'E', 'Espèces', 2), ('FATYPA', 'V', 'Virement', 3),
+    ('FATYPA', 'M', 'Mandat', 4), ('FATYPA', 'A', 'Avoir', 5), ('FATYPA', 'L', 'Prélèvement', 6),
+    ('FATYPA', 'D', 'Divers', 7);
+
+ALTER TABLE Facture ADD PaiementCodeTypeValidation CHAR(1) NULL, ADD PaiementDateValidation DATE NULL,
+    ADD PaiementMontantPayeValidation DECIMAL(12,2) NOT NULL DEFAULT 0, ADD IdBordereau INT NULL;
+
+CREATE TABLE Bordereau (
+    IdBordereau            INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,
+    CodeOrganisme          VARCHAR(10)  NOT NULL,
+    AnneeComptable         INT          NOT NULL,
+    NumeroOrdre            INT          NOT NULL,
+    DateEmission           DATE         NOT NULL,
+    IdTypeCotisation       INT          NOT NULL,
+    CodeTypeBordereau      CHAR(1)      NOT NULL,
+    Description            VARCHAR(200) NULL,
+    DateValidation         DATE         NULL,
+    DateEnvoiFichierCompta DATE         NULL
+);
+
+CREATE TABLE OrganismeParametre (
+    IdOrganisme    VARCHAR(10) NOT NULL PRIMARY KEY,
+    EstGds         BOOLEAN     NOT NULL DEFAULT 0,
+    IdComptabilite VARCHAR(10) NULL
+);
+ALTER TABLE Comptabilite ADD EstComptabiliteCAQuarelia BOOLEAN NOT NULL DEFAULT 0;
+
+CREATE TABLE OrganismeOptionsComptabilite (
+    IdOrganisme         VARCHAR(10) NOT NULL,
+    DateDebut           DATE        NOT NULL,
+    EstComptabiliteMuse BOOLEAN     NOT NULL DEFAULT 0,
+    UsesOctagri         BOOLEAN     NOT NULL DEFAULT 0,
+    PRIMARY KEY (IdOrganisme, DateDebut)
+);

@@ -396,6 +396,18 @@ Namespace GallaTor.Objets.Core
 
     End Class
 
+    ''' <summary>A list was told of a change to an item it does not hold.</summary>
+    Public Class UpdateEntityCollectionException(Of T As Entity)
+        Inherits Exception
+
+        Public Sub New(item As T, action As ActionRealiseSurObjet)
+            MyBase.New(String.Format("L'élément à traiter ({0}) n'est pas dans la liste.", action))
+            Me.Item = item
+        End Sub
+
+        Public ReadOnly Property Item As T
+    End Class
+
     ''' <summary>
     ''' A bindable list of entities: selection ticks, search by ObjectId, and the entities removed
     ''' from it, deleted on the next save when DeleteOnListRemove is set.
@@ -462,6 +474,32 @@ Namespace GallaTor.Objets.Core
         Public Sub Reset()
             Clear()
             _Removed.Clear()
+        End Sub
+
+        ''' <summary>The items not marked for deletion.</summary>
+        Public ReadOnly Property ActiveItems As IEnumerable(Of T)
+            Get
+                Return Items.Where(Function(i) i.DataState <> DataState.Deleted).ToList()
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Takes in what a form did to <paramref name="item"/>: a created item is added, an updated one
+        ''' replaces the item of the same ObjectId, a deleted one is removed. An updated or deleted item
+        ''' that the list does not hold raises UpdateEntityCollectionException.
+        ''' </summary>
+        Public Sub UpdateElement(item As T, action As ActionRealiseSurObjet)
+            If item Is Nothing Then Throw New ArgumentNullException(NameOf(item))
+            Dim i As Integer = FindObjectIndexByGuid(item.ObjectId)
+            If action = ActionRealiseSurObjet.Creation AndAlso i = -1 Then
+                Add(item)
+            ElseIf i = -1 Then
+                Throw New UpdateEntityCollectionException(Of T)(item, action)
+            ElseIf action = ActionRealiseSurObjet.Suppression Then
+                RemoveAt(i)
+            Else
+                Me(i) = item
+            End If
         End Sub
 
     End Class

@@ -11,7 +11,7 @@ Public Class SuiviImpayeTiersTests
     Private Shared Sub Donnees()
         Sql("Lordaren", "DELETE FROM FactureLigne; DELETE FROM Facture; DELETE FROM CommandeLigne; DELETE FROM Commande;
             DELETE FROM Tiers; DELETE FROM ComptabiliteSync; DELETE FROM Comptabilite;
-            INSERT INTO Comptabilite VALUES ('CAA', 'CA Alsace', 1, 1), ('EDE', 'EDE', 1, 0), ('NEW', 'CA Alsace bis', 1, 1);
+            INSERT INTO Comptabilite (IdComptabilite, Libelle, EstComptautise, EstComptabiliteCAAlsace) VALUES ('CAA', 'CA Alsace', 1, 1), ('EDE', 'EDE', 1, 0), ('NEW', 'CA Alsace bis', 1, 1);
             INSERT INTO ComptabiliteSync (IdComptabilite, Logiciel, DateSync, Utilisateur) VALUES
               ('CAA', 'MUSE', '2026-11-02 09:15:00', 'J. MEYER'), ('CAA', 'MUSE', '2026-12-01 14:30:00', 'S. KLEIN'),
               ('CAA', 'AUTRE', '2026-12-10 08:00:00', 'X'), ('EDE', 'MUSE', '2026-12-05 08:00:00', 'Y');

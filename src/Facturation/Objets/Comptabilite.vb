@@ -15,17 +15,20 @@ Namespace Facturation.Objets
         Public Property EstComptautise As Boolean
         ''' <summary>The books are those of the Chambre d'agriculture d'Alsace.</summary>
         Public Property EstComptabiliteCAAlsace As Boolean
+        ''' <summary>The books are those of the Chambre d'agriculture kept in Quarelia (no cash payment since 2013).</summary>
+        Public Property EstComptabiliteCAQuarelia As Boolean
 
         ''' <summary>Every accounting, by label.</summary>
         Public Shared Function LoadAll() As List(Of Comptabilite)
             Using w = NewLordarenDataWorker.NewInstance
                 Dim dt As DataTable = w.GetDataTable(Nothing, CommandType.Text,
-                    "SELECT IdComptabilite, Libelle, EstComptautise, EstComptabiliteCAAlsace FROM Comptabilite ORDER BY Libelle")
+                    "SELECT IdComptabilite, Libelle, EstComptautise, EstComptabiliteCAAlsace, EstComptabiliteCAQuarelia FROM Comptabilite ORDER BY Libelle")
                 Return dt.Rows.Cast(Of DataRow).Select(Function(r) New Comptabilite With {
                     .IdComptabilite = ValeurColonne(Of String)(r, "IdComptabilite"),
                     .Libelle = ValeurColonne(Of String)(r, "Libelle"),
                     .EstComptautise = ValeurColonne(Of Boolean)(r, "EstComptautise"),
-                    .EstComptabiliteCAAlsace = ValeurColonne(Of Boolean)(r, "EstComptabiliteCAAlsace")}).ToList()
+                    .EstComptabiliteCAAlsace = ValeurColonne(Of Boolean)(r, "EstComptabiliteCAAlsace"),
+                    .EstComptabiliteCAQuarelia = ValeurColonne(Of Boolean)(r, "EstComptabiliteCAQuarelia")}).ToList()
             End Using
         End Function
 

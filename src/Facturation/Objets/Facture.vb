@@ -206,6 +206,11 @@ Namespace Facturation.Objets
                            New SqlParameter("@Id", idBordereauAtm))
         End Function
 
+        ''' <summary>The fee invoices whose payments the payment slip <paramref name="idBordereau"/> holds, with their holder.</summary>
+        Friend Shared Function LoadBordereau(idBordereau As Integer) As FactureCollection
+            Return Charger(RequeteCotisation & "WHERE f.IdBordereau = @Id ORDER BY f.NumeroOrdre", New SqlParameter("@Id", idBordereau))
+        End Function
+
         Public Shared Function NewInstance() As FactureCollection
             Return New FactureCollection
         End Function

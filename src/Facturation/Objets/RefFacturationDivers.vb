@@ -37,6 +37,18 @@ Namespace Facturation.Objets
             Return c
         End Function
 
+        ''' <summary>The references <paramref name="valeurs"/> of the list <paramref name="typeRef"/>, in their order.</summary>
+        Public Shared Function Load(typeRef As String, valeurs As String()) As RefFacturationDiversCollection
+            Dim c As New RefFacturationDiversCollection
+            Using worker As NewLordarenDataWorker = NewLordarenDataWorker.NewInstance
+                For Each r As DataRow In worker.GetDataTable(Nothing, CommandType.Text,
+                        "SELECT ValRef, LibRef FROM RefFacturationDivers WHERE TypeRef = @TypeRef ORDER BY Ordre, ValRef", New SqlParameter("@TypeRef", typeRef)).Rows
+                    If valeurs.Contains(CStr(r("ValRef"))) Then c.Add(New RefFacturationDivers(typeRef, CStr(r("ValRef")), CStr(r("LibRef"))))
+                Next
+            End Using
+            Return c
+        End Function
+
     End Class
 
     ''' <summary>The references of one list (table RefFacturationDivers), by code, in their order.</summary>

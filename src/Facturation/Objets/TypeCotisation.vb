@@ -689,6 +689,20 @@ Namespace Facturation.Objets
             Return result
         End Function
 
+        ''' <summary>Every type of fee of <paramref name="organisme"/>, the latest campaign first.</summary>
+        Public Shared Function Load(organisme As Organisme, handler As EventHandler(Of GallaTor.Data.DataProcessingEventArgs)) As TypeCotisationCollection
+            Dim result As New TypeCotisationCollection
+            Using worker As NewLordarenDataWorker = NewLordarenDataWorker.NewInstance
+                For Each r As DataRow In worker.GetDataTable(handler, CommandType.Text, TypeCotisation.SelectSql & "WHERE t.CodeOrganisme = @Organisme ORDER BY t.Annee DESC, t.Libelle",
+                                                             New SqlParameter("@Organisme", organisme.IdOrganisme)).Rows
+                    Dim t As New TypeCotisation
+                    t.Charger(r, worker)
+                    result.Add(t)
+                Next
+            End Using
+            Return result
+        End Function
+
         ''' <summary>
         ''' The types of fee of <paramref name="organisme"/> (the ATM, for its CVO) of a species and a
         ''' campaign that <paramref name="organismePrestation"/> bills.

@@ -59,15 +59,14 @@ Namespace Winforms.KryptonToolkit.Controls
             End Set
         End Property
 
-        ''' <summary>Lists the organismes once the designer has set the load mode.</summary>
+        ''' <summary>Lists the organismes once the designer has set the load mode; with LoadNone none is chosen at first.</summary>
         Public Shadows Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
         Public Shadows Sub EndInit() Implements ISupportInitialize.EndInit
             _Combo.Items.Clear()
-            If LoadMode = CtlOrganismeLoadMode.LoadNone Then Return
             _Combo.Items.AddRange(OrganismeCollection.Load().ToArray())
-            If _Combo.Items.Count > 0 Then _Combo.SelectedIndex = 0
+            If LoadMode <> CtlOrganismeLoadMode.LoadNone AndAlso _Combo.Items.Count > 0 Then _Combo.SelectedIndex = 0
         End Sub
 
     End Class

@@ -43,6 +43,12 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.Compta
             StatusSetInfo(FormIcons.Information, "Nb factures : {0}", factures.Count)
         End Sub
 
+        ''' <summary>Shows, read-only, the invoices whose payments the slip <paramref name="bordereau"/> holds.</summary>
+        Public Sub Init(bordereau As Bordereau)
+            Text = "Bordereau n°{0} - {1} - {2}".ToFormat(bordereau.LibelleNumeroOrdre, bordereau.LibelleTypeCotisation, bordereau.LibelleTypeBordereau)
+            Init(bordereau.LoadFactures(), True)
+        End Sub
+
     End Class
 
 End Namespace

@@ -1,0 +1,132 @@
+Imports System.Reflection
+Imports GallaTor.UI.Core
+Imports GallaTor.Winforms.KryptonToolkit.Controls
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Compta
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
+Imports Lordaren.Winforms.KryptonToolkit.Controls
+
+Public Class BordereauCotisationTests
+
+    Private Shared ReadOnly Annee As Integer = Date.Today.Year
+
+    ''' <summary>
+    ''' A CRAEL type of fee (7100) with four unpaid fees: 7101 and 7102 paid by cheque and validated,
+    ''' 7103 validated by transfer, 7104 not validated; the CRAEL's accounting takes no cash.
+    ''' </summary>
+    Private Shared Sub Paiements()
+        Sql("Lordaren", "DELETE FROM Bordereau; DELETE FROM Facture WHERE IdFacture BETWEEN 7101 AND 7104; DELETE FROM Cotisation WHERE IdTypeCotisation = 7100;
+            DELETE FROM TypeCotisation WHERE IdTypeCotisation = 7100; DELETE FROM Tiers WHERE IdTiers IN (71, 72);
+            DELETE FROM OrganismeParametre; DELETE FROM OrganismeOptionsComptabilite; DELETE FROM Comptabilite WHERE IdComptabilite = 'QUA';
+            INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('CRAEL', 'CRA');
+            INSERT INTO Comptabilite (IdComptabilite, Libelle, EstComptabiliteCAQuarelia) VALUES ('QUA', 'CA Quarelia', 1);
+            INSERT INTO OrganismeParametre VALUES ('CRAEL', 0, 'QUA');
+            INSERT INTO OrganismeOptionsComptabilite VALUES ('CRAEL', '2011-01-01', 1, 0);
+            INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Commune) VALUES (71, 'FR68007101', 'GAEC ALPHA', 'COLMAR'), (72, 'FR68007202', 'EARL BETA', 'MULHOUSE');
+            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, CodeOrganismePrestation, Libelle) VALUES (7100, " & Annee & ", 'CRAEL', 'BO', 'CRAEL', 'Cotisation bordereaux');
+            INSERT INTO Cotisation (IdCotisation, IdTypeCotisation) VALUES (7101, 7100), (7102, 7100), (7103, 7100), (7104, 7100);
+            INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, IdCotisation,
+                                 PaiementCodeTypeValidation, PaiementDateValidation, PaiementMontantPayeValidation) VALUES
+              (7101, 71, 'CRAEL', 'COT', 101, " & Annee & ", 'Cotisation', 'Emise', 40, 0, 7101, 'C', CURDATE(), 40),
+              (7102, 72, 'CRAEL', 'COT', 102, " & Annee & ", 'Cotisation', 'Emise', 50, 10, 7102, 'C', CURDATE(), 40),
+              (7103, 72, 'CRAEL', 'COT', 103, " & Annee & ", 'Cotisation', 'Emise', 30, 0, 7103, 'V', CURDATE(), 30),
+              (7104, 71, 'CRAEL', 'COT', 124, " & Annee & ", 'Cotisation', 'Emise', 45.5, 0, 7104, NULL, NULL, 0);")
+    End Sub
+
+    Private Shared Sub Cliquer(f As Form, bouton As String)
+        Ctl(Of Button)(f, bouton).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub DoubleClic(grille As DataGridView)
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grille, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function GestBordereaux() As GestBordereaux
+        Dim f = Ouvrir(Of GestBordereaux)("GestBordereaux")
+        Ctl(Of AnneeSelector)(f, "ctlAnnee").Annee = New GallaTor.Objets.References.Annee(Annee)
+        Ctl(Of OrganismeSelector)(f, "ctlOrganisme").Organisme = New InterServices.Objets.Organisme With {.IdOrganisme = "CRAEL"}
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Private Shared Sub Creer(f As Form, mode As String)
+        Cliquer(f, "Btn_New")
+        Ctl(Of LabeledComboBox)(f, "cmbTypeCotisation").SelectedValue = 7100
+        Ctl(Of LabeledComboBox)(f, "cmbModePaiement").SelectedValue = mode
+        Cliquer(f, "Btn_Creer")
+    End Sub
+
+    <Fact>
+    Public Sub GestBordereaux_CreerModifierTitresValiderSupprimer_FromTheMenu()
+        Paiements()
+        Dim msgs = Messages()
+        Using f = GestBordereaux()
+            Dim grille = Ctl(Of DataGridView)(f, "dGrid_Bordereaux")
+            Assert.Equal(0, grille.Rows.Count)
+            Assert.True(grille.Columns("colNombreTitresRenseignes").Visible)
+            Creer(f, "C")
+            Assert.Empty(msgs)
+            Assert.Equal(1, grille.Rows.Count)
+            Assert.Equal("001", grille.Rows(0).Cells("colLibNumOrdre").Value)
+            Assert.Equal("Chèque", grille.Rows(0).Cells("colLibTypeValidation").Value)
+            Assert.Equal(2D, Ctl(Of LabeledDecimalTextBox)(f, "txtNbPaiements").Value)
+            Assert.Equal(80D.ToString("C2"), Ctl(Of LabeledTextBox)(f, "txtSommeTotale").Text)
+            Assert.Equal(2L, Valeur("Lordaren", "SELECT COUNT(*) FROM Facture WHERE IdBordereau IS NOT NULL"))
+
+            ' Changed from the list: the description is saved.
+            DoubleClic(grille)
+            Ctl(Of LabeledTextBox)(f, "txtDescription").Text = "Chèques de décembre"
+            Cliquer(f, "Btn_Enregistrer")
+            Assert.Equal("Chèques de décembre", Valeur("Lordaren", "SELECT Description FROM Bordereau"))
+
+            ' The slip's invoices, then their titles entered.
+            Dim lot As Integer = -1
+            QuandOuvert(Of DetailLot)(Sub(d)
+                                          lot = Ctl(Of DataGridView)(d, "dGrid_Factures").Rows.Count
+                                          d.Close()
+                                      End Sub)
+            Cliquer(f, "Btn_Lot")
+            Assert.Equal(2, lot)
+            QuandOuvert(Of DetailTitres)(Sub(d)
+                                             Dim g = Ctl(Of DataGridView)(d, "dGrid_Titres")
+                                             g.Rows(0).Cells("colNumeroTitre").Value = "T-0101"
+                                             g.Rows(0).Cells("colDateTitre").Value = Date.Today
+                                             Ctl(Of Button)(d, "btnEnregistrer").PerformClick()
+                                             d.Close()
+                                         End Sub)
+            DoubleClic(grille)
+            Cliquer(f, "Btn_Titres")
+            Assert.Equal("T-0101", Valeur("Lordaren", "SELECT NumeroTitre FROM Facture WHERE IdFacture = 7101"))
+            Assert.Equal(1, grille.Rows(0).Cells("colNombreTitresRenseignes").Value)
+
+            ' Validated: the payments are booked; a validated slip can't be deleted; unvalidated, unbooked.
+            DoubleClic(grille)
+            Cliquer(f, "Btn_Valider")
+            Assert.Equal(50D, CDec(Valeur("Lordaren", "SELECT TotalPaye FROM Facture WHERE IdFacture = 7102")))
+            Assert.NotNull(grille.Rows(0).Cells("colDtValidation").Value)
+            Assert.False(Ctl(Of Button)(f, "Btn_Supprimer").Enabled)
+            Cliquer(f, "Btn_OterValidation")
+            Assert.Equal(10D, CDec(Valeur("Lordaren", "SELECT TotalPaye FROM Facture WHERE IdFacture = 7102")))
+
+            ' Deleted: its payments wait for another slip.
+            Cliquer(f, "Btn_Supprimer")
+            Assert.Equal(0, grille.Rows.Count)
+            Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM Bordereau"))
+            Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM Facture WHERE IdBordereau IS NOT NULL"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GestBordereaux_ASlipWithoutPaymentIsRefused()
+        Paiements()
+        Dim msgs = Messages()
+        Using f = GestBordereaux()
+            Creer(f, "M")
+            Assert.Contains(msgs, Function(m) m.Contains("Aucun paiement validé"))
+            Assert.Equal(0, Ctl(Of DataGridView)(f, "dGrid_Bordereaux").Rows.Count)
+            Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM Bordereau"))
+        End Using
+    End Sub
+
+End Class
