@@ -77,12 +77,6 @@ Namespace GallaTor.Extensions
             Return value.ToString("N" & decimales)
         End Function
 
-        ''' <summary>The amount in the current culture's currency, with <paramref name="decimales"/> decimals.</summary>
-        <Extension>
-        Public Function ToCurrencyString(value As Decimal, decimales As Integer) As String
-            Return value.ToString("C" & decimales)
-        End Function
-
         <Extension>
         Public Function ToNumberInvariantString(value As Integer) As String
             Return value.ToString(Globalization.CultureInfo.InvariantCulture)

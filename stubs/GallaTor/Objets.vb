@@ -396,18 +396,6 @@ Namespace GallaTor.Objets.Core
 
     End Class
 
-    ''' <summary>A list was told of a change to an item it does not hold.</summary>
-    Public Class UpdateEntityCollectionException(Of T As Entity)
-        Inherits Exception
-
-        Public Sub New(item As T, action As ActionRealiseSurObjet)
-            MyBase.New(String.Format("L'élément à traiter ({0}) n'est pas dans la liste.", action))
-            Me.Item = item
-        End Sub
-
-        Public ReadOnly Property Item As T
-    End Class
-
     ''' <summary>
     ''' A bindable list of entities: selection ticks, search by ObjectId, and the entities removed
     ''' from it, deleted on the next save when DeleteOnListRemove is set.
@@ -494,7 +482,7 @@ Namespace GallaTor.Objets.Core
             If action = ActionRealiseSurObjet.Creation AndAlso i = -1 Then
                 Add(item)
             ElseIf i = -1 Then
-                Throw New UpdateEntityCollectionException(Of T)(item, action)
+                Throw New UpdateEntityCollectionException(Of T)(String.Format("L'élément à traiter ({0}) n'est pas dans la liste.", action))
             ElseIf action = ActionRealiseSurObjet.Suppression Then
                 RemoveAt(i)
             Else

@@ -74,14 +74,6 @@ Namespace GallaTor.Objets.References
             End Get
         End Property
 
-        Public Shared Operator >=(a As Annee, annee As Integer) As Boolean
-            Return a.AnneeNumber >= annee
-        End Operator
-
-        Public Shared Operator <=(a As Annee, annee As Integer) As Boolean
-            Return a.AnneeNumber <= annee
-        End Operator
-
     End Class
 
     ''' <summary>An ISO 8601 week: it starts on a Monday, and week 1 holds the year's first Thursday.</summary>
