@@ -59,6 +59,7 @@ Public Class MainWindow
         Entree(gestionCotisation, "CotisationPrintListe", "Impression des listes", Function(s) New CotisationPrintListe(s))
         Entree(gestionCotisation, "FactListeCompta", "Liste pour comptabilité", Function(s) New FactListeCompta(s))
         Entree(gestionCotisation, "GestBordereaux", "Gestion des bordereaux", Function(s) New GestBordereaux(s))
+        Entree(gestionCotisation, "ValidePaiementBordereau", "Validation des cotisations pour bordereaux", Function(s) New ValidePaiementBordereau(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub

@@ -388,6 +388,7 @@ Namespace Krypton.Toolkit
         Public ReadOnly Property Values As ContentValues
         Public ReadOnly Property Panel As KryptonGroupPanel
         Public ReadOnly Property StateCommon As New PaletteState
+        Public Property GroupBackStyle As PaletteBackStyle
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub

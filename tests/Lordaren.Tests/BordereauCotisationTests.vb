@@ -10,20 +10,20 @@ Public Class BordereauCotisationTests
     Private Shared ReadOnly Annee As Integer = Date.Today.Year
 
     ''' <summary>
-    ''' A CRAEL type of fee (7100) with four unpaid fees: 7101 and 7102 paid by cheque and validated,
+    ''' A CRAEL type of fee (710) with four unpaid fees: 7101 and 7102 paid by cheque and validated,
     ''' 7103 validated by transfer, 7104 not validated; the CRAEL's accounting takes no cash.
     ''' </summary>
     Private Shared Sub Paiements()
-        Sql("Lordaren", "DELETE FROM Bordereau; DELETE FROM Facture WHERE IdFacture BETWEEN 7101 AND 7104; DELETE FROM Cotisation WHERE IdTypeCotisation = 7100;
-            DELETE FROM TypeCotisation WHERE IdTypeCotisation = 7100; DELETE FROM Tiers WHERE IdTiers IN (71, 72);
+        Sql("Lordaren", "DELETE FROM Bordereau; DELETE FROM Facture WHERE IdFacture BETWEEN 7101 AND 7104; DELETE FROM Cotisation WHERE IdTypeCotisation = 710;
+            DELETE FROM TypeCotisation WHERE IdTypeCotisation = 710; DELETE FROM Tiers WHERE IdTiers IN (71, 72);
             DELETE FROM OrganismeParametre; DELETE FROM OrganismeOptionsComptabilite; DELETE FROM Comptabilite WHERE IdComptabilite = 'QUA';
             INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('CRAEL', 'CRA');
             INSERT INTO Comptabilite (IdComptabilite, Libelle, EstComptabiliteCAQuarelia) VALUES ('QUA', 'CA Quarelia', 1);
             INSERT INTO OrganismeParametre VALUES ('CRAEL', 0, 'QUA');
             INSERT INTO OrganismeOptionsComptabilite VALUES ('CRAEL', '2011-01-01', 1, 0);
             INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Commune) VALUES (71, 'FR68007101', 'GAEC ALPHA', 'COLMAR'), (72, 'FR68007202', 'EARL BETA', 'MULHOUSE');
-            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, CodeOrganismePrestation, Libelle) VALUES (7100, " & Annee & ", 'CRAEL', 'BO', 'CRAEL', 'Cotisation bordereaux');
-            INSERT INTO Cotisation (IdCotisation, IdTypeCotisation) VALUES (7101, 7100), (7102, 7100), (7103, 7100), (7104, 7100);
+            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, CodeOrganismePrestation, Libelle) VALUES (710, " & Annee & ", 'CRAEL', 'BO', 'CRAEL', 'Cotisation bordereaux');
+            INSERT INTO Cotisation (IdCotisation, IdTypeCotisation) VALUES (7101, 710), (7102, 710), (7103, 710), (7104, 710);
             INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, IdCotisation,
                                  PaiementCodeTypeValidation, PaiementDateValidation, PaiementMontantPayeValidation) VALUES
               (7101, 71, 'CRAEL', 'COT', 101, " & Annee & ", 'Cotisation', 'Emise', 40, 0, 7101, 'C', CURDATE(), 40),
@@ -52,7 +52,7 @@ Public Class BordereauCotisationTests
 
     Private Shared Sub Creer(f As Form, mode As String)
         Cliquer(f, "Btn_New")
-        Ctl(Of LabeledComboBox)(f, "cmbTypeCotisation").SelectedValue = 7100
+        Ctl(Of LabeledComboBox)(f, "cmbTypeCotisation").SelectedValue = 710
         Ctl(Of LabeledComboBox)(f, "cmbModePaiement").SelectedValue = mode
         Cliquer(f, "Btn_Creer")
     End Sub
@@ -126,6 +126,84 @@ Public Class BordereauCotisationTests
             Assert.Contains(msgs, Function(m) m.Contains("Aucun paiement validé"))
             Assert.Equal(0, Ctl(Of DataGridView)(f, "dGrid_Bordereaux").Rows.Count)
             Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM Bordereau"))
+        End Using
+    End Sub
+
+    ''' <summary>ValidePaiementBordereau on the CRAEL's type 710, its mode <paramref name="mode"/> locked.</summary>
+    Private Shared Function ValidePaiement(mode As String) As ValidePaiementBordereau
+        Dim f = Ouvrir(Of ValidePaiementBordereau)("ValidePaiementBordereau")
+        Ctl(Of AnneeSelector)(f, "ctlAnnee").Annee = New GallaTor.Objets.References.Annee(Annee)
+        Ctl(Of OrganismeSelector)(f, "ctlOrganisme").Organisme = New InterServices.Objets.Organisme With {.IdOrganisme = "CRAEL"}
+        Ctl(Of LabeledComboBox)(f, "cmbEspece").SelectedValue = "BO"
+        Ctl(Of LabeledComboBox)(f, "cmbTypeCotisation").SelectedValue = 710
+        Ctl(Of LabeledComboBox)(f, "cmbModePaiement").SelectedValue = mode
+        Cliquer(f, "Btn_ValiderMode")
+        Return f
+    End Function
+
+    Private Shared Sub Scanner(f As Form, code As String)
+        Dim txt = Ctl(Of LabeledTextBox)(f, "txtLectureCodeBarre")
+        txt.Text = code
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(txt, {New KeyEventArgs(Keys.Enter)})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Mode(idFacture As Integer) As Object
+        Return Valeur("Lordaren", "SELECT PaiementCodeTypeValidation FROM Facture WHERE IdFacture = " & idFacture)
+    End Function
+
+    <Fact>
+    Public Sub ValidePaiementBordereau_ParCodeBarreEtDoubleClic_FromTheMenu()
+        Paiements()
+        Dim msgs = Messages()
+        Using f = ValidePaiement("C")
+            Dim grille = Ctl(Of DataGridView)(f, "dGrid_Cotisations")
+            Assert.Equal(4, grille.Rows.Count)
+            Assert.Equal("2", Ctl(Of LabeledTextBox)(f, "txtNbValides").Text)
+
+            ' Fee 124 scanned (45.50 to pay): validated by cheque for its rest.
+            Scanner(f, "00000" & "0000000124" & "710" & "004550")
+            Assert.Empty(msgs)
+            Assert.Equal("C", Mode(7104))
+            Assert.Equal(45.5D, CDec(Valeur("Lordaren", "SELECT PaiementMontantPayeValidation FROM Facture WHERE IdFacture = 7104")))
+            Assert.Equal("3", Ctl(Of LabeledTextBox)(f, "txtNbValides").Text)
+
+            ' A double-click takes the validation of fee 101 off; fee 103, validated by transfer, is greyed and left alone.
+            Dim bind = DirectCast(grille.DataSource, BindingSource)
+            bind.Position = 0
+            DoubleClic(grille)
+            Assert.Null(Mode(7101))
+            bind.Position = 2
+            DoubleClic(grille)
+            Assert.Equal("V", Mode(7103))
+            Dim fond As Drawing.Color
+            AddHandler grille.CellFormatting, Sub(sender, e) fond = e.CellStyle.BackColor
+            Dim texte = grille.Rows(2).Cells(0).FormattedValue
+            Assert.Equal(Drawing.Color.FromArgb(220, 220, 220), fond)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ValidePaiementBordereau_BadBarcodesAndCashAreRefused()
+        Paiements()
+        Dim msgs = Messages()
+        Using f = ValidePaiement("C")
+            Scanner(f, "12AB")
+            Scanner(f, "00000" & "0000000124" & "710" & "004000")
+            Scanner(f, "00000" & "0000000999" & "710" & "004550")
+            Scanner(f, "00000" & "0000000101" & "710" & "004000")
+            Assert.Equal(4, msgs.Count)
+            Assert.All(msgs, Sub(m) Assert.StartsWith("Lecture Code Barre non valide !|", m))
+            Assert.Contains("chiffres", msgs(0))
+            Assert.Contains("ne correspond pas au montant", msgs(1))
+            Assert.Contains("aucune cotisation en attente", msgs(2))
+            Assert.Contains("en mode <Chèque>", msgs(3))
+            Assert.Null(Mode(7104))
+        End Using
+        msgs.Clear()
+        Using f = ValidePaiement("E")
+            Assert.Contains(msgs, Function(m) m.StartsWith("Validation d'esp"))
+            Assert.Equal(0, Ctl(Of DataGridView)(f, "dGrid_Cotisations").Rows.Count)
         End Using
     End Sub
 

@@ -617,6 +617,21 @@ Namespace Facturation.Objets
             _Chargement = False
         End Sub
 
+        ''' <summary>The type of fee <paramref name="idTypeCotisation"/>, Nothing when there is none.</summary>
+        Public Shared Function GetTypeCotisation(idTypeCotisation As Integer) As TypeCotisation
+            Using worker As NewLordarenDataWorker = NewLordarenDataWorker.NewInstance
+                Dim dt As DataTable = worker.GetDataTable(Nothing, CommandType.Text, SelectSql & "WHERE t.IdTypeCotisation = @Id", New SqlParameter("@Id", idTypeCotisation))
+                If dt.Rows.Count = 0 Then Return Nothing
+                Dim t As New TypeCotisation
+                t.Charger(dt.Rows(0), worker)
+                Return t
+            End Using
+        End Function
+
+        Public Shared Function TypeCotisationExists(idTypeCotisation As Integer) As Boolean
+            Return GetTypeCotisation(idTypeCotisation) IsNot Nothing
+        End Function
+
         Protected Overrides Sub Fetch(worker As SqlDataWorker)
             Dim dt As DataTable = worker.GetDataTable(Nothing, CommandType.Text, SelectSql & "WHERE t.IdTypeCotisation = @Id",
                                                       New SqlParameter("@Id", _IdTypeCotisation))
