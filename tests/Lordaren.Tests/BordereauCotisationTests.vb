@@ -10,7 +10,7 @@ Public Class BordereauCotisationTests
     Private Shared ReadOnly Annee As Integer = Date.Today.Year
 
     ''' <summary>
-    ''' A CRAEL type of fee (710) with four unpaid fees: 7101 and 7102 paid by cheque and validated,
+    ''' A CRAEL type of fee (710, listed after the other tests' types) with four unpaid fees: 7101 and 7102 paid by cheque and validated,
     ''' 7103 validated by transfer, 7104 not validated; the CRAEL's accounting takes no cash.
     ''' </summary>
     Private Shared Sub Paiements()
@@ -22,7 +22,7 @@ Public Class BordereauCotisationTests
             INSERT INTO OrganismeParametre VALUES ('CRAEL', 0, 'QUA');
             INSERT INTO OrganismeOptionsComptabilite VALUES ('CRAEL', '2011-01-01', 1, 0);
             INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Commune) VALUES (71, 'FR68007101', 'GAEC ALPHA', 'COLMAR'), (72, 'FR68007202', 'EARL BETA', 'MULHOUSE');
-            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, CodeOrganismePrestation, Libelle) VALUES (710, " & Annee & ", 'CRAEL', 'BO', 'CRAEL', 'Cotisation bordereaux');
+            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, CodeOrganismePrestation, Libelle) VALUES (710, " & Annee & ", 'CRAEL', 'BO', 'CRAEL', 'Paiements par bordereaux');
             INSERT INTO Cotisation (IdCotisation, IdTypeCotisation) VALUES (7101, 710), (7102, 710), (7103, 710), (7104, 710);
             INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, IdCotisation,
                                  PaiementCodeTypeValidation, PaiementDateValidation, PaiementMontantPayeValidation) VALUES
