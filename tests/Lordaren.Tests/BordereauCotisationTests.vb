@@ -161,6 +161,18 @@ Public Class BordereauCotisationTests
             Assert.Equal(4, grille.Rows.Count)
             Assert.Equal("2", Ctl(Of LabeledTextBox)(f, "txtNbValides").Text)
 
+            ' The name search goes from row to row holding the name, and stops at the end of the list.
+            Dim bind = DirectCast(grille.DataSource, BindingSource)
+            Ctl(Of LabeledTextBox)(f, "txtRechercheNom").Text = "beta"
+            Cliquer(f, "btnRechNomDown")
+            Assert.Equal(1, bind.Position)
+            Cliquer(f, "btnRechNomDown")
+            Assert.Equal(2, bind.Position)
+            Cliquer(f, "btnRechNomDown")
+            Assert.Equal(3, bind.Position)
+            Assert.Contains(msgs, Function(m) m.Contains("Fin de liste") AndAlso m.Contains("BETA"))
+            msgs.Clear()
+
             ' Fee 124 scanned (45.50 to pay): validated by cheque for its rest.
             Scanner(f, "00000" & "0000000124" & "710" & "004550")
             Assert.Empty(msgs)
@@ -169,7 +181,6 @@ Public Class BordereauCotisationTests
             Assert.Equal("3", Ctl(Of LabeledTextBox)(f, "txtNbValides").Text)
 
             ' A double-click takes the validation of fee 101 off; fee 103, validated by transfer, is greyed and left alone.
-            Dim bind = DirectCast(grille.DataSource, BindingSource)
             bind.Position = 0
             DoubleClic(grille)
             Assert.Null(Mode(7101))

@@ -123,19 +123,23 @@ Namespace Facturation.Objets
             End Get
         End Property
 
-        ''' <summary>A tick once the slip was sent to the accounting.</summary>
+        ''' <summary>A tick once the slip was sent to the accounting, else a blank.</summary>
         Public ReadOnly Property IconeEnvoiFichierCompta As Image
             Get
-                Return New Global.Lordaren.Winforms.KryptonToolkit.Controls.LordarenDatagridViewIconSet().GetIcon(DateEnvoiFichierCompta <> Date.MinValue)
+                Return Icone(DateEnvoiFichierCompta <> Date.MinValue)
             End Get
         End Property
 
-        ''' <summary>A tick once every payment of the slip has its title.</summary>
+        ''' <summary>A tick once every payment of the slip has its title, else a blank.</summary>
         Public ReadOnly Property IconeTitresCompletes As Image
             Get
-                Return New Global.Lordaren.Winforms.KryptonToolkit.Controls.LordarenDatagridViewIconSet().GetIcon(NombrePaiements > 0 AndAlso NombreTitresRenseignes = NombrePaiements)
+                Return Icone(NombrePaiements > 0 AndAlso NombreTitresRenseignes = NombrePaiements)
             End Get
         End Property
+
+        Private Shared Function Icone(oui As Boolean) As Image
+            Return If(New Global.Lordaren.Winforms.KryptonToolkit.Controls.LordarenDatagridViewIconSet().GetIcon(oui), New Bitmap(1, 1))
+        End Function
 
         Public Sub Valider()
             SetValue(_DateValidation, Date.Today, NameOf(DateValidation))
