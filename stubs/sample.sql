@@ -317,3 +317,9 @@ INSERT INTO Bordereau (IdBordereau, CodeOrganisme, AnneeComptable, NumeroOrdre, 
     (1, 'CRAEL', YEAR(CURDATE()), 1, CURDATE() - INTERVAL 5 DAY, 1, 'V', 'Virements reçus');
 UPDATE Facture SET PaiementCodeTypeValidation = 'C', PaiementDateValidation = CURDATE() - INTERVAL 2 DAY, PaiementMontantPayeValidation = 62.40 WHERE IdFacture = 31;
 UPDATE Facture SET PaiementCodeTypeValidation = 'V', PaiementDateValidation = CURDATE() - INTERVAL 6 DAY, PaiementMontantPayeValidation = 25.20, IdBordereau = 1 WHERE IdFacture = 32;
+
+-- Checking bovine fees (VerifCotisationMvtBovin, VerifCotisationEffBovin): the IPG type of EDE67 bills
+-- movements and knows the electronic notification; its fees' movements.
+UPDATE TypeCotisation SET AvecFactMouvements = 1, AvecRemiseNotifElectronique = 1, AvecForfaitNotificationElectronique = 1 WHERE IdTypeCotisation = 101;
+UPDATE Cotisation SET NombreMouvementElectronique = 12, AvecFactMouvements = 1 WHERE IdCotisation = 101;
+UPDATE Cotisation SET NombreMouvementPapier = 4, NombreMouvementElectronique = 20 WHERE IdCotisation = 102;

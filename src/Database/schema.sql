@@ -1020,3 +1020,8 @@ CREATE TABLE OrganismeOptionsComptabilite (
     UsesOctagri         BOOLEAN     NOT NULL DEFAULT 0,
     PRIMARY KEY (IdOrganisme, DateDebut)
 );
+
+-- Gestion cotisation, checking bovine fees: whether a fee bills its paper movements and grants the
+-- electronic notification discount.
+ALTER TABLE Cotisation ADD COLUMN IF NOT EXISTS AvecFactMouvements BOOL NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS AvecRemiseNotifElectronique BOOL NOT NULL DEFAULT 0;

@@ -790,6 +790,35 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Public Property DisableTopLeftMenu As Boolean
         Public Property HideOuterBorders As Boolean
 
+        ''' <summary>Empties the grid's context menu.</summary>
+        Public Sub ResetMenuContextuel()
+            If ContextMenuStrip Is Nothing Then
+                ContextMenuStrip = New ContextMenuStrip
+                AddHandler ContextMenuStrip.Opening, Sub(s, e)
+                                                         For Each i As ToolStripItem In ContextMenuStrip.Items
+                                                             Dim cmd = TryCast(i.Tag, Krypton.Toolkit.KryptonCommand)
+                                                             If cmd IsNot Nothing Then i.Enabled = cmd.Enabled
+                                                         Next
+                                                     End Sub
+            End If
+            ContextMenuStrip.Items.Clear()
+        End Sub
+
+        ''' <summary>Adds a heading (a line that can't be clicked) to the context menu.</summary>
+        Public Sub ContextAddHeading(text As String)
+            If ContextMenuStrip Is Nothing Then ResetMenuContextuel()
+            ContextMenuStrip.Items.Add(New ToolStripLabel(text) With {.Font = New Font(Font, FontStyle.Bold)})
+        End Sub
+
+        ''' <summary>Adds the entries to the context menu; each runs its command, enabled as the command is when the menu opens.</summary>
+        Public Sub ContextAddMenuItems(items As Krypton.Toolkit.KryptonContextMenuItems)
+            If ContextMenuStrip Is Nothing Then ResetMenuContextuel()
+            For Each itm As Krypton.Toolkit.KryptonContextMenuItem In items.Items
+                Dim cmd As Krypton.Toolkit.KryptonCommand = itm.KryptonCommand
+                ContextMenuStrip.Items.Add(New ToolStripMenuItem(itm.Text, Nothing, Sub(s, e) cmd.PerformExecute()) With {.Tag = cmd})
+            Next
+        End Sub
+
         ''' <summary>Tells that a check box was ticked or unticked (Mono's grid doesn't).</summary>
         Protected Overrides Sub OnCellContentClick(e As DataGridViewCellEventArgs)
             MyBase.OnCellContentClick(e)

@@ -556,6 +556,25 @@ Namespace Krypton.Toolkit
         End Sub
     End Class
 
+    ''' <summary>An entry of a context menu, tied to a command that gives its state and action.</summary>
+    Public Class KryptonContextMenuItem
+        Inherits Component
+
+        Public Sub New(text As String)
+            Me.Text = text
+        End Sub
+
+        Public Property Text As String
+        Public Property KryptonCommand As KryptonCommand
+    End Class
+
+    ''' <summary>A group of context menu entries.</summary>
+    Public Class KryptonContextMenuItems
+        Inherits Component
+
+        Public ReadOnly Property Items As New List(Of KryptonContextMenuItem)
+    End Class
+
     Public Class KryptonSplitContainer
         Inherits SplitContainer
         Implements ISupportInitialize

@@ -39,7 +39,8 @@ Namespace Facturation.Objets
             "AvecCaisseCoupDurVolaille", "NombreBouclesN98", "NombreBouclesN10Hdx", "NombreBouclesN10Fdx",
             "NombreBouclesR2Conv", "NombreBouclesR2Hdx", "NombreBouclesR2Fdx", "AvecFactBouclesNaissanceBovins",
             "AvecFactBouclesN98", "AvecFactBouclesN10", "AvecFactBouclesR2", "AvecFactBouclesR2Conv",
-            "AvecFactBouclesR2Elec", "IdBordereauTransDetteAtm", "MontantCvoRetireHT"}
+            "AvecFactBouclesR2Elec", "IdBordereauTransDetteAtm", "MontantCvoRetireHT", "AvecFactMouvements",
+            "AvecRemiseNotifElectronique"}
 
         ''' <summary>UBE of one animal: sheep or goat reproducer, fattened sheep or goat.</summary>
         Public Const UbeReproducteurOC As Decimal = 0.15D
@@ -300,6 +301,34 @@ Namespace Facturation.Objets
             Set(value As Byte)
                 SetValeur("NombrePagesLivreBovins", value)
             End Set
+        End Property
+
+        ''' <summary>The paper movements are billed.</summary>
+        Public Property AvecFactMouvements As Boolean
+            Get
+                Return CType(GetValeur("AvecFactMouvements"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValeur("AvecFactMouvements", value)
+            End Set
+        End Property
+
+        ''' <summary>The discount for electronic notification is granted.</summary>
+        Public Property AvecRemiseNotifElectronique As Boolean
+            Get
+                Return CType(GetValeur("AvecRemiseNotifElectronique"), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValeur("AvecRemiseNotifElectronique", value)
+            End Set
+        End Property
+
+        ''' <summary>The share of the movements notified electronically (0 without movements).</summary>
+        Public ReadOnly Property LibelleTauxMouvementElectronique As Decimal
+            Get
+                Dim total As Integer = NombreMouvementPapier + NombreMouvementElectronique
+                Return If(total = 0, 0D, CDec(NombreMouvementElectronique) / total)
+            End Get
         End Property
 
         Public Property NombreMouvementPapier As Integer

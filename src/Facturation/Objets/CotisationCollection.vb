@@ -42,6 +42,25 @@ Namespace Facturation.Objets
             Return result
         End Function
 
+        ''' <summary>
+        ''' The fees of <paramref name="type"/> to check, by state (UseDefault: either): cancelled, billing
+        ''' their movements, with paper movements, with electronic movements.
+        ''' </summary>
+        Public Shared Function LoadForVerif(type As TypeCotisation, annulee As TriState, factMvt As TriState, mvtPapier As TriState,
+                                            mvtElectronique As TriState, handler As EventHandler(Of DataProcessingEventArgs)) As CotisationCollection
+            Dim filtre = Function(colonne As String, t As TriState) If(t = TriState.True, " AND " & colonne, If(t = TriState.False, " AND NOT " & colonne, ""))
+            Dim sql As String = "SELECT * FROM Cotisation WHERE IdTypeCotisation = @Type" & filtre("FactureAnnule", annulee) &
+                                filtre("AvecFactMouvements", factMvt) & filtre("(NombreMouvementPapier > 0)", mvtPapier) &
+                                filtre("(NombreMouvementElectronique > 0)", mvtElectronique) & " ORDER BY NumeroTiers, IdCotisation"
+            Dim result As New CotisationCollection
+            Using w = NewLordarenDataWorker.NewInstance
+                For Each r As DataRow In w.GetDataTable(handler, CommandType.Text, sql, New SqlParameter("@Type", type.IdTypeCotisation)).Rows
+                    result.Add(Cotisation.FromRow(r))
+                Next
+            End Using
+            Return result
+        End Function
+
     End Class
 
 End Namespace

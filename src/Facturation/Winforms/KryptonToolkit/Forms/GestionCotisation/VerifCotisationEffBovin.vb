@@ -235,7 +235,7 @@ Public NotInheritable Class VerifCotisationEffBovin
 
   Private Shared Function CreateMenuItem(command As KryptonCommand) As KryptonContextMenuItem
     ' Throws ArgumentNullException when no command is given.
-    ArgumentNullException.ThrowIfNull(command, NameOf(command))
+    If command Is Nothing Then Throw New ArgumentNullException(NameOf(command))
 
     Using item = New KryptonContextMenuItem(command.Text) With {
             .KryptonCommand = command

@@ -219,7 +219,7 @@ Public NotInheritable Class VerifCotisationMvtBovin
     ''' Throws ArgumentNullException when command is Nothing.
     ''' </summary>
     Private Shared Function CreateMenuItem(command As KryptonCommand) As KryptonContextMenuItem
-        ArgumentNullException.ThrowIfNull(command, NameOf(command))
+        If command Is Nothing Then Throw New ArgumentNullException(NameOf(command))
 
         Using itm As New KryptonContextMenuItem(command.Text)
             itm.KryptonCommand = command
