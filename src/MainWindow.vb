@@ -45,6 +45,7 @@ Public Class MainWindow
         Entree(gestionCotisation, "GestionTypeCotis", "Paramétrage des types de cotisation", Function(s) New GestionTypeCotis(s))
         Entree(gestionCotisation, "ExtractCotisation", "Extraction des cotisations annuelles", Function(s) New ExtractCotisation(s))
         Entree(gestionCotisation, "VerifCotisationMvtBovin", "Vérification des cotisations sur mouvements bovins", Function(s) New VerifCotisationMvtBovin(s))
+        Entree(gestionCotisation, "VerifCotisationEffBovin", "Vérification des cotisations sur effectif bovin", Function(s) New VerifCotisationEffBovin(s))
         Entree(compta, "GestBordereauxAtm", "Bordereaux de reversement A.T.M", Function(s) New GestBordereauxAtm(s))
         Entree(compta, "GestBordereauxTransDetteAtm", "Bordereaux de transfert de dette A.T.M", Function(s) New GestBordereauxTransDetteAtm(s))
         Entree(compteTiers, "SuiviImpayeTiersCL", "Contrôle laitier", Function(s) SuiviImpayes(s, ModeSuiviImpayeTiers.ControleLaitier))

@@ -51,4 +51,17 @@ Public Class VerifCotisationBovinTests
         Assert.True(CBool(Valeur("Lordaren", "SELECT AvecFactMouvements FROM Cotisation WHERE IdCotisation = 1")))
     End Sub
 
+    <Fact>
+    Public Sub VerifEff_EmptyHerds_CancelSaved()
+        Donnees()
+        Using f = Ecran(Of VerifCotisationEffBovin)()
+            Ctl(Of KryptonRadioButton)(f, "rd_CheptVide").Checked = True
+            Ctl(Of KryptonButton)(f, "Btn_Rechercher").PerformClick()
+            Assert.Equal({"COLMAR"}, Lignes(f, "CommuneDataGridViewTextBoxColumn"))
+            Commande(f, "Annuler cette cotisation")
+            Assert.Equal(True, Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells(0).Value)
+        End Using
+        Assert.Equal("Plus de bovins.", Valeur("Lordaren", "SELECT MotifAnnulation FROM Cotisation WHERE IdCotisation = 2 AND FactureAnnule"))
+    End Sub
+
 End Class

@@ -150,6 +150,25 @@ Namespace Facturation.Objets
             End Set
         End Property
 
+        ''' <summary>The cancellation's date and reason, under the names the checking screens use.</summary>
+        Public Property FactureDateAnnulation As Date
+            Get
+                Return DateAnnulation
+            End Get
+            Set(value As Date)
+                DateAnnulation = value
+            End Set
+        End Property
+
+        Public Property FactureMotifAnnulation As String
+            Get
+                Return MotifAnnulation
+            End Get
+            Set(value As String)
+                MotifAnnulation = value
+            End Set
+        End Property
+
         Public Property DateAnnulation As Date
             Get
                 Return CType(GetValeur("DateAnnulation"), Date)
@@ -1369,6 +1388,13 @@ Namespace Facturation.Objets
         ''' <summary>A fee read from a row of table Cotisation.</summary>
         Friend Shared Function FromRow(r As DataRow) As Cotisation
             Dim c As New Cotisation With {.IdCotisation = CInt(r("IdCotisation"))}
+            c.Lire(r)
+            Return c
+        End Function
+
+        ''' <summary>A fee of kind <typeparamref name="T"/> read from a row of table Cotisation.</summary>
+        Friend Shared Function FromRow(Of T As {Cotisation, New})(r As DataRow) As T
+            Dim c As New T With {.IdCotisation = CInt(r("IdCotisation"))}
             c.Lire(r)
             Return c
         End Function

@@ -132,6 +132,14 @@ Namespace Facturation.Objets
             End Get
         End Property
 
+        ''' <summary>The name of the way the type selects its fees' figures ("Liste des bovins présents").</summary>
+        Public ReadOnly Property LibelleModeSelection As String
+            Get
+                Dim d As CotisationModeSelectionDictionary = CotisationModeSelectionDictionary.NewInstance()
+                Return If(CodeModeSelection IsNot Nothing AndAlso d.ContainsKey(CodeModeSelection), d(CodeModeSelection).LibRef, CodeModeSelection)
+            End Get
+        End Property
+
         ''' <summary>The name of the departments the type selects its breeders in ("Haut-Rhin").</summary>
         Public ReadOnly Property LibelleDepartementSelection As String
             Get
