@@ -62,6 +62,7 @@ Public Class MainWindow
         Entree(gestionCotisation, "FactListeCompta", "Liste pour comptabilité", Function(s) New FactListeCompta(s))
         Entree(gestionCotisation, "GestBordereaux", "Gestion des bordereaux", Function(s) New GestBordereaux(s))
         Entree(gestionCotisation, "ValidePaiementBordereau", "Validation des cotisations pour bordereaux", Function(s) New ValidePaiementBordereau(s))
+        Entree(gestionCotisation, "MiseFacturationCotisation", "Mise en facturation des cotisations", Function(s) New MiseFacturationCotisation(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub

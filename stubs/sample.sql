@@ -323,3 +323,7 @@ UPDATE Facture SET PaiementCodeTypeValidation = 'V', PaiementDateValidation = CU
 UPDATE TypeCotisation SET AvecFactMouvements = 1, AvecRemiseNotifElectronique = 1, AvecForfaitNotificationElectronique = 1 WHERE IdTypeCotisation = 101;
 UPDATE Cotisation SET NombreMouvementElectronique = 12, AvecFactMouvements = 1 WHERE IdCotisation = 101;
 UPDATE Cotisation SET NombreMouvementPapier = 4, NombreMouvementElectronique = 20 WHERE IdCotisation = 102;
+
+-- Billing the fees: the partly paid invoice of the CRAEL bovine type is already in billing.
+USE lordaren;
+UPDATE Facture SET DateMiseFacturation = MAKEDATE(YEAR(CURDATE()), 25), DateLimitePaiement = MAKEDATE(YEAR(CURDATE()), 56) WHERE IdFacture = 32;

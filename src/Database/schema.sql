@@ -1025,3 +1025,11 @@ CREATE TABLE OrganismeOptionsComptabilite (
 -- electronic notification discount.
 ALTER TABLE Cotisation ADD COLUMN IF NOT EXISTS AvecFactMouvements BOOL NOT NULL DEFAULT 0,
     ADD COLUMN IF NOT EXISTS AvecRemiseNotifElectronique BOOL NOT NULL DEFAULT 0;
+
+-- ---------------------------------------------------------------------------------------------
+-- Billing the fees (MiseFacturationCotisation): the day an invoice was put into billing and the
+-- day it is to be paid by (both null while it is not in billing).
+-- ---------------------------------------------------------------------------------------------
+USE lordaren;
+
+ALTER TABLE Facture ADD DateMiseFacturation DATE NULL, ADD DateLimitePaiement DATE NULL;

@@ -224,7 +224,7 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
     Public Class LabeledDateSelector
         Inherits LabeledControl
 
-        Private ReadOnly _Picker As DateTimePicker
+        Private WithEvents _Picker As DateTimePicker
 
         Public Sub New()
             Me.New(New DateTimePicker With {.ShowCheckBox = True, .Format = DateTimePickerFormat.Short})
@@ -233,6 +233,13 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Private Sub New(picker As DateTimePicker)
             MyBase.New(picker)
             _Picker = picker
+        End Sub
+
+        ''' <summary>The Delete key empties the date (unticks the box).</summary>
+        Public Property ClearOnDeletePressed As Boolean
+
+        Private Sub Picker_KeyDown(sender As Object, e As KeyEventArgs) Handles _Picker.KeyDown
+            If ClearOnDeletePressed AndAlso e.KeyCode = Keys.Delete Then _Picker.Checked = False
         End Sub
 
         Public Property CustomFormat As String

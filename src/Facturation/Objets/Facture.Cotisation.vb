@@ -18,7 +18,7 @@ Namespace Facturation.Objets
             End Using
         End Function
 
-        ''' <summary>Reads the invoice's amounts and state again.</summary>
+        ''' <summary>Reads the invoice's amounts, state and billing dates again.</summary>
         Public Sub Reload()
             Dim f As Facture = LoadCotisation(IdCotisation)
             If f Is Nothing Then Return
@@ -28,6 +28,8 @@ Namespace Facturation.Objets
             Statut = f.Statut
             NumeroTitre = f.NumeroTitre
             DateTitre = f.DateTitre
+            DateMiseFacturation = f.DateMiseFacturation
+            DateLimitePaiement = f.DateLimitePaiement
             InvalidateRelatedEditions()
         End Sub
 

@@ -156,7 +156,9 @@ Namespace Facturation.Objets
                 .DateTitre = ValeurColonne(Of Date)(r, "DateTitre"),
                 .AnneeMoisCL = ValeurColonne(Of String)(r, "AnneeMoisCL"),
                 .IdCommande = ValeurColonne(Of Integer)(r, "IdCommande"),
-                .IdCotisation = ValeurColonne(Of Integer)(r, "IdCotisation")}
+                .IdCotisation = ValeurColonne(Of Integer)(r, "IdCotisation"),
+                .DateMiseFacturation = ValeurColonne(Of Date?)(r, "DateMiseFacturation"),
+                .DateLimitePaiement = ValeurColonne(Of Date?)(r, "DateLimitePaiement")}
         End Function
 
     End Class
@@ -176,7 +178,7 @@ Namespace Facturation.Objets
 
     ''' <summary>A list of invoices.</summary>
     Public Class FactureCollection
-        Inherits BindingList(Of Facture)
+        Inherits SelectableCollection(Of Facture)
 
         ''' <summary>
         ''' The unpaid invoices: not cancelled, not fully paid, titled on or before @DtMax; only those of

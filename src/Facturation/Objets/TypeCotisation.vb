@@ -148,6 +148,17 @@ Namespace Facturation.Objets
             End Get
         End Property
 
+        ''' <summary>
+        ''' The department the type selects its breeders in, as a zone to choose a department from: a
+        ''' department's number ("68"), or AllFrance for a code of several ("AL" Alsace, "TD" all).
+        ''' </summary>
+        Public ReadOnly Property DepartementSelectionEnum As Departement
+            Get
+                Dim numero As Integer
+                Return If(Integer.TryParse(CodeDepartementSelection, numero), CType(numero, Departement), Departement.AllFrance)
+            End Get
+        End Property
+
         ''' <summary>The code of the organisme the type belongs to.</summary>
         Public Property CodeOrganisme As String
             Get
