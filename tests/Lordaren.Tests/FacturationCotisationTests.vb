@@ -10,27 +10,27 @@ Public Class FacturationCotisationTests
     Private Shared ReadOnly Annee As Integer = Date.Today.Year
 
     ''' <summary>
-    ''' A bovine type (70) of the CRAEL in 68 with four titled invoices: 171 of GAEC A (HCP, unpaid), 172
+    ''' A bovine type (70) of the CRAHR in 68 with four titled invoices: 171 of GAEC A (HCP, unpaid), 172
     ''' of EARL B (CPL, unpaid, already in billing), 173 of FERME C (HCP, paid) and 174 (HCP, cancelled).
     ''' </summary>
     Private Shared Sub Factures()
         Sql("Lordaren", "DELETE FROM Facture WHERE IdCotisation IS NOT NULL; DELETE FROM Cotisation; DELETE FROM TypeCotisation WHERE IdTypeCotisation = 70;
             DELETE FROM Tiers WHERE IdTiers IN (71, 72, 73) OR NumeroTiers IN ('FR68071071', 'FR68072072', 'FR68073073');
-            INSERT IGNORE INTO Organisme VALUES ('CRAEL', 'CRA');
+            INSERT IGNORE INTO Organisme VALUES ('CRAHR', 'CRA Haut-Rhin');
             INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Commune) VALUES (71, 'FR68071071', 'GAEC A', 'COLMAR'), (72, 'FR68072072', 'EARL B', 'MULHOUSE'), (73, 'FR68073073', 'FERME C', 'THANN');
-            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, CodeDepartementSelection) VALUES (70, " & Annee & ", 'CRAEL', 'BO', 'Cotisation bovine', '68');
+            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, CodeDepartementSelection) VALUES (70, " & Annee & ", 'CRAHR', 'BO', 'Cotisation bovine', '68');
             INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, Departement, CategorieEleveur) VALUES (171, 70, 68, 'HCP'), (172, 70, 68, 'CPL'), (173, 70, 68, 'HCP'), (174, 70, 68, 'HCP');
             INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, Annule, NumeroTitre, DateTitre, IdCotisation, DateMiseFacturation, DateLimitePaiement) VALUES
-              (171, 71, 'CRAEL', 'COT', 171, " & Annee & ", 'Cotisation bovine', 'Titrée', 48, 0, 0, 'T-171', CURDATE(), 171, NULL, NULL),
-              (172, 72, 'CRAEL', 'COT', 172, " & Annee & ", 'Cotisation bovine', 'Titrée', 62.4, 0, 0, 'T-172', CURDATE(), 172, '2026-01-05', '2026-02-05'),
-              (173, 73, 'CRAEL', 'COT', 173, " & Annee & ", 'Cotisation bovine', 'Titrée', 55.2, 55.2, 0, 'T-173', CURDATE(), 173, NULL, NULL),
-              (174, 71, 'CRAEL', 'COT', 174, " & Annee & ", 'Cotisation bovine', 'Annulée', 25, 0, 1, 'T-174', CURDATE(), 174, NULL, NULL);")
+              (171, 71, 'CRAHR', 'COT', 171, " & Annee & ", 'Cotisation bovine', 'Titrée', 48, 0, 0, 'T-171', CURDATE(), 171, NULL, NULL),
+              (172, 72, 'CRAHR', 'COT', 172, " & Annee & ", 'Cotisation bovine', 'Titrée', 62.4, 0, 0, 'T-172', CURDATE(), 172, '2026-01-05', '2026-02-05'),
+              (173, 73, 'CRAHR', 'COT', 173, " & Annee & ", 'Cotisation bovine', 'Titrée', 55.2, 55.2, 0, 'T-173', CURDATE(), 173, NULL, NULL),
+              (174, 71, 'CRAHR', 'COT', 174, " & Annee & ", 'Cotisation bovine', 'Annulée', 25, 0, 1, 'T-174', CURDATE(), 174, NULL, NULL);")
     End Sub
 
-    ''' <summary>Opens <paramref name="entree"/> and chooses the CRAEL, this year and the bovines (the type follows).</summary>
+    ''' <summary>Opens <paramref name="entree"/> and chooses the CRAHR, this year the bovines (the type follows).</summary>
     Private Shared Function Ecran(Of T As Form)(entree As String) As T
         Dim f = Ouvrir(Of T)(entree)
-        Ctl(Of OrganismeSelector)(f, "ctlOrganisme").Organisme = New Organisme With {.IdOrganisme = "CRAEL"}
+        Ctl(Of OrganismeSelector)(f, "ctlOrganisme").Organisme = New Organisme With {.IdOrganisme = "CRAHR"}
         Ctl(Of AnneeSelector)(f, "ctlAnnee").Annee = New Annee(Annee)
         Ctl(Of LabeledComboBox)(f, "cmbEspece").SelectedValue = "BO"
         Application.DoEvents()
