@@ -15,16 +15,16 @@ Public Class FacturationCotisationTests
     ''' </summary>
     Private Shared Sub Factures()
         Sql("Lordaren", "DELETE FROM Facture WHERE IdCotisation IS NOT NULL; DELETE FROM Cotisation; DELETE FROM TypeCotisation WHERE IdTypeCotisation = 70;
-            DELETE FROM Tiers WHERE IdTiers IN (71, 72, 73) OR NumeroTiers IN ('FR68071071', 'FR68072072', 'FR68073073');
+            DELETE FROM Tiers WHERE IdTiers IN (171, 172, 173) OR NumeroTiers IN ('FR68071071', 'FR68072072', 'FR68073073');
             INSERT IGNORE INTO Organisme VALUES ('CRAHR', 'CRA Haut-Rhin');
-            INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Commune) VALUES (71, 'FR68071071', 'GAEC A', 'COLMAR'), (72, 'FR68072072', 'EARL B', 'MULHOUSE'), (73, 'FR68073073', 'FERME C', 'THANN');
+            INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Commune) VALUES (171, 'FR68071071', 'GAEC A', 'COLMAR'), (172, 'FR68072072', 'EARL B', 'MULHOUSE'), (173, 'FR68073073', 'FERME C', 'THANN');
             INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, CodeDepartementSelection) VALUES (70, " & Annee & ", 'CRAHR', 'BO', 'Cotisation bovine', '68');
             INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, Departement, CategorieEleveur) VALUES (171, 70, 68, 'HCP'), (172, 70, 68, 'CPL'), (173, 70, 68, 'HCP'), (174, 70, 68, 'HCP');
             INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, Annule, NumeroTitre, DateTitre, IdCotisation, DateMiseFacturation, DateLimitePaiement) VALUES
-              (171, 71, 'CRAHR', 'COT', 171, " & Annee & ", 'Cotisation bovine', 'Titrée', 48, 0, 0, 'T-171', CURDATE(), 171, NULL, NULL),
-              (172, 72, 'CRAHR', 'COT', 172, " & Annee & ", 'Cotisation bovine', 'Titrée', 62.4, 0, 0, 'T-172', CURDATE(), 172, '2026-01-05', '2026-02-05'),
-              (173, 73, 'CRAHR', 'COT', 173, " & Annee & ", 'Cotisation bovine', 'Titrée', 55.2, 55.2, 0, 'T-173', CURDATE(), 173, NULL, NULL),
-              (174, 71, 'CRAHR', 'COT', 174, " & Annee & ", 'Cotisation bovine', 'Annulée', 25, 0, 1, 'T-174', CURDATE(), 174, NULL, NULL);")
+              (171, 171, 'CRAHR', 'COT', 171, " & Annee & ", 'Cotisation bovine', 'Titrée', 48, 0, 0, 'T-171', CURDATE(), 171, NULL, NULL),
+              (172, 172, 'CRAHR', 'COT', 172, " & Annee & ", 'Cotisation bovine', 'Titrée', 62.4, 0, 0, 'T-172', CURDATE(), 172, '2026-01-05', '2026-02-05'),
+              (173, 173, 'CRAHR', 'COT', 173, " & Annee & ", 'Cotisation bovine', 'Titrée', 55.2, 55.2, 0, 'T-173', CURDATE(), 173, NULL, NULL),
+              (174, 171, 'CRAHR', 'COT', 174, " & Annee & ", 'Cotisation bovine', 'Annulée', 25, 0, 1, 'T-174', CURDATE(), 174, NULL, NULL);")
     End Sub
 
     ''' <summary>Opens <paramref name="entree"/> and chooses the CRAHR, this year the bovines (the type follows).</summary>
