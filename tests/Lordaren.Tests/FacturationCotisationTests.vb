@@ -1,4 +1,5 @@
 Imports GallaTor.Objets.References
+Imports GallaTor.UI.Core
 Imports GallaTor.Winforms.KryptonToolkit.Controls
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 Imports Lordaren.InterServices.Objets
@@ -91,6 +92,24 @@ Public Class FacturationCotisationTests
             ' 171 was not in billing: it stays ticked.
             Assert.Equal({True, False}, Ctl(Of DataGridView)(f, "dGridFactures").Rows.Cast(Of DataGridViewRow).Take(2).Select(Function(r) CBool(r.DataBoundItem.Selected)))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub RetraitCvo_SplitsTheCvoOffTheTickedFee()
+        Factures()
+        Sql("Lordaren", "DELETE FROM CotisationArticle WHERE IdCotisation = 171;
+            UPDATE Cotisation SET NumeroTiers = 'FR68071071', CodeOrganisme = 'CRAHR', Annee = " & Annee & " WHERE IdCotisation = 171; UPDATE Facture SET NumeroTitre = NULL WHERE IdFacture = 171;
+            INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva) VALUES (171, 'FIXE', 'Forfait', 1, 30, 0.2), (171, 'CVOB', 'C.V.O Bovins', 10, 1, 0.2);")
+        Dim msgs = Messages()
+        UserMessage.ReponseEnregistree = UserMessageResponse.OK
+        Using f = Ecran(Of RetraitCvoCotisation)("RetraitCvoCotisation")
+            Cliquer(f, "Btn_Rechercher")
+            Assert.Equal(1, Ctl(Of DataGridView)(f, "dGridFactures").Rows.Count)
+            Cocher(f, "dGridFactures", "colNumTiers", "FR68071071")
+            Cliquer(f, "Btn_RetirerCVO")
+        End Using
+        UserMessage.ReponseEnregistree = UserMessageResponse.Yes
+        Assert.Equal("", String.Join(" / ", msgs) & Valeur("Lordaren", "SELECT MontantCvoRetireHT FROM Cotisation WHERE IdCotisation = 171"))
     End Sub
 
 End Class

@@ -994,6 +994,25 @@ Namespace Facturation.Objets
 
 #Region " CVO "
 
+        ''' <summary>The fee bills some CVO.</summary>
+        Public ReadOnly Property HasCvo As Boolean
+            Get
+                Return ArticlesCvo.Any(Function(a) a.ReelHT > 0)
+            End Get
+        End Property
+
+        Public ReadOnly Property LibelleCvoTotalTtc As Decimal
+            Get
+                Return ArticlesCvo.Sum(Function(a) a.ReelTtc)
+            End Get
+        End Property
+
+        Public ReadOnly Property FactureLibelleNumeroOrdre As String
+            Get
+                Return Facture?.LibelleNumeroOrdre
+            End Get
+        End Property
+
         Public ReadOnly Property HasCvoRetiree As Boolean
             Get
                 Return MontantCvoRetireHT.HasValue
