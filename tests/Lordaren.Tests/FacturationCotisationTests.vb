@@ -109,7 +109,8 @@ Public Class FacturationCotisationTests
             Cliquer(f, "Btn_RetirerCVO")
         End Using
         UserMessage.ReponseEnregistree = UserMessageResponse.Yes
-        Assert.Equal("", String.Join(" / ", msgs) & Valeur("Lordaren", "SELECT MontantCvoRetireHT FROM Cotisation WHERE IdCotisation = 171"))
+        Assert.Single(msgs)
+        Assert.NotNull(Valeur("Lordaren", "SELECT IdBordereauTransDetteAtm FROM Cotisation WHERE IdCotisation = 171"))
     End Sub
 
 End Class
