@@ -327,3 +327,6 @@ UPDATE Cotisation SET NombreMouvementPapier = 4, NombreMouvementElectronique = 2
 -- Billing the fees: the partly paid invoice of the CRAEL bovine type is already in billing.
 USE lordaren;
 UPDATE Facture SET DateMiseFacturation = MAKEDATE(YEAR(CURDATE()), 25), DateLimitePaiement = MAKEDATE(YEAR(CURDATE()), 56) WHERE IdFacture = 32;
+
+-- Withdrawing the CVO (RetraitCvoCotisation): the untitled fee of CA67 bills the CVO of 12 UBE.
+UPDATE CotisationArticle SET Quantite = 12 WHERE IdCotisation = 102 AND CodeModeDecompte = 'CVOB';
