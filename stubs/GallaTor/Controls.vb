@@ -44,6 +44,9 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             input.Dock = DockStyle.Fill
             Controls.Add(input)
             Controls.Add(_Label)
+            ' Mono hands a source DBNull for an empty value even where its property is a String, which
+            ' fails the control's validation (and so every close of its form); .NET hands Nothing.
+            AddHandler DataBindings.CollectionChanged, Sub(s, e) If TypeOf e.Element Is Binding Then DirectCast(e.Element, Binding).DataSourceNullValue = Nothing
         End Sub
 
         Public Property LabelText As String

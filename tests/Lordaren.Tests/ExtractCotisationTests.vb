@@ -67,6 +67,27 @@ Public Class ExtractCotisationTests
     End Sub
 
     <Fact>
+    Public Sub Visualiser_TheChangeKeptOnClosingComesBackToTheList()
+        Donnees()
+        Dim msgs = Messages()
+        Using f = Ecran()
+            Ctl(Of KryptonCheckBox)(f, "Ck_ElevHCP").Checked = True
+            Ctl(Of LabeledComboBox)(f, "cmbDepartement").SelectedValue = "AL"
+            Ctl(Of KryptonButton)(f, "btnExtract").PerformClick()
+            QuandOuvert(Of MajCotisation)(Sub(m)
+                                               Ctl(Of LabeledTextBox)(m, "txtCommune").Text = "COLMAR"
+                                               m.ValidateChildren()
+                                               Ctl(Of KryptonButton)(m, "btnFermer").PerformClick()
+                                           End Sub)
+            Ctl(Of KryptonButton)(f, "btnVisualiser").PerformClick()
+            Assert.Empty(Application.OpenForms.OfType(Of MajCotisation)())
+            Assert.Equal({"FR67011011 COLMAR", "FR68013013 "}, Lignes(f))
+        End Using
+        Assert.Equal({"Valider les modifications ?"}, msgs.Select(Function(m) m.Split("|"c)(0)))
+        Assert.Equal("COLMAR", Valeur("Lordaren", "SELECT FactureCommune FROM Cotisation WHERE NumeroTiers = 'FR67011011'"))
+    End Sub
+
+    <Fact>
     Public Sub Extraire_OnlyTheCategoriesTicked_AndEachHerdOnce()
         Donnees()
         Using f = Ecran()
