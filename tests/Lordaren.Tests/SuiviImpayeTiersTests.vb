@@ -1,6 +1,7 @@
 Imports System.Diagnostics
 Imports GallaTor.Winforms.KryptonToolkit.Controls
 Imports Lordaren.Facturation.Objets
+Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Controls
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
 Imports Lordaren.Facturation.Winforms.KryptonToolkit.Forms.Editions
@@ -183,6 +184,42 @@ Public Class SuiviImpayeTiersTests
             Assert.DoesNotContain("001302", pdf)
             Assert.Equal({"https://octagri.example/E2"}, liens)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub DetailFacture_OpensTheInvoiceTheOrderAndTheFeeReadOnly()
+        Donnees()
+        MajCotisationTests.Donnees()
+        Sql("Lordaren", "UPDATE Facture SET IdTiers = 2, TypeFacture = 'IPG' WHERE IdCotisation = 101")
+        Messages()
+        Dim vus As New List(Of String)
+        Using f = Ouvert("SuiviImpayeTiersIpg")
+            Ctl(Of LabeledDateSelector)(f, "txtDtMaxRech").Value = New Date(2026, 6, 30)
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            Dim grille = Ctl(Of DataGridView)(f, "dGrid_Impayes")
+            grille.CurrentCell = grille.Rows(1).Cells("colCheptel")
+            QuandOuvert(Of DetailImpayeTiers)(
+                Sub(d)
+                    Dim factures = Ctl(Of DataGridView)(d, "dGrid_Factures")
+                    Voir(Of Facturation.Winforms.KryptonToolkit.Forms.MajFacture)(d, "001302", vus)
+                    Voir(Of Facturation.Winforms.KryptonToolkit.Forms.Commandes.MajCommande)(d, "001301", vus)
+                    Voir(Of MajCotisation)(d, "001501", vus)
+                    d.Close()
+                End Sub)
+            Ctl(Of Button)(f, "btnViewDetail").PerformClick()
+        End Using
+        Assert.Equal({"MajFacture True Facture 001302", "MajCommande True Commande CDE-0042", "MajCotisation True"}, vus)
+    End Sub
+
+    ''' <summary>Opens invoice <paramref name="numero"/> of the detail <paramref name="d"/> with "Détail facture"; notes the form shown, read-only or not, and closes it.</summary>
+    Private Shared Sub Voir(Of T As Form)(d As Form, numero As String, vus As List(Of String))
+        Dim factures = Ctl(Of DataGridView)(d, "dGrid_Factures")
+        factures.CurrentCell = factures.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("Col_NumOrdre").Value) = numero).Cells("Col_NumOrdre")
+        QuandOuvert(Of T)(Sub(m)
+                              vus.Add(m.GetType().Name & " " & CStr(CallByName(m, "LectureSeule", CallType.Get)) & If(TypeOf m Is MajCotisation, "", " " & m.Text))
+                              Ctl(Of Button)(m, "btnFermer").PerformClick()
+                          End Sub)
+        Ctl(Of Button)(d, "btnViewDetail").PerformClick()
     End Sub
 
     <Fact>
