@@ -57,7 +57,7 @@ Namespace Facturation.Objets
             MyBase.RemoveItem(index)
         End Sub
 
-        ''' <summary>Adds, keeps or removes <paramref name="detail"/> as <paramref name="action"/> says.</summary>
+        ''' <summary>Adds, keeps or removes <paramref name="detail"/> as <paramref name="action"/> says, written at once.</summary>
         Public Sub UpdateElement(detail As DetailCotisationVolaille, action As ActionRealiseSurObjet)
             If detail Is Nothing Then Throw New ArgumentNullException(NameOf(detail))
             Select Case action
@@ -69,6 +69,7 @@ Namespace Facturation.Objets
                     If Not Contains(detail) Then Throw New UpdateEntityCollectionException(Of DetailCotisationVolaille)("Ce détail n'appartient pas à la cotisation.")
                     ResetItem(IndexOf(detail))
             End Select
+            SaveToDatabase()
         End Sub
 
         ''' <summary>Removes every detail, each deleted at the next save.</summary>
