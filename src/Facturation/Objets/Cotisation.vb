@@ -1119,10 +1119,10 @@ Namespace Facturation.Objets
             End Get
         End Property
 
-        ''' <summary>The flat CVO of the fee's species (unit price of article FIBF or FIOC).</summary>
+        ''' <summary>The flat CVO of the fee's species (unit price of article FIBF, FIOF or FIRT).</summary>
         Public ReadOnly Property MontantCvoForfaitHT As Decimal
             Get
-                For Each code As String In {"FIBF", "FIOC"}
+                For Each code As String In {"FIBF", "FIOF", "FIRT"}
                     If ArticlesTous.ContainsKey(code) Then Return ArticlesTous(code).PrixUnitaire
                 Next
                 Return 0
@@ -1293,7 +1293,8 @@ Namespace Facturation.Objets
                 Case "CVOC" : Return si(AvecCvoCaprins, UbeTotalCaprins)
                 Case "CICR" : Return si(AvecCvoCaprins, UbeCaprinsReproducteurs)
                 Case "CICE" : Return si(AvecCvoCaprins, UbeCaprinsEngraissement)
-                Case "FIOC" : Return si(AvecForfaitCvoOC OrElse AvecNewForfaitCvoOC, 1)
+                Case "FIRT" : Return si(AvecForfaitCvoOC, 1)
+                Case "FIOF" : Return si(AvecNewForfaitCvoOC, 1)
                 Case "FIBF" : Return si(Not AvecCvoBovins, 1)
                 Case "FIEL" : Return si(AvecAbonnementNotifElectronique, 1)
                 Case "VXCP" : Return si(AvecFactVeauxCPB, NombreVeauxCPB)
