@@ -842,13 +842,31 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
 
         ''' <summary>Adds one row when the user enters the new row (Mono's grid, moving onto the row it has just added, adds a second one).</summary>
         Protected Overrides Sub OnUserAddedRow(e As DataGridViewRowEventArgs)
-            If _AjoutEnCours Then Return
+            If _AjoutEnCours OrElse _LigneValidee Then
+                _LigneValidee = False
+                Return
+            End If
             _AjoutEnCours = True
             Try
                 MyBase.OnUserAddedRow(e)
             Finally
                 _AjoutEnCours = False
             End Try
+        End Sub
+
+        Private _LigneValidee As Boolean
+
+        ''' <summary>
+        ''' Keeps the item of the new row once one of its cells is edited, as the .NET grid does (Mono's grid leaves it
+        ''' pending, then moves onto a new row, which cancels it and adds another).
+        ''' </summary>
+        Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
+            MyBase.OnCellEndEdit(e)
+            Dim cm = TryCast(If(MyBase.DataSource Is Nothing, Nothing, BindingContext(MyBase.DataSource, MyBase.DataMember)), CurrencyManager)
+            If AllowUserToAddRows AndAlso e.RowIndex = NewRowIndex AndAlso cm IsNot Nothing AndAlso cm.Position = e.RowIndex Then
+                cm.EndCurrentEdit()
+                _LigneValidee = True
+            End If
         End Sub
 
         ''' <summary>Commits the current cell's edit to the bound item (Mono's grid only does so when the edit ends).</summary>
@@ -921,6 +939,15 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         ''' Binds the column to its new property, as the .NET grid does: Mono's grid keeps a bound column on
         ''' the property it was first bound to, until the grid is bound again.
         ''' </summary>
+        ''' <summary>Gives a combo column the cell that shows the labels of its list (DataGridViewListeCell).</summary>
+        Protected Overrides Sub OnColumnAdded(e As DataGridViewColumnEventArgs)
+            Dim colonne = TryCast(e.Column, DataGridViewComboBoxColumn)
+            If colonne IsNot Nothing AndAlso TypeOf colonne.CellTemplate IsNot DataGridViewListeCell Then
+                colonne.CellTemplate = New DataGridViewListeCell With {.DataSource = colonne.DataSource, .DisplayMember = colonne.DisplayMember, .ValueMember = colonne.ValueMember}
+            End If
+            MyBase.OnColumnAdded(e)
+        End Sub
+
         Protected Overrides Sub OnColumnDataPropertyNameChanged(e As DataGridViewColumnEventArgs)
             MyBase.OnColumnDataPropertyNameChanged(e)
             If DataSource IsNot Nothing Then
@@ -928,6 +955,46 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
                 DataSource = Nothing
                 DataSource = source
             End If
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' A combo cell that shows the label (DisplayMember) of its value (ValueMember) from its list, and takes back the
+    ''' value of the label chosen, as the .NET cell does (Mono's cell shows the value and stores the label).
+    ''' </summary>
+    Public Class DataGridViewListeCell
+        Inherits DataGridViewComboBoxCell
+
+        Private Shared Function Membre(item As Object, nom As String) As Object
+            Return If(String.IsNullOrEmpty(nom), item, TypeDescriptor.GetProperties(item).Find(nom, True)?.GetValue(item))
+        End Function
+
+        ''' <summary>The member <paramref name="vers"/> of the item whose member <paramref name="de"/> is <paramref name="valeur"/>, Nothing when none.</summary>
+        Private Function Chercher(valeur As Object, de As String, vers As String) As Object
+            Dim liste = TryCast(If(DataSource Is Nothing, Nothing, ListBindingHelper.GetList(DataSource)), IEnumerable)
+            If liste Is Nothing OrElse valeur Is Nothing Then Return Nothing
+            For Each item As Object In liste
+                If Object.Equals(Membre(item, de), valeur) Then Return Membre(item, vers)
+            Next
+            Return Nothing
+        End Function
+
+        Protected Overrides Function GetFormattedValue(value As Object, rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, valueTypeConverter As TypeConverter,
+                                                       formattedValueTypeConverter As TypeConverter, context As DataGridViewDataErrorContexts) As Object
+            Dim libelle As Object = Chercher(value, ValueMember, DisplayMember)
+            Return If(libelle Is Nothing, MyBase.GetFormattedValue(value, rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context), libelle.ToString())
+        End Function
+
+        Public Overrides Function ParseFormattedValue(formattedValue As Object, cellStyle As DataGridViewCellStyle, formattedValueTypeConverter As TypeConverter,
+                                                      valueTypeConverter As TypeConverter) As Object
+            Return If(Chercher(formattedValue, DisplayMember, ValueMember), MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter))
+        End Function
+
+        ''' <summary>Opens the list on the cell's label (Mono's opens it on the first).</summary>
+        Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, dataGridViewCellStyle As DataGridViewCellStyle)
+            MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+            Dim liste = TryCast(DataGridView.EditingControl, ComboBox)
+            If liste IsNot Nothing AndAlso DataSource IsNot Nothing Then liste.SelectedIndex = liste.FindStringExact(If(initialFormattedValue, "").ToString())
         End Sub
     End Class
 

@@ -182,6 +182,35 @@ Public Class TypeCotisationTests
         Assert.StartsWith("Valider les modifications ?|", msgs(0))
     End Sub
 
+    ''' <summary>Picks the entry that starts with <paramref name="texte"/> in the list of a cell of the grid's row <paramref name="ligne"/>, as a user does.</summary>
+    Private Shared Sub Choisir(grid As DataGridView, ligne As Integer, colonne As String, texte As String)
+        grid.CurrentCell = grid.Rows(ligne).Cells(colonne)
+        grid.BeginEdit(True)
+        Dim liste = DirectCast(grid.EditingControl, ComboBox)
+        liste.SelectedIndex = liste.FindString(texte)
+        grid.EndEdit()
+    End Sub
+
+    <Fact>
+    Public Sub MajTypeCotisation_AnArticleChosenInTheGridsNewRow_IsSaved()
+        Types()
+        Dim msgs = Messages()
+        Using f = Ecran()
+            Dim libelles As String = Nothing
+            OuvrirFiche(f, 0, Sub(d)
+                                  Dim grid = Ctl(Of DataGridView)(d, "dgwArticles")
+                                  Choisir(grid, 1, "CodeModeDecompte", "Nombre de bovins")
+                                  Choisir(grid, 1, "CodeTarifArticle", "Par bovin")
+                                  libelles = grid.Rows(0).Cells("CodeModeDecompte").FormattedValue & "/" & grid.Rows(1).Cells("CodeTarifArticle").FormattedValue
+                                  Cliquer(d, "Btn_Enregistrer")
+                                  Cliquer(d, "btnFermer")
+                              End Sub)
+            Assert.StartsWith("Quantité fixe/Par bovin", libelles)
+        End Using
+        Assert.Equal("FIXE-1,NBBO-2", Valeur("Lordaren", "SELECT GROUP_CONCAT(CONCAT(CodeModeDecompte, '-', CodeTarifArticle) ORDER BY IdArticle) FROM TypeCotisationArticle WHERE IdTypeCotisation = 1"))
+        Assert.Empty(msgs)
+    End Sub
+
     <Fact>
     Public Sub MajTypeCotisation_CancelReloadsTheType_AndATypeInUseCantBeChanged()
         Types()
