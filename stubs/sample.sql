@@ -330,3 +330,59 @@ UPDATE Facture SET DateMiseFacturation = MAKEDATE(YEAR(CURDATE()), 25), DateLimi
 
 -- Withdrawing the CVO (RetraitCvoCotisation): the untitled fee of CA67 bills the CVO of 12 UBE.
 UPDATE CotisationArticle SET Quantite = 12 WHERE IdCotisation = 102 AND CodeModeDecompte = 'CVOB';
+
+-- One fee's panels (MajCotisation): what the other reload buttons read. A second bovine type of CA67
+-- (tags, N98 stock, APCA average with the ASDA shares, CPB) billed to the GAEC DU RIED; a sheep and
+-- goat type (censuses, flat CVO, circulation documents, electronic notification) billed to a
+-- sheepfold; a poultry type (placements, hardship fund on turkeys) billed to a poultry farm.
+USE ede;
+INSERT IGNORE INTO Cheptel (NumCheptel, Nom) VALUES ('FR67021021', 'BERGERIE DU HOHWALD'), ('FR67031031', 'AVICULTURE DU RIED');
+INSERT INTO Boucle (NumBoucle, NumCheptel, TypeBoucle, Technologie, DateLivraison, DatePose) VALUES
+    ('FR6700100207', 'FR67001001', '4', 'FDX', '2025-06-10', NULL), ('FR6700100208', 'FR67001001', '8', 'HDX', '2025-10-02', NULL);
+INSERT INTO SuiviApca VALUES ('FR67001001', '2025', 'TBE003', 91.60);
+INSERT INTO CheptelAsda VALUES ('FR67001001', '2020-01-01', NULL, 0, 1);
+INSERT INTO ContratCpb VALUES ('FR67001001', '56', '2024-01-01', '2026-12-31');
+INSERT IGNORE INTO Bovin (NumBovin, Sexe, Race, DateNaissance) VALUES
+    ('FR6700100901', 'M', '56', '2025-03-01'), ('FR6700100902', 'F', '56', '2025-04-01'), ('FR6700100903', 'F', '66', '2025-04-01');
+INSERT INTO Presence (NumCheptel, NumBovin, DateEntree, CauseEntree) VALUES
+    ('FR67001001', 'FR6700100901', '2025-03-01', 'N'), ('FR67001001', 'FR6700100902', '2025-04-01', 'N'), ('FR67001001', 'FR6700100903', '2025-04-01', 'N');
+INSERT INTO RecensementOC (NumCheptel, AnneeBdni, OvinsLaitReproducteurs, OvinsViandeReproducteurs, OvinsEngraissesAnneePassee, CaprinsLaitReproducteurs) VALUES
+    ('FR67021021', 2024, 60, 20, 30, 10), ('FR67021021', 2026, 150, 40, 60, 12);
+INSERT INTO DocumentCircOC VALUES ('DC2025-01', 'FR67021021', '2025-02-01', 'P'), ('DC2025-02', 'FR67021021', '2025-05-01', 'P'),
+    ('DC2025-03', 'FR67021021', '2025-06-01', 'E');
+
+USE lordaren;
+INSERT INTO AboNotifElec VALUES ('FR67021021', 'EEO', 'Est-Elevage ovins', '2024-01-01', NULL);
+INSERT INTO CvoListeVolaille (NumeroTiers, CodeTypeVolaille, DateMiseEnPlace, Quantite) VALUES
+    ('FR67031031', 'POUL', '2026-02-01', 12000), ('FR67031031', 'POUL', '2026-06-01', 8000), ('FR67031031', 'DIND', '2026-03-01', 25000);
+INSERT INTO TarifArticle (IdTarifArticle, CodeOrganisme, LibelleReference, PrixHT, DateDebut) VALUES
+    (106, 'EDE67', 'C.V.O par UBE ovin ou caprin', 0.90, '2020-01-01'), (107, 'EDE67', 'Forfait C.V.O ovins caprins', 10.00, '2020-01-01'),
+    (108, 'EDE67', 'C.V.O volailles', 5.00, '2020-01-01'), (109, 'EDE67', 'Caisse coup dur volailles (par 1000)', 2.00, '2020-01-01');
+INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection) VALUES
+    (105, 2026, 'EDE67', 'BO', 'Cotisation GDS et boucles bovins', 'SQ', 'AL'), (106, 2026, 'EDE67', 'OC', 'Cotisation ovins caprins', 'LB', 'AL'),
+    (107, 2026, 'EDE67', 'VO', 'Cotisation volailles', 'LB', 'AL');
+INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle) VALUES
+    (105, 'SQAV', 101), (105, 'REBO', 103), (105, 'BN98', 103), (105, 'BN10', 103), (105, 'BREB', 103), (105, 'BR2C', 103), (105, 'BR2E', 103),
+    (105, 'FICP', 105), (105, 'VXCP', 103),
+    (106, 'CVOO', 106), (106, 'CVOC', 106), (106, 'FIRT', 107), (106, 'OCFM', 106), (106, 'DOOC', 104), (106, 'FIEL', 105),
+    (107, 'CVOV', 108), (107, 'CDVO', 109);
+INSERT INTO TypeCotisationCoupDurVolaille (IdTypeCotisation, TypeVolaille) VALUES (107, 'DIND');
+INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, NumeroTiers, TypeTiers, CodeOrganisme, Annee, TypeFacture, DateValeur,
+                        FactureDestinataire1, FactureAdresseVoie, FactureCodePostal, FactureCommune, FacturePays, NombreBovins, AvecForfaitCvoOC) VALUES
+    (105, 105, 'FR67001001', 3, 'EDE67', 2026, 'F', '2026-01-01', 'GAEC DU RIED', '3 rue des Prés', '67600', 'SELESTAT', 'FRANCE', 80, 0),
+    (106, 106, 'FR67021021', 3, 'EDE67', 2026, 'F', '2026-01-01', 'BERGERIE DU HOHWALD', '2 route du Champ du Feu', '67140', 'LE HOHWALD', 'FRANCE', 0, 1),
+    (107, 107, 'FR67031031', 3, 'EDE67', 2026, 'F', '2026-01-01', 'AVICULTURE DU RIED', '9 rue du Rhin', '67860', 'RHINAU', 'FRANCE', 0, 0);
+INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva) VALUES
+    (105, 'SQAV', 'Cot. GDS (Part ASDA Verte)', 80, 1.50, 0.20), (105, 'REBO', 'Remboursement N98', 0, 0.25, 0.20),
+    (105, 'BN98', 'Facturation boucles N98', 0, 0.25, 0.20), (105, 'BN10', 'Facturation boucles N10', 0, 0.25, 0.20),
+    (105, 'BREB', 'Facturation boucles R2', 0, 0.25, 0.20), (105, 'BR2C', 'Facturation boucles R2 Conv.', 0, 0.25, 0.20),
+    (105, 'BR2E', 'Facturation boucles R2 Elec.', 0, 0.25, 0.20), (105, 'FICP', 'Cotisation CPB', 1, 12.00, 0.20), (105, 'VXCP', 'Naissances CPB', 0, 0.25, 0.20),
+    (106, 'CVOO', 'C.V.O Ovins', 0, 0.90, 0.20), (106, 'CVOC', 'C.V.O Caprins', 0, 0.90, 0.20), (106, 'FIRT', 'C.V.O Forfait', 1, 10.00, 0.20),
+    (106, 'OCFM', 'Ovi./Cap. - Part FMSE', 0, 0.90, 0.20), (106, 'DOOC', 'Documents circulation', 0, 0.40, 0.20), (106, 'FIEL', 'Forfait Notif. Elect.', 0, 12.00, 0.20),
+    (107, 'CVOV', 'C.V.O Volailles', 1, 5.00, 0.20), (107, 'CDVO', 'Volailles - Coup Dur', 0, 2.00, 0.20);
+INSERT IGNORE INTO Tiers (NumeroTiers, TypeTiers, Denomination) VALUES ('FR67021021', 3, 'BERGERIE DU HOHWALD'), ('FR67031031', 3, 'AVICULTURE DU RIED');
+INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, Annule, IdCotisation)
+    SELECT t.IdTiers, 'EDE67', 'COT', 1500 + c.IdCotisation, 2026, ty.Libelle, 'Emise',
+           (SELECT SUM(ROUND(a.Quantite * a.PrixUnitaire, 2) * (1 + a.TauxTva)) FROM CotisationArticle a WHERE a.IdCotisation = c.IdCotisation), 0, 0, c.IdCotisation
+    FROM Cotisation c JOIN Tiers t ON t.NumeroTiers = c.NumeroTiers JOIN TypeCotisation ty ON ty.IdTypeCotisation = c.IdTypeCotisation
+    WHERE c.IdCotisation BETWEEN 105 AND 107;

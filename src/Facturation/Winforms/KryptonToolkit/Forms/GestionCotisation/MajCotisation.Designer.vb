@@ -728,7 +728,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.lblMessageCVOForfaitBovin.Size = New System.Drawing.Size(460, 36)
         Me.lblMessageCVOForfaitBovin.Text = "Message CVOForfait Bovin"
         Me.panCvoBovins.Controls.Add(Me.lblMessageCVOForfaitBovin)
-        Me.panCvoBovins.Size = New System.Drawing.Size(580, 341)
+        Me.panCvoBovins.Size = New System.Drawing.Size(580, 250)
         Me.panCvoBovins.AutoScroll = True
         Me.TabPage8.Controls.Add(Me.panCvoBovins)
         Me.tabPanels.TabPages.Add(Me.TabPage8)
@@ -819,7 +819,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.txtUbeOvinsEngr.Size = New System.Drawing.Size(100, 25)
         Me.txtUbeOvinsEngr.DataBindings.Add(New System.Windows.Forms.Binding("Value", Me.dBindCotisation, "UbeOvinsEngraissement", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.panCvoOvins.Controls.Add(Me.txtUbeOvinsEngr)
-        Me.panCvoOvins.Size = New System.Drawing.Size(580, 356)
+        Me.panCvoOvins.Size = New System.Drawing.Size(580, 250)
         Me.panCvoOvins.AutoScroll = True
         Me.TabPage11.Controls.Add(Me.panCvoOvins)
         Me.tabPanels.TabPages.Add(Me.TabPage11)
@@ -892,7 +892,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.txtUbeCaprinsEngr.Size = New System.Drawing.Size(100, 25)
         Me.txtUbeCaprinsEngr.DataBindings.Add(New System.Windows.Forms.Binding("Value", Me.dBindCotisation, "UbeCaprinsEngraissement", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.panCvoCaprins.Controls.Add(Me.txtUbeCaprinsEngr)
-        Me.panCvoCaprins.Size = New System.Drawing.Size(580, 356)
+        Me.panCvoCaprins.Size = New System.Drawing.Size(580, 250)
         Me.panCvoCaprins.AutoScroll = True
         Me.TabPage12.Controls.Add(Me.panCvoCaprins)
         Me.tabPanels.TabPages.Add(Me.TabPage12)
@@ -1022,7 +1022,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.dGridNotifAboNotifElec.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn1, Me.DataGridViewTextBoxColumn2, Me.DataGridViewTextBoxColumn3})
         Me.dGridNotifAboNotifElec.DataSource = Me.dBindServiceNotifElec
         Me.panForfNotElec.Controls.Add(Me.dGridNotifAboNotifElec)
-        Me.panForfNotElec.Size = New System.Drawing.Size(580, 338)
+        Me.panForfNotElec.Size = New System.Drawing.Size(580, 250)
         Me.panForfNotElec.AutoScroll = True
         Me.TabPage16.Controls.Add(Me.panForfNotElec)
         Me.tabPanels.TabPages.Add(Me.TabPage16)
@@ -1225,7 +1225,7 @@ Partial Public NotInheritable Class MajCotisation
         Me.btnRechargerRecensementOC.Size = New System.Drawing.Size(260, 28)
         Me.btnRechargerRecensementOC.Text = "Recharger Recensement OC"
         Me.panRecensementOC.Controls.Add(Me.btnRechargerRecensementOC)
-        Me.panRecensementOC.Size = New System.Drawing.Size(580, 330)
+        Me.panRecensementOC.Size = New System.Drawing.Size(580, 250)
         Me.panRecensementOC.AutoScroll = True
         Me.TabPage23.Controls.Add(Me.panRecensementOC)
         Me.tabPanels.TabPages.Add(Me.TabPage23)
@@ -1233,10 +1233,10 @@ Partial Public NotInheritable Class MajCotisation
         Me.panCaisseCoupDurVolailles.Name = "panCaisseCoupDurVolailles"
         Me.lblExplicationCaisseCoupDurVolailles.Name = "lblExplicationCaisseCoupDurVolailles"
         Me.lblExplicationCaisseCoupDurVolailles.Location = New System.Drawing.Point(8, 4)
-        Me.lblExplicationCaisseCoupDurVolailles.Size = New System.Drawing.Size(460, 48)
+        Me.lblExplicationCaisseCoupDurVolailles.Size = New System.Drawing.Size(460, 108)
         Me.lblExplicationCaisseCoupDurVolailles.Text = "Explication Caisse Coup Dur Volailles"
         Me.panCaisseCoupDurVolailles.Controls.Add(Me.lblExplicationCaisseCoupDurVolailles)
-        Me.panCaisseCoupDurVolailles.Size = New System.Drawing.Size(580, 60)
+        Me.panCaisseCoupDurVolailles.Size = New System.Drawing.Size(580, 120)
         Me.panCaisseCoupDurVolailles.AutoScroll = True
         Me.TabPage24.Controls.Add(Me.panCaisseCoupDurVolailles)
         Me.tabPanels.TabPages.Add(Me.TabPage24)
