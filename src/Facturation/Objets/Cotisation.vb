@@ -1285,7 +1285,8 @@ Namespace Facturation.Objets
                 Case "SQAJ" : Return si(AvecPartAsdaJaune, NombreBovins)
                 Case "SQAX" : Return si(AvecPartAsdaVerteJaune, NombreBovins)
                 Case "SMVT" : Return NombreMouvementPapier
-                Case "REBO", "REMI" : Return NombreTotalN98
+                Case "REBO" : Return NombreTotalN98
+                Case "REMI" : Return ArticlesTous(code).Quantite
                 Case "CVOB" : Return si(AvecCvoBovins, UbeTotalBovins)
                 Case "CVOO" : Return si(AvecCvoOvins, UbeTotalOvins)
                 Case "CIOR" : Return si(AvecCvoOvins, UbeOvinsReproducteurs)

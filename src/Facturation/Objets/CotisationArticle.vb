@@ -22,12 +22,15 @@ Namespace Facturation.Objets
         Public Property TauxRemise As Decimal
         Public Property Facultatif As Boolean
 
+        ''' <summary>The number billed; a change marks the fee changed.</summary>
         Public Property Quantite As Decimal
             Get
                 Return _Quantite
             End Get
             Set(value As Decimal)
+                If value = _Quantite Then Return
                 _Quantite = value
+                Parent?.ArticleModifie()
             End Set
         End Property
 
@@ -99,9 +102,9 @@ Namespace Facturation.Objets
                 For Each r As DataRow In w.GetDataTable(Nothing, CommandType.Text,
                         "SELECT * FROM CotisationArticle WHERE IdCotisation = @Id ORDER BY CodeModeDecompte", New SqlParameter("@Id", cot.IdCotisation)).Rows
                     Dim a As New CotisationArticle With {
-                        .Parent = cot, .CodeModeDecompte = CStr(r("CodeModeDecompte")), .Libelle = CStr(r("Libelle")),
+                        .CodeModeDecompte = CStr(r("CodeModeDecompte")), .Libelle = CStr(r("Libelle")),
                         .Quantite = CDec(r("Quantite")), .PrixUnitaire = CDec(r("PrixUnitaire")), .TauxTva = CDec(r("TauxTva")),
-                        .TauxRemise = CDec(r("TauxRemise")), .Facultatif = CBool(r("Facultatif")), .AFacturer = CBool(r("AFacturer"))}
+                        .TauxRemise = CDec(r("TauxRemise")), .Facultatif = CBool(r("Facultatif")), .AFacturer = CBool(r("AFacturer")), .Parent = cot}
                     result.Add(a.CodeModeDecompte, a)
                 Next
             End Using
