@@ -319,9 +319,15 @@ UPDATE Facture SET PaiementCodeTypeValidation = 'C', PaiementDateValidation = CU
 UPDATE Facture SET PaiementCodeTypeValidation = 'V', PaiementDateValidation = CURDATE() - INTERVAL 6 DAY, PaiementMontantPayeValidation = 25.20, IdBordereau = 1 WHERE IdFacture = 32;
 
 -- Checking bovine fees (VerifCotisationMvtBovin, VerifCotisationEffBovin): the IPG type of EDE67 bills
--- movements and knows the electronic notification; its fees' movements.
-UPDATE TypeCotisation SET AvecFactMouvements = 1, AvecRemiseNotifElectronique = 1, AvecForfaitNotificationElectronique = 1 WHERE IdTypeCotisation = 101;
-UPDATE Cotisation SET NombreMouvementElectronique = 12, AvecFactMouvements = 1 WHERE IdCotisation = 101;
+-- movements and knows the electronic notification (discount from 50 % of electronic movements); its
+-- fees' movements, the discount of the GAEC DU RIED; the EARL DES PRES had 3 bovines on 2025-12-31.
+UPDATE TypeCotisation SET AvecFactMouvements = 1, AvecRemiseNotifElectronique = 1, AvecForfaitNotificationElectronique = 1, TauxMinRemiseNotifElectronique = 50 WHERE IdTypeCotisation = 101;
+UPDATE Cotisation SET NombreMouvementElectronique = 12, AvecFactMouvements = 1, AvecRemiseNotifElectronique = 1 WHERE IdCotisation = 101;
+INSERT IGNORE INTO ede.Bovin (NumBovin, Sexe, Race, DateNaissance) VALUES
+    ('FR6700500501', 'F', '66', '2019-04-02'), ('FR6700500502', 'F', '66', '2021-05-10'), ('FR6700500503', 'M', '66', '2024-02-20');
+INSERT INTO ede.Presence (NumCheptel, NumBovin, DateEntree, CauseEntree, DateSortie, CauseSortie) VALUES
+    ('FR67005005', 'FR6700500501', '2019-04-02', 'N', NULL, NULL), ('FR67005005', 'FR6700500502', '2021-05-10', 'N', NULL, NULL),
+    ('FR67005005', 'FR6700500503', '2024-02-20', 'N', '2026-03-12', 'B');
 UPDATE Cotisation SET NombreMouvementPapier = 4, NombreMouvementElectronique = 20 WHERE IdCotisation = 102;
 
 -- Billing the fees: the partly paid invoice of the CRAEL bovine type is already in billing.

@@ -7,16 +7,37 @@ Imports Lordaren.Winforms.KryptonToolkit.Controls
 
 Public Class VerifCotisationBovinTests
 
-    ''' <summary>A bovine type of EDE67 for 2026 billing movements; two fees, one with paper movements.</summary>
+    ''' <summary>
+    ''' A bovine type of EDE67 for 2026 billing movements, with the electronic discount from 50 %; two fees:
+    ''' 1 billed on 12 bovines (4 present on 2025-12-31, 3 today), 3 paper movements out of 4, the discount,
+    ''' subscribed since 2024-03-01; 2 with no cattle left.
+    ''' </summary>
     Private Shared Sub Donnees()
         Messages()
+        Sql("Ede", "DELETE FROM Presence WHERE NumCheptel IN ('FR67011011', 'FR67012012');
+            INSERT IGNORE INTO Cheptel (NumCheptel, Nom) VALUES ('FR67011011', 'EARL DU CANAL'), ('FR67012012', 'GAEC DE LA LAUCH');
+            INSERT IGNORE INTO Bovin (NumBovin, Sexe, Race, DateNaissance) VALUES ('FR6701101101', 'F', '66', '2020-03-01'), ('FR6701101102', 'F', '66', '2021-03-01'),
+              ('FR6701101103', 'F', '66', '2022-03-01'), ('FR6701101104', 'M', '66', '2023-03-01'), ('FR6701101105', 'M', '66', '2023-03-01'), ('FR6701201201', 'M', '56', '2023-03-01');
+            INSERT INTO Presence (NumCheptel, NumBovin, DateEntree, CauseEntree, DateSortie, CauseSortie) VALUES
+              ('FR67011011', 'FR6701101101', '2020-03-01', 'N', NULL, NULL), ('FR67011011', 'FR6701101102', '2021-03-01', 'N', NULL, NULL),
+              ('FR67011011', 'FR6701101103', '2022-03-01', 'N', NULL, NULL), ('FR67011011', 'FR6701101104', '2023-03-01', 'N', '2026-01-15', 'V'),
+              ('FR67011011', 'FR6701101105', '2023-03-01', 'N', '2025-06-01', 'V'), ('FR67012012', 'FR6701201201', '2023-03-01', 'N', '2024-06-01', 'B');")
         Sql("Lordaren", "DELETE FROM CotisationArticle; DELETE FROM EditionFacture; DELETE FROM Facture WHERE IdCotisation IS NOT NULL; DELETE FROM Cotisation;
-            DELETE FROM TypeCotisationArticle; DELETE FROM TypeCotisation;
+            DELETE FROM TypeCotisationArticle; DELETE FROM TypeCotisation; DELETE FROM AboNotifElec;
             INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('EDE67', 'CA67');
-            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection, AvecFactMouvements) VALUES
-              (1, 2026, 'EDE67', 'BO', 'Cotisation IPG bovins', 'LB', 'AL', 1);
-            INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, NumeroTiers, TypeTiers, CodeOrganisme, Annee, FactureCommune, NombreBovins, NombreMouvementPapier, NombreMouvementElectronique) VALUES
-              (1, 1, 'FR67011011', 3, 'EDE67', 2026, 'STRASBOURG', 12, 3, 1), (2, 1, 'FR67012012', 3, 'EDE67', 2026, 'COLMAR', 0, 0, 5);")
+            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection, AvecFactMouvements,
+                                        AvecRemiseNotifElectronique, TauxMinRemiseNotifElectronique) VALUES
+              (1, 2026, 'EDE67', 'BO', 'Cotisation IPG bovins', 'LB', 'AL', 1, 1, 50);
+            DELETE FROM TarifArticle WHERE IdTarifArticle = 201;
+            INSERT INTO TarifArticle (IdTarifArticle, CodeOrganisme, LibelleReference, PrixHT, DateDebut) VALUES (201, 'EDE67', 'Cotisation IPG par bovin', 1.50, '2020-01-01');
+            INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle) VALUES (1, 'LB', 201), (1, 'SMVT', 201);
+            INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, NumeroTiers, TypeTiers, CodeOrganisme, Annee, FactureCommune, NombreBovins, NombreMouvementPapier,
+                                    NombreMouvementElectronique, AvecRemiseNotifElectronique) VALUES
+              (1, 1, 'FR67011011', 3, 'EDE67', 2026, 'STRASBOURG', 12, 3, 1, 1), (2, 1, 'FR67012012', 3, 'EDE67', 2026, 'COLMAR', 0, 0, 5, 0);
+            INSERT IGNORE INTO Tiers (NumeroTiers, TypeTiers, Denomination) VALUES ('FR67011011', 3, 'EARL DU CANAL'), ('FR67012012', 3, 'GAEC DE LA LAUCH');
+            INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, IdCotisation)
+              SELECT IdTiers, 'EDE67', 'COT', 1600 + c.IdCotisation, 2026, 'Cotisation IPG bovins', 'Emise', 0, c.IdCotisation FROM Tiers t JOIN Cotisation c ON c.NumeroTiers = t.NumeroTiers;
+            INSERT INTO AboNotifElec VALUES ('FR67011011', 'EEB', 'Est-Elevage bovins', '2024-03-01', NULL), ('FR67011011', 'FTP', 'Logiciel', '2022-01-01', '2024-12-31');")
     End Sub
 
     Private Shared Function Ecran(Of T As Form)() As T
@@ -37,22 +58,51 @@ Public Class VerifCotisationBovinTests
         Ctl(Of DataGridView)(f, "dGridCotisations").ContextMenuStrip.Items.OfType(Of ToolStripMenuItem).Single(Function(i) i.Text = texte).PerformClick()
     End Sub
 
+    ''' <summary>Double-clicks the grid's current row; <paramref name="action"/> runs in the fee opened, which is then dismissed.</summary>
+    Private Shared Sub DoubleClic(f As Form, action As Action(Of MajCotisation))
+        QuandOuvert(Of MajCotisation)(Sub(m)
+                                          action(m)
+                                          m.DialogResult = DialogResult.Cancel
+                                      End Sub)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl(Of DataGridView)(f, "dGridCotisations"), {EventArgs.Empty})
+    End Sub
+
     <Fact>
-    Public Sub VerifMvt_PaperMovementsFilter_BillMovementsSaved()
+    Public Sub VerifMvt_PaperMovementsFilter_BillAndDontBillMovementsSaved()
         Donnees()
         Using f = Ecran(Of VerifCotisationMvtBovin)()
             Ctl(Of KryptonCheckBox)(f, "ckMvtPapier").Checked = True
             Ctl(Of KryptonRadioButton)(f, "rdMvtPapier_Yes").Checked = True
             Ctl(Of KryptonButton)(f, "Btn_Rechercher").PerformClick()
             Assert.Equal({"STRASBOURG"}, Lignes(f, "CommuneDataGridViewTextBoxColumn"))
+            Assert.Equal(New Date(2024, 3, 1), Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells("Col_DateMinimumAboNotifBovin").Value)
             Commande(f, "Facturer les mouvements")
             Assert.Equal(True, Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells(0).Value)
+            Assert.True(CBool(Valeur("Lordaren", "SELECT AvecFactMouvements FROM Cotisation WHERE IdCotisation = 1")))
+            Commande(f, "Ne pas facturer les mouvements")
+            Assert.Equal(False, Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells(0).Value)
         End Using
-        Assert.True(CBool(Valeur("Lordaren", "SELECT AvecFactMouvements FROM Cotisation WHERE IdCotisation = 1")))
+        Assert.False(CBool(Valeur("Lordaren", "SELECT AvecFactMouvements FROM Cotisation WHERE IdCotisation = 1")))
     End Sub
 
     <Fact>
-    Public Sub VerifEff_EmptyHerds_CancelSaved()
+    Public Sub VerifMvt_DoubleClick_RowShowsTheSavedFee()
+        Donnees()
+        Using f = Ecran(Of VerifCotisationMvtBovin)()
+            Ctl(Of KryptonButton)(f, "Btn_Rechercher").PerformClick()
+            DoubleClic(f, Sub(m)
+                              Dim txt = Ctl(Of KryptonTextBox)(m, "Txt_NbMvtPapier")
+                              txt.Text = "7"
+                              txt.DataBindings("Text").WriteValue()
+                              Ctl(Of KryptonButton)(m, "Btn_Enregistrer").PerformClick()
+                          End Sub)
+            Assert.Equal(7, CInt(Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells("Col_NombreMouvementPapier").Value))
+        End Using
+        Assert.Equal(7, CInt(Valeur("Lordaren", "SELECT NombreMouvementPapier FROM Cotisation WHERE IdCotisation = 1")))
+    End Sub
+
+    <Fact>
+    Public Sub VerifEff_EmptyHerds_CancelAndRestoreSaved()
         Donnees()
         Using f = Ecran(Of VerifCotisationEffBovin)()
             Ctl(Of KryptonRadioButton)(f, "rd_CheptVide").Checked = True
@@ -60,8 +110,46 @@ Public Class VerifCotisationBovinTests
             Assert.Equal({"COLMAR"}, Lignes(f, "CommuneDataGridViewTextBoxColumn"))
             Commande(f, "Annuler cette cotisation")
             Assert.Equal(True, Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells(0).Value)
+            Assert.Equal("Plus de bovins.", Valeur("Lordaren", "SELECT MotifAnnulation FROM Cotisation WHERE IdCotisation = 2 AND FactureAnnule"))
+            Commande(f, "Oter l'annulation de cette cotisation")
+            Assert.Equal(False, Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells(0).Value)
         End Using
-        Assert.Equal("Plus de bovins.", Valeur("Lordaren", "SELECT MotifAnnulation FROM Cotisation WHERE IdCotisation = 2 AND FactureAnnule"))
+        Assert.Equal("", Valeur("Lordaren", "SELECT MotifAnnulation FROM Cotisation WHERE IdCotisation = 2 AND NOT FactureAnnule"))
+    End Sub
+
+    <Fact>
+    Public Sub VerifEff_DiscountBelowTheMinimumShare_RemoveAndSetSaved()
+        Donnees()
+        Using f = Ecran(Of VerifCotisationEffBovin)()
+            Ctl(Of KryptonRadioButton)(f, "rd_TxNotifElecNotEnough").Checked = True
+            Ctl(Of KryptonButton)(f, "Btn_Rechercher").PerformClick()
+            Assert.Equal({"STRASBOURG"}, Lignes(f, "CommuneDataGridViewTextBoxColumn"))
+            Commande(f, "Retirer la remise électronique")
+            Assert.False(CBool(Valeur("Lordaren", "SELECT AvecRemiseNotifElectronique FROM Cotisation WHERE IdCotisation = 1")))
+            Commande(f, "Octroyer la remise électronique")
+            Assert.Equal(True, Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells("col_AvecRemiseNotifElectronique").Value)
+        End Using
+        Assert.True(CBool(Valeur("Lordaren", "SELECT AvecRemiseNotifElectronique FROM Cotisation WHERE IdCotisation = 1")))
+    End Sub
+
+    <Fact>
+    Public Sub VerifEff_BilledOtherThanCalculated_CountsShown_DoubleClickSavesTheCount()
+        Donnees()
+        Using f = Ecran(Of VerifCotisationEffBovin)()
+            Ctl(Of KryptonRadioButton)(f, "rd_FactDiffCalc").Checked = True
+            Ctl(Of KryptonButton)(f, "Btn_Rechercher").PerformClick()
+            Assert.Equal({"STRASBOURG"}, Lignes(f, "CommuneDataGridViewTextBoxColumn"))
+            Dim ligne = Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0)
+            Assert.Equal({4D, 8D, 3D}, {"Col_NbBovinsCalcule", "DifferenceBovins", "Col_NbBovinsDtJour"}.Select(Function(c) CDec(ligne.Cells(c).Value)).ToArray())
+            DoubleClic(f, Sub(m)
+                              Dim txt = Ctl(Of LabeledDecimalTextBox)(m, "txtNbBovins")
+                              txt.Value = 4
+                              txt.DataBindings("Value").WriteValue()
+                              Ctl(Of KryptonButton)(m, "Btn_Enregistrer").PerformClick()
+                          End Sub)
+            Assert.Equal(0D, CDec(Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells("DifferenceBovins").Value))
+        End Using
+        Assert.Equal(4D, CDec(Valeur("Lordaren", "SELECT NombreBovins FROM Cotisation WHERE IdCotisation = 1")))
     End Sub
 
 End Class

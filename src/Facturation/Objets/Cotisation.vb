@@ -350,6 +350,26 @@ Namespace Facturation.Objets
             End Get
         End Property
 
+        Private _DateMinimumAboNotifBovin As Date?
+        Private _DateMinimumAboNotifBovinLue As Boolean
+
+        ''' <summary>
+        ''' The earliest start of the holder's subscriptions to a bovine electronic notification service
+        ''' (EEB, SNB, FTP) not ended before the year of the movements (the year before the campaign);
+        ''' Nothing when there is none. Read on first use.
+        ''' </summary>
+        Public ReadOnly Property DateMinimumAboNotifBovin As Date?
+            Get
+                If Not _DateMinimumAboNotifBovinLue Then
+                    Dim v As Object = Lire("SELECT MIN(DateDebut) FROM AboNotifElec WHERE NumeroTiers = @Tiers AND CodeService IN ('EEB', 'SNB', 'FTP') AND (DateFin IS NULL OR DateFin >= @Debut)",
+                                           New SqlParameter("@Tiers", IdentifiantTiers), New SqlParameter("@Debut", New Date(Annee - 1, 1, 1))).Rows(0)(0)
+                    _DateMinimumAboNotifBovin = If(IsDBNull(v), CType(Nothing, Date?), CDate(v))
+                    _DateMinimumAboNotifBovinLue = True
+                End If
+                Return _DateMinimumAboNotifBovin
+            End Get
+        End Property
+
         Public Property NombreMouvementPapier As Integer
             Get
                 Return CType(GetValeur("NombreMouvementPapier"), Integer)
@@ -1390,11 +1410,7 @@ Namespace Facturation.Objets
                 c.FactureCommune = adr.Commune
                 c.FacturePays = adr.Pays
             End If
-            Using w = Lordaren.Data.NewEdeDataWorker.NewInstance
-                c.NombreBovins = CDec(w.GetDataTable(Nothing, CommandType.Text,
-                    "SELECT COUNT(DISTINCT NumBovin) FROM Presence WHERE NumCheptel = @Num AND DateEntree <= @Date AND (DateSortie IS NULL OR DateSortie > @Date)",
-                    New SqlParameter("@Num", cheptel.NumeroCheptel), New SqlParameter("@Date", dateRecherche)).Rows(0)(0))
-            End Using
+            c.NombreBovins = NombreBovinsPresents(cheptel.NumeroCheptel, dateRecherche)
             c._Articles = New CotisationArticleCollection
             For Each a As TypeCotisationArticle In type.Articles
                 c._Articles.Add(a.ModeDecompte.ValRef, New CotisationArticle With {.Parent = c, .CodeModeDecompte = a.ModeDecompte.ValRef, .Libelle = a.ModeDecompte.LibRef,
@@ -1404,6 +1420,15 @@ Namespace Facturation.Objets
             c.DeterminerPrelevementAuto(False)
             c.RegenererArticles()
             Return c
+        End Function
+
+        ''' <summary>The bovines present in herd <paramref name="numCheptel"/> on <paramref name="jour"/> (EDE table Presence).</summary>
+        Friend Shared Function NombreBovinsPresents(numCheptel As String, jour As Date) As Integer
+            Using w = Lordaren.Data.NewEdeDataWorker.NewInstance
+                Return CInt(w.GetDataTable(Nothing, CommandType.Text,
+                    "SELECT COUNT(DISTINCT NumBovin) FROM Presence WHERE NumCheptel = @Num AND DateEntree <= @Date AND (DateSortie IS NULL OR DateSortie > @Date)",
+                    New SqlParameter("@Num", numCheptel), New SqlParameter("@Date", jour)).Rows(0)(0))
+            End Using
         End Function
 
         ''' <summary>A fee read from a row of table Cotisation.</summary>

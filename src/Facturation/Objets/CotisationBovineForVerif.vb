@@ -15,6 +15,35 @@ Namespace Facturation.Objets
                 Return LibelleTauxMouvementElectronique
             End Get
         End Property
+
+        Private _NombreBovinsCalcule As Integer?
+        Private _NombreBovinsDateJour As Integer?
+
+        ''' <summary>
+        ''' The bovines present in the herd on the day the fees of the campaign are extracted on (31
+        ''' December of the year before), as the extraction counts them. Read on first use.
+        ''' </summary>
+        Public ReadOnly Property NombreBovinsCalcule As Integer
+            Get
+                If _NombreBovinsCalcule Is Nothing Then _NombreBovinsCalcule = NombreBovinsPresents(IdentifiantTiers, New Date(Annee - 1, 12, 31))
+                Return _NombreBovinsCalcule.Value
+            End Get
+        End Property
+
+        ''' <summary>The bovines billed less those calculated.</summary>
+        Public ReadOnly Property DifferenceBovins As Decimal
+            Get
+                Return NombreBovins - NombreBovinsCalcule
+            End Get
+        End Property
+
+        ''' <summary>The bovines present in the herd today. Read on first use.</summary>
+        Public ReadOnly Property NombreBovinsDateJour As Integer
+            Get
+                If _NombreBovinsDateJour Is Nothing Then _NombreBovinsDateJour = NombreBovinsPresents(IdentifiantTiers, Date.Today)
+                Return _NombreBovinsDateJour.Value
+            End Get
+        End Property
     End Class
 
     ''' <summary>The bovine fees of a type to check by herd size.</summary>
@@ -23,8 +52,9 @@ Namespace Facturation.Objets
 
         ''' <summary>
         ''' The fees of <paramref name="type"/>: with cattle and not cancelled, or with no cattle left
-        ''' (cancelled or not), or with the electronic discount below the type's minimum share, or subscribed
-        ''' to the electronic notification without electronic movements (else all of them).
+        ''' (cancelled or not), or billed on another number of bovines than calculated, or with the
+        ''' electronic discount below the type's minimum share, or subscribed to the electronic notification
+        ''' without electronic movements (else all of them).
         ''' </summary>
         Public Shared Function Load(type As TypeCotisation, cotOk As Boolean, factDiffCalc As Boolean, cheptVide As Boolean,
                                     txNotifElecNotEnough As Boolean, abonneElecSansMvtElec As Boolean,
@@ -38,7 +68,8 @@ Namespace Facturation.Objets
             Using w = NewLordarenDataWorker.NewInstance
                 For Each r As DataRow In w.GetDataTable(handler, CommandType.Text, "SELECT * FROM Cotisation WHERE IdTypeCotisation = @Type" & filtre & " ORDER BY NumeroTiers, IdCotisation",
                                                         New SqlParameter("@Type", type.IdTypeCotisation), New SqlParameter("@TauxMin", type.TauxMinRemiseNotifElectronique / 100D)).Rows
-                    result.Add(Cotisation.FromRow(Of CotisationBovineForVerif)(r))
+                    Dim c As CotisationBovineForVerif = Cotisation.FromRow(Of CotisationBovineForVerif)(r)
+                    If Not factDiffCalc OrElse c.DifferenceBovins <> 0 Then result.Add(c)
                 Next
             End Using
             Return result
