@@ -392,3 +392,15 @@ INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, Type
            (SELECT SUM(ROUND(a.Quantite * a.PrixUnitaire, 2) * (1 + a.TauxTva)) FROM CotisationArticle a WHERE a.IdCotisation = c.IdCotisation), 0, 0, c.IdCotisation
     FROM Cotisation c JOIN Tiers t ON t.NumeroTiers = c.NumeroTiers JOIN TypeCotisation ty ON ty.IdTypeCotisation = c.IdTypeCotisation
     WHERE c.IdCotisation BETWEEN 105 AND 107;
+
+-- Checking bovine fees by herd size: the EARL DU MOULIN has no cattle left, its IPG fee of CA67 is
+-- still to cancel.
+INSERT IGNORE INTO ede.Cheptel (NumCheptel, Nom) VALUES ('FR67007007', 'EARL DU MOULIN');
+USE lordaren;
+INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, NumeroTiers, TypeTiers, CodeOrganisme, Annee, TypeFacture, DateValeur,
+                        FactureDestinataire1, FactureAdresseVoie, FactureCodePostal, FactureCommune, FacturePays, NombreBovins) VALUES
+    (110, 101, 'FR67007007', 3, 'EDE67', 2026, 'F', '2026-01-01', 'EARL DU MOULIN', '1 rue du Moulin', '67230', 'BENFELD', 'FRANCE', 0);
+INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva) VALUES (110, 'LB', 'Cot. IPG', 0, 1.50, 0.20);
+INSERT IGNORE INTO Tiers (NumeroTiers, TypeTiers, Denomination) VALUES ('FR67007007', 3, 'EARL DU MOULIN');
+INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, Annule, IdCotisation)
+    SELECT IdTiers, 'EDE67', 'COT', 1610, 2026, 'Cotisation IPG bovins', 'Emise', 0, 0, 0, 110 FROM Tiers WHERE NumeroTiers = 'FR67007007';
