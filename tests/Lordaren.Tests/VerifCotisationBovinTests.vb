@@ -58,11 +58,11 @@ Public Class VerifCotisationBovinTests
         Ctl(Of DataGridView)(f, "dGridCotisations").ContextMenuStrip.Items.OfType(Of ToolStripMenuItem).Single(Function(i) i.Text = texte).PerformClick()
     End Sub
 
-    ''' <summary>Double-clicks the grid's current row; <paramref name="action"/> runs in the fee opened, which is then dismissed.</summary>
+    ''' <summary>Double-clicks the grid's current row; <paramref name="action"/> runs in the fee opened, then closed with Fermer.</summary>
     Private Shared Sub DoubleClic(f As Form, action As Action(Of MajCotisation))
         QuandOuvert(Of MajCotisation)(Sub(m)
                                           action(m)
-                                          m.DialogResult = DialogResult.Cancel
+                                          Ctl(Of KryptonButton)(m, "btnFermer").PerformClick()
                                       End Sub)
         GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl(Of DataGridView)(f, "dGridCotisations"), {EventArgs.Empty})
     End Sub
@@ -70,6 +70,7 @@ Public Class VerifCotisationBovinTests
     <Fact>
     Public Sub VerifMvt_PaperMovementsFilter_BillAndDontBillMovementsSaved()
         Donnees()
+        Sql("Lordaren", "INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva, Facultatif) VALUES (1, 'SMVT', 'Facturation mouvements', 0, 0.40, 0.20, 0)")
         Using f = Ecran(Of VerifCotisationMvtBovin)()
             Ctl(Of KryptonCheckBox)(f, "ckMvtPapier").Checked = True
             Ctl(Of KryptonRadioButton)(f, "rdMvtPapier_Yes").Checked = True
@@ -79,10 +80,12 @@ Public Class VerifCotisationBovinTests
             Commande(f, "Facturer les mouvements")
             Assert.Equal(True, Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells(0).Value)
             Assert.True(CBool(Valeur("Lordaren", "SELECT AvecFactMouvements FROM Cotisation WHERE IdCotisation = 1")))
+            Assert.Equal(3D, CDec(Valeur("Lordaren", "SELECT Quantite FROM CotisationArticle WHERE IdCotisation = 1 AND CodeModeDecompte = 'SMVT'")))
             Commande(f, "Ne pas facturer les mouvements")
             Assert.Equal(False, Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells(0).Value)
         End Using
         Assert.False(CBool(Valeur("Lordaren", "SELECT AvecFactMouvements FROM Cotisation WHERE IdCotisation = 1")))
+        Assert.Equal(0D, CDec(Valeur("Lordaren", "SELECT Quantite FROM CotisationArticle WHERE IdCotisation = 1 AND CodeModeDecompte = 'SMVT'")))
     End Sub
 
     <Fact>

@@ -1304,7 +1304,7 @@ Namespace Facturation.Objets
                 Case "SQAV" : Return si(AvecPartAsdaVerte, NombreBovins)
                 Case "SQAJ" : Return si(AvecPartAsdaJaune, NombreBovins)
                 Case "SQAX" : Return si(AvecPartAsdaVerteJaune, NombreBovins)
-                Case "SMVT" : Return NombreMouvementPapier
+                Case "SMVT" : Return si(AvecFactMouvements, NombreMouvementPapier)
                 Case "REBO" : Return NombreTotalN98
                 Case "REMI" : Return ArticlesTous(code).Quantite
                 Case "CVOB" : Return si(AvecCvoBovins, UbeTotalBovins)
@@ -1394,7 +1394,7 @@ Namespace Facturation.Objets
         ''' </summary>
         Public Shared Function Nouvelle(type As TypeCotisation, cheptel As Cheptel, dateRecherche As Date) As Cotisation
             Dim c As New Cotisation With {.IdTypeCotisation = type.IdTypeCotisation, .NumeroTiers = cheptel.NumeroTiers, .CodeOrganisme = type.CodeOrganisme,
-                                          .Annee = type.Campagne, .TypeFacture = "F", .DateValeur = Date.Today}
+                                          .Annee = type.Campagne, .TypeFacture = "F", .DateValeur = Date.Today, .AvecFactMouvements = type.AvecFactMouvements}
             c._TypeCotisation = type
             c._Tiers = cheptel
             Dim adr As IAdresse = cheptel.AdresseFacturation
