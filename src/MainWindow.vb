@@ -64,6 +64,7 @@ Public Class MainWindow
         Entree(gestionCotisation, "ValidePaiementBordereau", "Validation des cotisations pour bordereaux", Function(s) New ValidePaiementBordereau(s))
         Entree(gestionCotisation, "MiseFacturationCotisation", "Mise en facturation des cotisations", Function(s) New MiseFacturationCotisation(s))
         Entree(gestionCotisation, "RetraitCvoCotisation", "Retrait de la CVO des cotisations impayées", Function(s) New RetraitCvoCotisation(s))
+        Entree(gestionCotisation, "ValideArticlesFacultatifs", "Validation des prestations facultatives", Function(s) New ValideArticlesFacultatifs(s))
 
         RetirerGroupesVides(_Menu.Items)
     End Sub

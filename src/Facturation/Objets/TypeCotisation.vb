@@ -707,6 +707,15 @@ Namespace Facturation.Objets
             End Get
         End Property
 
+        ''' <summary>A list of <paramref name="types"/>.</summary>
+        Public Shared Function NewInstance(types As IEnumerable(Of TypeCotisation)) As TypeCotisationCollection
+            Dim result As New TypeCotisationCollection
+            For Each t As TypeCotisation In types
+                result.Add(t)
+            Next
+            Return result
+        End Function
+
         Public Shared Function Load(codeEspece As String, campagne As Annee, organisme As Organisme,
                                     Optional handler As EventHandler(Of GallaTor.Data.DataProcessingEventArgs) = Nothing) As TypeCotisationCollection
             Dim result As New TypeCotisationCollection
