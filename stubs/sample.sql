@@ -404,3 +404,13 @@ INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite
 INSERT IGNORE INTO Tiers (NumeroTiers, TypeTiers, Denomination) VALUES ('FR67007007', 3, 'EARL DU MOULIN');
 INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, Annule, IdCotisation)
     SELECT IdTiers, 'EDE67', 'COT', 1610, 2026, 'Cotisation IPG bovins', 'Emise', 0, 0, 0, 110 FROM Tiers WHERE NumeroTiers = 'FR67007007';
+
+-- Optional articles (ValideArticlesFacultatifs): the IPG type of CA67 lets the holder choose its flat fee
+-- of electronic notification (FIEL); both its fees subscribe, 1501 bills the flat fee, 1502 does not
+-- yet. Fee 1502's figures now give the CVO stored (12 UBE).
+USE lordaren;
+UPDATE TypeCotisation SET AvecArticleFacultatif = 1 WHERE IdTypeCotisation = 101;
+UPDATE Cotisation SET AvecAbonnementNotifElectronique = 1 WHERE IdCotisation IN (101, 102);
+UPDATE Cotisation SET AvecCvoBovins = 1, UbeVache = 12 WHERE IdCotisation = 102;
+UPDATE CotisationArticle SET AFacturer = 0 WHERE IdCotisation = 102 AND CodeModeDecompte = 'FIEL';
+UPDATE Facture SET MontantTotal = 57.96 WHERE IdCotisation = 102;

@@ -15,7 +15,7 @@ Public Class FacturationCotisationTests
     ''' of EARL B (CPL, unpaid, already in billing), 173 of FERME C (HCP, paid) and 174 (HCP, cancelled).
     ''' </summary>
     Private Shared Sub Factures()
-        Sql("Lordaren", "DELETE FROM Facture WHERE IdCotisation IS NOT NULL; DELETE FROM Cotisation; DELETE FROM TypeCotisation WHERE IdTypeCotisation = 70;
+        Sql("Lordaren", "DELETE FROM Facture WHERE IdCotisation IS NOT NULL; DELETE FROM Cotisation; DELETE FROM TypeCotisation WHERE IdTypeCotisation IN (70, 730);
             DELETE FROM Tiers WHERE IdTiers IN (171, 172, 173) OR NumeroTiers IN ('FR68071071', 'FR68072072', 'FR68073073');
             INSERT IGNORE INTO Organisme VALUES ('CRAHR', 'CRA Haut-Rhin');
             INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination, Commune) VALUES (171, 'FR68071071', 'GAEC A', 'COLMAR'), (172, 'FR68072072', 'EARL B', 'MULHOUSE'), (173, 'FR68073073', 'FERME C', 'THANN');
@@ -99,6 +99,7 @@ Public Class FacturationCotisationTests
         Factures()
         Sql("Lordaren", "DELETE FROM CotisationArticle WHERE IdCotisation = 171;
             UPDATE Cotisation SET NumeroTiers = 'FR68071071', CodeOrganisme = 'CRAHR', Annee = " & Annee & " WHERE IdCotisation = 171; UPDATE Facture SET NumeroTitre = NULL WHERE IdFacture = 171;
+            UPDATE Cotisation SET AvecCvoBovins = 1, UbeVache = 10 WHERE IdCotisation = 171;
             INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva) VALUES (171, 'FIXE', 'Forfait', 1, 30, 0.2), (171, 'CVOB', 'C.V.O Bovins', 10, 1, 0.2);")
         Dim msgs = Messages()
         UserMessage.ReponseEnregistree = UserMessageResponse.OK
@@ -111,6 +112,109 @@ Public Class FacturationCotisationTests
         UserMessage.ReponseEnregistree = UserMessageResponse.Yes
         Assert.Single(msgs)
         Assert.NotNull(Valeur("Lordaren", "SELECT IdBordereauTransDetteAtm FROM Cotisation WHERE IdCotisation = 171"))
+        ' The CVO (10 x 1.00 HT) is withdrawn from the fee: its invoice keeps the flat fee alone, 30.00 HT.
+        Assert.Equal(10D, CDec(Valeur("Lordaren", "SELECT MontantCvoRetireHT FROM Cotisation WHERE IdCotisation = 171")))
+        Assert.Equal(36D, CDec(Valeur("Lordaren", "SELECT MontantTotal FROM Facture WHERE IdFacture = 171")))
+        Assert.Equal(10D, CDec(Valeur("Lordaren", "SELECT CvoHT FROM BilanCvoCotisation WHERE NumeroOrdre = 171")))
+    End Sub
+
+    ''' <summary>
+    ''' A type (730) of the CRAHR with an optional article, and three unpaid fees billing 30.00 HT, the
+    ''' optional 10.00 HT on top (tax 20 %): 731 and 732 without it, 733 with it.
+    ''' </summary>
+    Private Shared Sub Facultatifs()
+        Sql("Lordaren", "DELETE FROM Facture WHERE IdCotisation IS NOT NULL; DELETE FROM Cotisation; DELETE FROM CotisationArticle WHERE IdCotisation BETWEEN 731 AND 733;
+            DELETE FROM TypeCotisationArticle WHERE IdTypeCotisation = 730; DELETE FROM TypeCotisation WHERE IdTypeCotisation = 730;
+            INSERT IGNORE INTO Organisme VALUES ('CRAHR', 'CRA Haut-Rhin'); INSERT IGNORE INTO Tiers (IdTiers, NumeroTiers, Denomination) VALUES (730, 'FR68073000', 'GAEC OPTION');
+            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, AvecArticleFacultatif) VALUES (730, " & Annee & ", 'CRAHR', 'BO', 'Cotisation avec option', 1);
+            INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle, Facultatif) VALUES (730, 'FIXE', 0, 0), (730, 'FIEL', 0, 1);
+            INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, NumeroTiers, AvecAbonnementNotifElectronique) VALUES (731, 730, 'FR68073101', 1), (732, 730, 'FR68073202', 1), (733, 730, 'FR68073303', 1);
+            INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva, Facultatif, AFacturer) VALUES
+              (731, 'FIXE', 'Forfait', 1, 30, 0.2, 0, 1), (731, 'FIEL', 'Option', 1, 10, 0.2, 1, 0), (732, 'FIXE', 'Forfait', 1, 30, 0.2, 0, 1),
+              (732, 'FIEL', 'Option', 1, 10, 0.2, 1, 0), (733, 'FIXE', 'Forfait', 1, 30, 0.2, 0, 1), (733, 'FIEL', 'Option', 1, 10, 0.2, 1, 1);
+            INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, Annule, IdCotisation) VALUES
+              (731, 730, 'CRAHR', 'COT', 731, " & Annee & ", 'Cotisation', 'Emise', 36, 0, 0, 731), (732, 730, 'CRAHR', 'COT', 732, " & Annee & ", 'Cotisation', 'Emise', 36, 0, 0, 732),
+              (733, 730, 'CRAHR', 'COT', 733, " & Annee & ", 'Cotisation', 'Emise', 48, 0, 0, 733);")
+    End Sub
+
+    Private Shared Function ValideFacultatifs() As ValideArticlesFacultatifs
+        Dim f = Ecran(Of ValideArticlesFacultatifs)("ValideArticlesFacultatifs")
+        Cliquer(f, "Btn_ValiderMode")
+        Return f
+    End Function
+
+    ''' <summary>Reads <paramref name="code"/> into the barcode box, ended by Enter as a scanner does.</summary>
+    Private Shared Sub Scanner(f As Form, code As String)
+        Dim txt = Ctl(Of LabeledTextBox)(f, "txtLectureCodeBarre")
+        txt.Text = code
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(txt, {New KeyEventArgs(Keys.Enter)})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The invoice's total and whether the optional article is billed, for fee <paramref name="id"/>.</summary>
+    Private Shared Function Facturee(id As Integer) As String
+        Return CStr(Valeur("Lordaren", "SELECT CONCAT(f.MontantTotal, ' ', a.AFacturer) FROM Facture f JOIN CotisationArticle a ON a.IdCotisation = f.IdCotisation AND a.CodeModeDecompte = 'FIEL' WHERE f.IdFacture = " & id))
+    End Function
+
+    <Fact>
+    Public Sub ArticlesFacultatifs_BarcodeAddsThemToTheScannedFee()
+        Facultatifs()
+        Dim msgs = Messages()
+        Using f = ValideFacultatifs()
+            Dim grille = Ctl(Of DataGridView)(f, "dGrid_Cotisations")
+            Assert.Equal(3, grille.Rows.Count)
+            Assert.True(Ctl(Of RadioButton)(f, "ck_ModeAjouterFacultatifs").Checked)
+            ' Fee 731: 48.00 with the option, 12.00 the option alone, 36.00 without it.
+            Scanner(f, "00000" & "0000000731" & "730" & "004800" & "001200" & "003600")
+            Assert.Empty(msgs)
+            Assert.Equal("48.00 1", Facturee(731))
+            Assert.Equal("36.00 0", Facturee(732))
+            Assert.Equal(48D, CDec(grille.Rows(0).Cells(4).Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ArticlesFacultatifs_DoubleClickTogglesThemOnTheFee()
+        Facultatifs()
+        Using f = ValideFacultatifs()
+            Dim bind = DirectCast(Ctl(Of DataGridView)(f, "dGrid_Cotisations").DataSource, BindingSource)
+            bind.Position = 2
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl(Of DataGridView)(f, "dGrid_Cotisations"), {EventArgs.Empty})
+            Assert.Equal("36.00 0", Facturee(733))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ArticlesFacultatifs_AllTheListedFeesInTheRemovalMode()
+        Facultatifs()
+        Dim msgs = Messages()
+        Using f = ValideFacultatifs()
+            Ctl(Of RadioButton)(f, "ck_ModeOterFacultatifs").Checked = True
+            Cliquer(f, "btnTraiterTout")
+            Assert.Contains("ôter", Assert.Single(msgs))
+            Assert.Equal({"36.00 0", "36.00 0", "36.00 0"}, {Facturee(731), Facturee(732), Facturee(733)})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ArticlesFacultatifs_BadBarcodesAreRefused()
+        Facultatifs()
+        Dim msgs = Messages()
+        Using f = ValideFacultatifs()
+            Scanner(f, "12AB")
+            Scanner(f, "00000" & "0000000731" & "730" & "004900" & "001200" & "003700")
+            Scanner(f, "00000" & "0000000999" & "730" & "004800" & "001200" & "003600")
+            Scanner(f, "00000" & "0000000733" & "730" & "004800" & "001200" & "003600")
+            Scanner(f, "00000" & "0000000731" & "999" & "004800" & "001200" & "003600")
+            Assert.Equal(5, msgs.Count)
+            Assert.All(msgs, Sub(m) Assert.StartsWith("Lecture Code Barre non valide !|", m))
+            Assert.Contains("chiffres", msgs(0))
+            Assert.Contains("montant obligatoire", msgs(1))
+            Assert.Contains("aucune cotisation en attente", msgs(2))
+            Assert.Contains("déjà été validés", msgs(3))
+            Assert.Contains("inconnue", msgs(4))
+            Assert.Equal("36.00 0", Facturee(731))
+        End Using
     End Sub
 
 End Class

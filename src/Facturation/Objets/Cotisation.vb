@@ -1104,7 +1104,8 @@ Namespace Facturation.Objets
 
         ''' <summary>
         ''' Transfers the unpaid CVO debt to the ATM: the fee is put on the open debt-transfer slip of its
-        ''' organisme and campaign (a new one when there is none) and saved.
+        ''' organisme and campaign (a new one when there is none), its CVO articles are no longer billed
+        ''' (their amount before tax kept as withdrawn) and it is saved.
         ''' </summary>
         Public Function ScinderCvo() As Boolean
             If Not CanScinderCvo Then Return False
@@ -1128,6 +1129,10 @@ Namespace Facturation.Objets
                     New SqlParameter("@Titre", Facture IsNot Nothing AndAlso Facture.HasTitre), New SqlParameter("@Ube", cvo.Sum(Function(a) a.Quantite)),
                     New SqlParameter("@HT", cvo.Sum(Function(a) a.ReelHT)), New SqlParameter("@TVA", cvo.Sum(Function(a) a.ReelTva)), New SqlParameter("@Bordereau", idBordereau))
                 IdBordereauTransDetteAtm = idBordereau
+                MontantCvoRetireHT = cvo.Sum(Function(a) a.ReelHT)
+                For Each a As CotisationArticle In cvo
+                    a.AFacturer = False
+                Next
             End Using
             Return SaveToDatabase()
         End Function
