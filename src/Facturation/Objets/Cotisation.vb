@@ -1129,11 +1129,11 @@ Namespace Facturation.Objets
                     New SqlParameter("@Titre", Facture IsNot Nothing AndAlso Facture.HasTitre), New SqlParameter("@Ube", cvo.Sum(Function(a) a.Quantite)),
                     New SqlParameter("@HT", cvo.Sum(Function(a) a.ReelHT)), New SqlParameter("@TVA", cvo.Sum(Function(a) a.ReelTva)), New SqlParameter("@Bordereau", idBordereau))
                 IdBordereauTransDetteAtm = idBordereau
-                MontantCvoRetireHT = cvo.Sum(Function(a) a.ReelHT)
-                For Each a As CotisationArticle In cvo
-                    a.AFacturer = False
-                Next
             End Using
+            MontantCvoRetireHT = cvo.Sum(Function(a) a.ReelHT)
+            For Each a As CotisationArticle In cvo
+                a.AFacturer = False
+            Next
             Return SaveToDatabase()
         End Function
 
