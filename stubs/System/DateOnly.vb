@@ -5,6 +5,7 @@ Imports System.Globalization
 Namespace System
 
     ''' <summary>A calendar day (no time part).</summary>
+    <ComponentModel.TypeConverter(GetType(DateOnly.Convertisseur))>
     Public Structure DateOnly
         Implements IComparable(Of DateOnly), IEquatable(Of DateOnly), IFormattable
 
@@ -100,6 +101,27 @@ Namespace System
         Public Shared Operator >=(a As DateOnly, b As DateOnly) As Boolean
             Return a._Date >= b._Date
         End Operator
+
+        ''' <summary>Turns a Date into its day and back, for a date control bound to a day.</summary>
+        Friend Class Convertisseur
+            Inherits ComponentModel.TypeConverter
+
+            Public Overrides Function CanConvertFrom(context As ComponentModel.ITypeDescriptorContext, sourceType As Type) As Boolean
+                Return sourceType Is GetType(Date) OrElse MyBase.CanConvertFrom(context, sourceType)
+            End Function
+
+            Public Overrides Function ConvertFrom(context As ComponentModel.ITypeDescriptorContext, culture As CultureInfo, value As Object) As Object
+                Return If(TypeOf value Is Date, FromDateTime(CDate(value)), MyBase.ConvertFrom(context, culture, value))
+            End Function
+
+            Public Overrides Function CanConvertTo(context As ComponentModel.ITypeDescriptorContext, destinationType As Type) As Boolean
+                Return destinationType Is GetType(Date) OrElse MyBase.CanConvertTo(context, destinationType)
+            End Function
+
+            Public Overrides Function ConvertTo(context As ComponentModel.ITypeDescriptorContext, culture As CultureInfo, value As Object, destinationType As Type) As Object
+                Return If(destinationType Is GetType(Date) AndAlso TypeOf value Is DateOnly, DirectCast(value, DateOnly)._Date, MyBase.ConvertTo(context, culture, value, destinationType))
+            End Function
+        End Class
 
     End Structure
 
