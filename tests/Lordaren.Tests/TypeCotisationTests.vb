@@ -24,10 +24,10 @@ Public Class TypeCotisationTests
             INSERT INTO Cotisation (IdTypeCotisation) VALUES (2);")
     End Sub
 
-    Private Shared Function Ecran(Optional organisme As String = "CRAEL") As GestionTypeCotis
+    Private Shared Function Ecran(Optional organisme As String = "CRAEL", Optional espece As String = "BO") As GestionTypeCotis
         Dim f = Ouvrir(Of GestionTypeCotis)("GestionTypeCotis")
         Ctl(Of OrganismeSelector)(f, "ctlOrganisme").Organisme = New Organisme With {.IdOrganisme = organisme}
-        Ctl(Of LabeledComboBox)(f, "cmbEspece").SelectedValue = "BO"
+        Ctl(Of LabeledComboBox)(f, "cmbEspece").SelectedValue = espece
         Return f
     End Function
 
@@ -147,6 +147,21 @@ Public Class TypeCotisationTests
         Assert.NotNull(id)
         Assert.Equal("NBBO-2", Valeur("Lordaren", "SELECT CONCAT(CodeModeDecompte, '-', CodeTarifArticle) FROM TypeCotisationArticle WHERE IdTypeCotisation = " & id))
         Assert.Empty(msgs)
+    End Sub
+
+    <Fact>
+    Public Sub MajTypeCotisation_APoultryType_IsSavedAndItsWindowCloses()
+        Types()
+        Sql("Lordaren", "INSERT INTO Prestation VALUES (3, 'CRAEL', 'COVO', 'Cotisation volailles', '2004-01-01', NULL)")
+        Messages()
+        Using f = Ecran(espece:="VO")
+            Nouveau(f, Sub(d)
+                           Saisir(d, "txtLibelle", "Type volailles")
+                           Cliquer(d, "Btn_Enregistrer")
+                           Cliquer(d, "btnFermer")
+                       End Sub)
+            Assert.Equal({"Type volailles"}, Libelles(f))
+        End Using
     End Sub
 
     <Fact>
