@@ -12,7 +12,7 @@ Public Class BordereauAtmTests
         Sql("Lordaren", "DELETE FROM BilanCvoLigne; DELETE FROM BilanCvo; DELETE FROM BordereauAtm; DELETE FROM DemandeFacturation; DELETE FROM Organisme;
             INSERT INTO Organisme VALUES ('GDS68', 'GDS du Haut-Rhin');
             INSERT INTO DemandeFacturation VALUES (7, 'GDS68', " & Annee & ", 1, 'Cotisations', 'Cotisation'), (8, 'GDS68', " & Annee & ", 2, 'Analyses', 'Prestation');
-            DELETE FROM Facture WHERE IdFacture = 50; DELETE FROM Tiers WHERE IdTiers = 50;
+            DELETE FROM Facture WHERE IdFacture = 50; DELETE FROM Tiers WHERE IdTiers = 50 OR NumeroTiers = 'FR68002002';
             INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination) VALUES (50, 'FR68002002', 'EARL B');
             INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye) VALUES
               (50, 50, 'GDS68', 'CPB', 13, " & Annee & ", 'Analyses', 'Titrée', 90, 40);

@@ -16,7 +16,7 @@ Public Class ExtractCotisationTests
         Messages()
         UserMessage.ReponseEnregistree = UserMessageResponse.Yes
         Sql("Ede", "DELETE FROM Presence WHERE NumCheptel IN ('FR67011011', 'FR67012012', 'FR68013013');
-            DELETE FROM Adhesion WHERE NumCheptel IN ('FR67011011', 'FR67012012', 'FR68013013'); DELETE FROM CategorieCheptel; DELETE FROM AdresseCheptel;
+            DELETE FROM Adhesion; DELETE FROM CategorieCheptel; DELETE FROM AdresseCheptel;
             INSERT IGNORE INTO Cheptel VALUES ('FR67011011', 'GAEC A'), ('FR67012012', 'EARL B'), ('FR68013013', 'SCEA C');
             INSERT IGNORE INTO Bovin (NumBovin, Sexe, Race, DateNaissance) VALUES ('FR6701101101', 'F', '56', '2020-01-01'), ('FR6701101102', 'F', '56', '2021-01-01');
             INSERT INTO Adhesion (NumCheptel, DateDebut, DateFin, DateCloture) VALUES
