@@ -7,7 +7,8 @@ dotnet build src/Lordaren.vbproj -c Release -v q -nologo
 src/Database/db.sh --sample
 [ -d ~/OpCom ] || cp -r stubs/opcom ~/OpCom
 stubs/printer.sh
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=fr_FR.ISO-8859-1
+unset LC_ALL
 run=(mono src/bin/Release/net48/Lordaren.exe)
 if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}"); fi
 exec "${run[@]}"

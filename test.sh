@@ -6,7 +6,8 @@ cd "$(dirname "$0")"
 dotnet build tests/Lordaren.Tests/Lordaren.Tests.vbproj -c Release -v q -nologo
 src/Database/db.sh
 stubs/printer.sh
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=fr_FR.ISO-8859-1
+unset LC_ALL
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 result=$(mktemp --suffix=.xml)
 status=0

@@ -23,7 +23,10 @@ Public Class MainWindow
     Public Sub New(services As IServiceProvider)
         _Services = services
         Text = "Lordaren"
-        Size = New Size(800, 500)
+        ' The whole screen, so that each screen centred on it is whole.
+        StartPosition = FormStartPosition.Manual
+        Bounds = Screen.PrimaryScreen.WorkingArea
+        WindowState = FormWindowState.Maximized
         MainMenuStrip = _Menu
         Controls.Add(_Menu)
 

@@ -37,6 +37,7 @@ Namespace GallaTor.UI.Core
     ''' <summary>
     ''' Messages shown to the user. When <see cref="Enregistrement"/> is set (by a test), messages are
     ''' added to it as "title|text" instead of being shown, and questions get <see cref="ReponseEnregistree"/>.
+    ''' A "\n" written in a message's text is a line break.
     ''' </summary>
     Public NotInheritable Class UserMessage
 
@@ -48,6 +49,7 @@ Namespace GallaTor.UI.Core
 
         Private Shared Function Show(title As String, format As String, args As Object(), buttons As MessageBoxButtons,
                                      icon As MessageBoxIcon, Optional defaultButton As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1) As DialogResult
+            format = format?.Replace("\n", Environment.NewLine)
             Dim text As String = If(args IsNot Nothing AndAlso args.Length > 0, String.Format(format, args), format)
             If Enregistrement IsNot Nothing Then
                 Enregistrement.Add(title & "|" & text)

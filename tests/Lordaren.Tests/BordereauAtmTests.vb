@@ -56,7 +56,7 @@ Public Class BordereauAtmTests
         Dim pdf As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         For i As Integer = 1 To 100
             For Each fichier As String In If(Directory.Exists(pdf), Directory.GetFiles(pdf), {}).Except(avant)
-                Dim texte As String = Process.Start(New ProcessStartInfo("pdftotext", """" & fichier & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}).StandardOutput.ReadToEnd()
+                Dim texte As String = Process.Start(New ProcessStartInfo("pdftotext", """" & fichier & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False, .StandardOutputEncoding = Text.Encoding.UTF8}).StandardOutput.ReadToEnd()
                 If texte.Contains(marque) Then Return texte
             Next
             Threading.Thread.Sleep(200)
@@ -151,7 +151,7 @@ Public Class BordereauAtmTests
                                           d.Close()
                                       End Sub)
             Cliquer(f, "Btn_Bilan")
-            Assert.Equal({"000013", "Nb factures : 1 - Total : 90.00 - Payé : 40.00 - Reste à payer : 50.00"}, bilan)
+            Assert.Equal({"000013", "Nb factures : 1 - Total : 90,00 - Payé : 40,00 - Reste à payer : 50,00"}, bilan)
         End Using
         Assert.Equal({"Quitter sans sauvegarder les modifications ?|Etes-vous sûr de vouloir quitter cette fenêtre sans sauvegarder les modifications de la composition de ce bordereau de reversement ?",
                       "Quitter sans sauvegarder les modifications ?|Etes-vous sûr de vouloir quitter cette fenêtre sans sauvegarder les modifications de la composition de ce bordereau de reversement ?"}, msgs)

@@ -56,7 +56,7 @@ Public Class BordereauTransDetteAtmTests
                                                         End Sub)
             Cliquer(f, "Btn_Creer")
             Assert.Equal(3, dispo)
-            Assert.Equal("GAEC A|48.00", premiere)
+            Assert.Equal("GAEC A|48,00", premiere)
             Assert.Equal(0L, pendant)
             Assert.Equal(3L, Transferees())
             Assert.Equal("3", Ctl(Of LabeledTextBox)(f, "txtNbBordereaux").Text)

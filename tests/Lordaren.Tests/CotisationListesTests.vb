@@ -74,7 +74,7 @@ Public Class CotisationListesTests
         Dim fichier As String = Path.Combine(Path.GetTempPath(), "bilan-cotisations.xlsx")
         File.Delete(fichier)
         Using f = Ecran(Of CotisationBilan)("CotisationBilan")
-            Assert.Equal("000101 000102 000103 | Nb factures : 3 - Total : 165.60 - Payé : 78.00 - Reste à payer : 87.60", Bilan(f, "btnBilan"))
+            Assert.Equal("000101 000102 000103 | Nb factures : 3 - Total : 165,60 - Payé : 78,00 - Reste à payer : 87,60", Bilan(f, "btnBilan"))
             RepondreFichier(fichier)
             Cliquer(f, "btnExportExcel")
         End Using
@@ -82,7 +82,7 @@ Public Class CotisationListesTests
         Using s As New FileStream(fichier, FileMode.Open, FileAccess.Read)
             Dim feuille = New XSSFWorkbook(s).GetSheetAt(0)
             Assert.Equal(3, feuille.LastRowNum)
-            Assert.Equal({"000102", Annee.ToString(), "CRAEL", "FR68062062", "EARL B", "MULHOUSE", "Cotisation bovine", "62.4", "0", "62.4", "T-102", Date.Today.ToShortDateString(), "Non"},
+            Assert.Equal({"000102", Annee.ToString(), "CRAEL", "FR68062062", "EARL B", "MULHOUSE", "Cotisation bovine", "62,4", "0", "62,4", "T-102", Date.Today.ToShortDateString(), "Non"},
                          Cellules(feuille, 2))
         End Using
     End Sub
@@ -110,7 +110,7 @@ Public Class CotisationListesTests
         Using f = Ouvrir(Of CotisationBilanPeriode)("CotisationBilanPeriode")
             Ctl(Of OrganismeSelector)(f, "ctlOrganisme").Organisme = New Organisme With {.IdOrganisme = "CRAEL"}
             Ctl(Of AnneeSelector)(f, "ctlAnnee").Annee = New Annee(Annee)
-            Assert.Equal("000103 000101 | Nb factures : 2 - Total : 103.20 - Payé : 78.00 - Reste à payer : 25.20", Bilan(f, "btnBilan"))
+            Assert.Equal("000103 000101 | Nb factures : 2 - Total : 103,20 - Payé : 78,00 - Reste à payer : 25,20", Bilan(f, "btnBilan"))
             RepondreFichier(fichier)
             Cliquer(f, "btnExportExcel")
         End Using

@@ -76,7 +76,7 @@ Public Class ExtrListBouclesBovElecTests
 
     Private Shared Function TextePdf(pdf As String) As String
         Return Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8}).StandardOutput.ReadToEnd()
     End Function
 
     Private Shared Function Boucles(page As String) As String()

@@ -97,20 +97,21 @@ Public Class FacturationCotisationTests
     <Fact>
     Public Sub RetraitCvo_SplitsTheCvoOffTheTickedFee()
         Factures()
-        Sql("Lordaren", "DELETE FROM CotisationArticle WHERE IdCotisation = 171;
-            UPDATE Cotisation SET NumeroTiers = 'FR68071071', CodeOrganisme = 'CRAHR', Annee = " & Annee & " WHERE IdCotisation = 171; UPDATE Facture SET NumeroTitre = NULL WHERE IdFacture = 171;
-            UPDATE Cotisation SET AvecCvoBovins = 1, UbeVache = 10 WHERE IdCotisation = 171;
-            INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva) VALUES (171, 'FIXE', 'Forfait', 1, 30, 0.2), (171, 'CVOB', 'C.V.O Bovins', 10, 1, 0.2);")
+        Sql("Lordaren", "DELETE FROM CotisationArticle WHERE IdCotisation IN (171, 173);
+            UPDATE Cotisation SET NumeroTiers = CONCAT('FR680', IdCotisation - 100, '0', IdCotisation - 100), CodeOrganisme = 'CRAHR', Annee = " & Annee & ", AvecCvoBovins = 1, UbeVache = 10 WHERE IdCotisation IN (171, 173);
+            UPDATE Facture SET NumeroTitre = NULL WHERE IdFacture IN (171, 173);
+            INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva) VALUES (171, 'FIXE', 'Forfait', 1, 30, 0.2), (171, 'CVOB', 'C.V.O Bovins', 10, 1, 0.2), (173, 'CVOB', 'C.V.O Bovins', 10, 1, 0.2);")
         Dim msgs = Messages()
         UserMessage.ReponseEnregistree = UserMessageResponse.OK
         Using f = Ecran(Of RetraitCvoCotisation)("RetraitCvoCotisation")
             Cliquer(f, "Btn_Rechercher")
-            Assert.Equal(1, Ctl(Of DataGridView)(f, "dGridFactures").Rows.Count)
-            Cocher(f, "dGridFactures", "colNumTiers", "FR68071071")
+            Assert.Equal(2, Ctl(Of DataGridView)(f, "dGridFactures").Rows.Count)
+            Cocher(f, "dGridFactures", "colNumTiers", "FR68071071", "FR68073073")
             Cliquer(f, "Btn_RetirerCVO")
         End Using
         UserMessage.ReponseEnregistree = UserMessageResponse.Yes
-        Assert.Single(msgs)
+        ' The paid fee is refused, its reason on a line of its own.
+        Assert.EndsWith("C.V.O." & Environment.NewLine & Environment.NewLine & "Motif :" & Environment.NewLine & Environment.NewLine & "La cotisation est payée.", msgs.Last())
         Assert.NotNull(Valeur("Lordaren", "SELECT IdBordereauTransDetteAtm FROM Cotisation WHERE IdCotisation = 171"))
         ' The CVO (10 x 1.00 HT) is withdrawn from the fee: its invoice keeps the flat fee alone, 30.00 HT.
         Assert.Equal(10D, CDec(Valeur("Lordaren", "SELECT MontantCvoRetireHT FROM Cotisation WHERE IdCotisation = 171")))

@@ -14,7 +14,7 @@ Public Class OpComVersVseTests
         For Each f In fichiers
             Dim chemin As String = Path.Combine(base, f.Chemin)
             Directory.CreateDirectory(Path.GetDirectoryName(chemin))
-            File.WriteAllLines(chemin, {EnTete}.Concat(f.Lignes))
+            File.WriteAllLines(chemin, {EnTete}.Concat(f.Lignes), Encoding.Default)
         Next
         Return base
     End Function
@@ -56,7 +56,7 @@ Public Class OpComVersVseTests
     <Fact>
     Public Sub SearchLoadAndExtract_WritesTheVseFileAndArchivesTheFiles()
         Dim base As String = Arbre(("2026/50/entrees.csv", {"67123456;FR;6800100101;07/12/2026;FR;67001234;FR;68001001;GAEC A"}),
-                                   ("2026/50/sorties.csv", {"67123456;FR;6800200201;13/12/2026;FR;68004321;FR;67003003;EARL DU MOULIN"}),
+                                   ("2026/50/sorties.csv", {"67123456;FR;6800200201;13/12/2026;FR;68004321;FR;67003003;HOF MÜLLER"}),
                                    ("2026/x/entrees.csv", {"67123456;FR;6800100109;07/12/2026;FR;67001234;FR;68001001;GAEC A"}))
         Dim sortie As String = Path.Combine(base, "vse")
         Directory.CreateDirectory(sortie)
@@ -80,8 +80,9 @@ Public Class OpComVersVseTests
         Assert.Matches("VSE_OpCom_67123456_\d{14}\.txt$", vse)
         Assert.Equal({"FICHINF67123456    054ARS                                000000            03N67123456.E00000X            000002                                0",
                       "ENTRCRE                                      67123456    000001067IPG         FR6800100101  1020261207FFR67001234    FR68001001    GAEC A                                0",
-                      "SORTCRE                                      67123456    000002068IPG         FR6800200201  1020261213SFR68004321    FR67003003    EARL DU MOULIN                         "},
-                     File.ReadAllLines(vse))
+                      "SORTCRE                                      67123456    000002068IPG         FR6800200201  1020261213SFR68004321    FR67003003    HOF MÜLLER                             "},
+                     File.ReadAllLines(vse, Encoding.Default))
+        Assert.Equal(File.ReadAllLines(vse, Encoding.Default).Sum(Function(l) l.Length + Environment.NewLine.Length), File.ReadAllBytes(vse).Length)
         Assert.Equal({"Importation de mouvements OpCom|L'importation est termin�e. Elle a permis de r�cup�rer 2 mouvements contenus dans les fichiers CSV.",
                       "Fin d'extraction de fichier VSE|L'extraction du fichier VSE s'est termin�e avec succ�s." & Environment.NewLine & "Le fichier '" & sortie & "\" & Path.GetFileName(vse) & "' a �t� cr�� avec 2 mouvements.",
                       "Archiver les fichiers trait�s ?|L'extraction des VSE s'�tant bien d�roul�e, voulez-vous archiver les fichiers correspondants aux mouvements extraits ?"}, msgs)
@@ -110,9 +111,15 @@ Public Class OpComVersVseTests
             Ctl(Of MultiSelect)(f, "multiSelFiles").PerformSelectAll()
             Assert.True(charger.Enabled)
 
-            grille.CurrentCell = grille.Rows(0).Cells("colRetirer")
-            GetType(System.Windows.Forms.DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                Invoke(grille, {New DataGridViewCellEventArgs(grille.Columns("colRetirer").Index, 0)})
+            ' "Voir fichier" hands the file to the desktop's handler; then the file is taken off.
+            Dim ouverts As New List(Of String)
+            GallaTor.Common.Navigateur.Enregistrement = ouverts
+            For Each colonne In {"colBtnViewFile", "colRetirer"}
+                grille.CurrentCell = grille.Rows(0).Cells(colonne)
+                GetType(System.Windows.Forms.DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                    Invoke(grille, {New DataGridViewCellEventArgs(grille.Columns(colonne).Index, 0)})
+            Next
+            Assert.Equal({Path.Combine(base, "achats.csv")}, ouverts)
             Assert.Equal(0, grille.Rows.Count)
             Assert.False(charger.Enabled)
         End Using

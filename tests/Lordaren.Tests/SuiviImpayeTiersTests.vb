@@ -56,7 +56,7 @@ Public Class SuiviImpayeTiersTests
             Threading.Thread.Sleep(300)
             For Each nouveau As String In Directory.GetFiles(dossier, "*.pdf").Where(Function(p) Not avant.Contains(p))
                 Threading.Thread.Sleep(500)
-                Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & nouveau & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & nouveau & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
                 Dim texte As String = p.StandardOutput.ReadToEnd()
                 p.WaitForExit()
                 If texte.StartsWith(titre) Then Return texte

@@ -79,7 +79,7 @@ Namespace Elevage.Objets.OpCom
         Friend Async Function LireMouvementsAsync(decalageSemaine As Integer) As Task(Of List(Of MvtOpCom))
             Dim premierJour As Date = Semaine.Lundi.AddDays(decalageSemaine)
             Dim mouvements As New List(Of MvtOpCom)
-            Dim lignes As String() = Await Task.Run(Function() Fichier.FileSystem.File.ReadAllLines(Fichier.FullName))
+            Dim lignes As String() = Await Task.Run(Function() Fichier.FileSystem.File.ReadAllLines(Fichier.FullName, Text.Encoding.Default))
             For Each ligne As String In lignes.Skip(1).Where(Function(l) l.Trim().Length > 0)
                 Dim mvt As MvtOpCom = MvtOpCom.FromCsv(ligne, TypeMouvement)
                 If mvt Is Nothing OrElse mvt.DateMouvement < premierJour OrElse mvt.DateMouvement >= premierJour.AddDays(7) Then Return Nothing

@@ -365,9 +365,8 @@ Public NotInheritable Class OpComVersVse
         If mvt IsNot Nothing Then
             Select Case colType
                 Case "colBtnViewFile"
-                    ' UseShellExecute defaults to False on .NET 8, and it must be True to open the
-                    ' file with its associated application.
-                    System.Diagnostics.Process.Start(New ProcessStartInfo(mvt.Fichier.FullName) With {.UseShellExecute = True})
+                    ' The file opens with the desktop's application for its type, as a link does.
+                    GallaTor.Common.Navigateur.OpenUrl(mvt.Fichier.FullName)
                     Return
 
                 Case "colRetirer"

@@ -26,6 +26,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.Compta
             MyBase.New(services)
             Text = "Bordereaux de reversement A.T.M"
             Size = New Size(1100, 650)
+            StartPosition = FormStartPosition.CenterParent
             Controls.Add(dGrid_Bordereaux)
             Controls.Add(ucMajBordereauAtm)
             Controls.Add(ctlAnnee)

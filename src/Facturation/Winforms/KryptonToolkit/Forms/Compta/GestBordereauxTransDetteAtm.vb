@@ -28,6 +28,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.Compta
             MyBase.New(services)
             Text = "Bordereaux de transfert de dette A.T.M"
             Size = New Size(1100, 650)
+            StartPosition = FormStartPosition.CenterParent
             Controls.Add(dGrid_Bordereaux)
             Controls.Add(ucMajBordereauTransDetteAtm)
             Controls.Add(ctlAnnee)
