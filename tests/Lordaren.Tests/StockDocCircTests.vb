@@ -30,6 +30,14 @@ Public Class StockDocCircTests
             Invoke(grille, {New DataGridViewCellMouseEventArgs(1, ligne, 0, 0, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))})
     End Sub
 
+    ''' <summary>Types <paramref name="numero"/> in the movement's herd box and leaves it.</summary>
+    Private Shared Sub Taper(f As Form, numero As String)
+        Dim saisie As Control = Ctl(Of TiersSelector)(f, "ctlTiers").Controls("txtNumTiers")
+        saisie.Focus()
+        saisie.Text = numero
+        Ctl(Of Control)(f, "txtNbDocuments").Focus()
+    End Sub
+
     <Fact>
     Public Sub Movements_AreListedAddedEditedDeletedAndFiltered_WithTheStock()
         Donnees()
@@ -43,7 +51,11 @@ Public Class StockDocCircTests
             ' A new movement: sheets given to a herd.
             Ctl(Of Button)(f, "btnNewMvt").PerformClick()
             Assert.True(Ctl(Of Control)(f, "panTiers").Visible)
-            Ctl(Of TiersSelector)(f, "ctlTiers").NumeroTiers = New NumeroTiers("FR68002002", Core.Entities.TypeTiersEnum.Cheptel)
+            ' The name box follows the herd typed, a second one too.
+            Taper(f, "FR68001001")
+            Assert.Equal("GAEC A", Ctl(Of Control)(f, "txtNomCommuneTiers").Text)
+            Taper(f, "FR68002002")
+            Assert.Equal("EARL B - COLMAR", Ctl(Of Control)(f, "txtNomCommuneTiers").Text)
             Ctl(Of DecimalTextBox)(f, "txtNbDocuments").Value = 10
             Ctl(Of Button)(f, "btnAjouter").PerformClick()
             Assert.Equal(3, grille.Rows.Count)

@@ -288,6 +288,8 @@ Public NotInheritable Class StockDocCirc
             Else
                 Me.lblUniqueId.Text = "ID : {0}".ToFormatInvariant(currentMvt.UniqueId)
             End If
+            ' Read again: the movement's change of herd doesn't refresh the other bound boxes.
+            Me.txtNomCommuneTiers.DataBindings("Text").ReadValue()
             Me.txtNomCommuneTiers.Visible = currentMvt.NumeroTiersIsValid
             If currentMvt.TiersIsValid Then
                 Me.txtNomCommuneTiers.StateCommon.Content.Color1 = Color.Empty
