@@ -59,11 +59,15 @@ Public Class ExtractCotisationTests
             Assert.Equal({"FR67011011 STRASBOURG", "FR68013013 "}, Lignes(f))
             Assert.Equal(1.8D, CDec(Valeur("Lordaren", "SELECT MontantTotal FROM Facture f JOIN Cotisation c ON c.IdCotisation = f.IdCotisation WHERE c.NumeroTiers = 'FR67011011'")))
 
+            Sql("Lordaren", "INSERT INTO EditionFacture (IdFacture, CodeModele, Rang, DateHeureEdition) SELECT IdFacture, 'BONC', 1, NOW() FROM Facture WHERE IdCotisation IS NOT NULL")
+
             Ctl(Of MultiSelect)(f, "MultiSelectCheptels").PerformSelectAll()
             Ctl(Of KryptonButton)(f, "btnSupprimer").PerformClick()
             Assert.Empty(Lignes(f))
         End Using
         Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM Cotisation"))
+        Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM Facture WHERE IdCotisation IS NOT NULL"))
+        Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM EditionFacture"))
     End Sub
 
     <Fact>

@@ -1524,8 +1524,10 @@ Namespace Facturation.Objets
             If _Articles IsNot Nothing Then _Articles.SaveToDatabase(Me, worker)
         End Sub
 
+        ''' <summary>The fee's invoice, with its editions, goes with it.</summary>
         Protected Overrides Sub DeleteRow(worker As SqlDataWorker)
-            For Each table As String In {"CotisationArticle", "DetailCotisationVolaille", "Cotisation"}
+            worker.ExecuteNonQuery(CommandType.Text, "DELETE FROM EditionFacture WHERE IdFacture IN (SELECT IdFacture FROM Facture WHERE IdCotisation = @Id)", New SqlParameter("@Id", IdCotisation))
+            For Each table As String In {"CotisationArticle", "DetailCotisationVolaille", "Facture", "Cotisation"}
                 worker.ExecuteNonQuery(CommandType.Text, "DELETE FROM " & table & " WHERE IdCotisation = @Id", New SqlParameter("@Id", IdCotisation))
             Next
         End Sub
