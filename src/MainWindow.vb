@@ -113,6 +113,8 @@ Public Class MainWindow
                                        GallaTor.UI.Core.UserMessage.MessageException(ex)
                                        Return
                                    End Try
+                                   ' A screen that doesn't choose its place is centred too: Mono's cascade of default places can push a tall one off the screen.
+                                   If screen.StartPosition = FormStartPosition.WindowsDefaultLocation Then screen.StartPosition = FormStartPosition.CenterParent
                                    screen.Show(Me)
                                End Sub
         parent.DropDownItems.Add(item)
