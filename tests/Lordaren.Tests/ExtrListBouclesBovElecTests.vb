@@ -67,6 +67,7 @@ Public Class ExtrListBouclesBovElecTests
         Assert.Contains("FR67090001", pages(0))
         Assert.Contains("ACHENHEIM", pages(0))
         Assert.Contains("Période du 01/01/2025 au 30/06/2025", pages(0))
+        Assert.Matches("N° de boucle +Type +Technologie +Commandée le\n", pages(0))
         Assert.Equal({"FR6709000112", "FR6709000111", "FR6709000113"}, Boucles(pages(0)))
         Assert.Contains("N10 : 1 HDX, 1 FDX, total 2", pages(0))
         Assert.Contains("R2 : 0 HDX, 1 FDX, total 1", pages(0))

@@ -71,7 +71,10 @@ Namespace Elevage.Editions
         ''' <summary>Draws the herd's list from tag <paramref name="premiere"/> on; gives the next tag to draw, or -1 when the list is done.</summary>
         Private Shared Function ImprimerPage(e As PrintPageEventArgs, bilan As BilanBoucBovinElec, boucles As List(Of BoucleBovinElec), premiere As Integer) As Integer
             Dim g As Graphics = e.Graphics
-            Dim zone As Rectangle = e.MarginBounds
+            ' Drawn in points: the margins (in hundredths of an inch) are converted.
+            g.PageUnit = GraphicsUnit.Point
+            Dim m As Rectangle = e.MarginBounds
+            Dim zone As New RectangleF(m.X * 0.72F, m.Y * 0.72F, m.Width * 0.72F, m.Height * 0.72F)
             Using titre As New Font("Arial", 14, FontStyle.Bold), gras As New Font("Arial", 10, FontStyle.Bold), normal As New Font("Arial", 10)
                 Dim h As Single = normal.GetHeight(g) * 1.2F
                 Dim y As Single = zone.Top
@@ -84,13 +87,14 @@ Namespace Elevage.Editions
                 y += h
                 ecrire(String.Format("Cheptel : {0}   {1}   {2}", bilan.NumeroCheptel, bilan.DenominationTiers, bilan.CommuneTiers), gras, zone.Left)
                 y += h * 2
-                Dim colonnes As Single() = {zone.Left, zone.Left + 200, zone.Left + 300, zone.Left + 420}
+                Dim colonnes As Single() = {zone.Left, zone.Left + 144, zone.Left + 216, zone.Left + 302}
                 Dim entetes As String() = {"N° de boucle", "Type", "Technologie", "Commandée le"}
                 For c As Integer = 0 To 3
                     ecrire(entetes(c), gras, colonnes(c))
                 Next
                 y += h
                 g.DrawLine(Pens.Black, zone.Left, y, zone.Right, y)
+                y += h * 0.2F
                 Dim i As Integer = premiere
                 While i < boucles.Count
                     If y + h * 3 > zone.Bottom Then Return i
