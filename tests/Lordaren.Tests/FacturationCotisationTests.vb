@@ -82,6 +82,17 @@ Public Class FacturationCotisationTests
     End Sub
 
     <Fact>
+    Public Sub MiseFacturation_ATypeOfAllFrance_ListsTheInvoicesOfEveryDepartment()
+        Factures()
+        Sql("Lordaren", "UPDATE TypeCotisation SET CodeDepartementSelection = 'TD' WHERE IdTypeCotisation = 70; UPDATE Cotisation SET Departement = 67 WHERE IdCotisation = 172;")
+        Using f = Ecran(Of MiseFacturationCotisation)("MiseFacturationCotisation")
+            Assert.Equal(Departement.AllFrance, Ctl(Of DepartementSelector)(f, "ctlDepartement").Departement)
+            Cliquer(f, "Btn_Rechercher")
+            Assert.Equal(4, Ctl(Of DataGridView)(f, "dGridFactures").Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MiseFacturation_Removal_TakesOutOnlyTheInvoicesInBilling()
         Factures()
         Using f = Ecran(Of MiseFacturationCotisation)("MiseFacturationCotisation")

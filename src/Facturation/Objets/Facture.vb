@@ -224,7 +224,7 @@ Namespace Facturation.Objets
 
         ''' <summary>
         ''' The invoices of the fees of <paramref name="typeCotisation"/>, of <paramref name="departement"/>
-        ''' (all when None), of the breeders of the categories asked for (HCP: outside performance
+        ''' (all when None or AllFrance), of the breeders of the categories asked for (HCP: outside performance
         ''' recording, CPL milk, CPV meat, CPLV both), each filter taking a side only when True or False:
         ''' <paramref name="actif"/> not cancelled, <paramref name="titree"/> with its title,
         ''' <paramref name="avecPaiement"/> with some payment, <paramref name="payee"/> fully paid.
@@ -233,7 +233,7 @@ Namespace Facturation.Objets
                                                avecPaiement As TriState, payee As TriState, hcp As Boolean, cpl As Boolean, cpv As Boolean, cplv As Boolean,
                                                handler As EventHandler(Of DataProcessingEventArgs)) As FactureCollection
             Dim categories As String() = {If(hcp, "'HCP'", Nothing), If(cpl, "'CPL'", Nothing), If(cpv, "'CPV'", Nothing), If(cplv, "'CPLV'", Nothing)}
-            Dim sql As String = RequeteCotisation & "WHERE c.IdTypeCotisation = @IdType AND (@Dept = 0 OR c.Departement = @Dept)" &
+            Dim sql As String = RequeteCotisation & "WHERE c.IdTypeCotisation = @IdType AND (@Dept <= 0 OR c.Departement = @Dept)" &
                 Filtre(actif, "f.Annule = 0", "f.Annule = 1") & Filtre(titree, "f.NumeroTitre IS NOT NULL", "f.NumeroTitre IS NULL") &
                 Filtre(avecPaiement, "f.TotalPaye > 0", "f.TotalPaye = 0") & Filtre(payee, "f.TotalPaye >= f.MontantTotal", "f.TotalPaye < f.MontantTotal") &
                 " AND c.CategorieEleveur IN (" & String.Join(", ", categories.Where(Function(c) c IsNot Nothing).DefaultIfEmpty("''")) & ")" &
