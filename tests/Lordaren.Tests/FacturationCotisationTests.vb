@@ -130,6 +130,18 @@ Public Class FacturationCotisationTests
         Assert.Equal(10D, CDec(Valeur("Lordaren", "SELECT CvoHT FROM BilanCvoCotisation WHERE NumeroOrdre = 171")))
     End Sub
 
+    <Fact>
+    Public Sub RetraitCvo_ListsOnlyTheFeesOfTheCategoriesTicked()
+        Factures()
+        Sql("Lordaren", "UPDATE Cotisation SET NumeroTiers = CONCAT('FR680', IdCotisation - 100, '0', IdCotisation - 100), Annee = " & Annee & " WHERE IdCotisation IN (171, 173);
+            UPDATE Cotisation SET CategorieEleveur = 'CPV' WHERE IdCotisation = 173; UPDATE Facture SET NumeroTitre = NULL WHERE IdFacture IN (171, 173);")
+        Using f = Ecran(Of RetraitCvoCotisation)("RetraitCvoCotisation")
+            Ctl(Of CheckBox)(f, "ckElevHCP").Checked = False
+            Cliquer(f, "Btn_Rechercher")
+            Assert.Equal({"FR68073073"}, Ctl(Of DataGridView)(f, "dGridFactures").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("colNumTiers").FormattedValue)))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' A type (730) of the CRAHR with an optional article, and three unpaid fees billing 30.00 HT, the
     ''' optional 10.00 HT on top (tax 20 %): 731 and 732 without it, 733 with it.

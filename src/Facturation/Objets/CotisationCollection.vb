@@ -13,30 +13,26 @@ Namespace Facturation.Objets
         ''' <summary>
         ''' The fees of <paramref name="type"/> for <paramref name="annee"/>, by holder; restricted to the
         ''' herds of <paramref name="dept"/> (unless None or AllFrance), and by state: validated, cancelled, billed by
-        ''' direct debit, titled (UseDefault: either). The four flags read at once what the fees carry
-        ''' (articles, invoice, poultry details, herd) instead of on first use.
+        ''' direct debit, titled (UseDefault: either); and of the breeders of the categories asked for (HCP,
+        ''' CPL, CPV, CPLV), as FactureCollection.LoadCotisations.
         ''' </summary>
         Public Shared Function Load(annee As Annee, type As TypeCotisation, dept As Departement, validee As TriState, annulee As TriState,
-                                    prelevement As TriState, titree As TriState, avecArticles As Boolean, avecFacture As Boolean,
-                                    avecDetails As Boolean, avecTiers As Boolean, handler As EventHandler(Of DataProcessingEventArgs)) As CotisationCollection
+                                    prelevement As TriState, titree As TriState, hcp As Boolean, cpl As Boolean,
+                                    cpv As Boolean, cplv As Boolean, handler As EventHandler(Of DataProcessingEventArgs)) As CotisationCollection
             Dim filtre = Function(colonne As String, t As TriState) If(t = TriState.True, " AND " & colonne, If(t = TriState.False, " AND NOT " & colonne, ""))
+            Dim categories As String() = {If(hcp, "'HCP'", Nothing), If(cpl, "'CPL'", Nothing), If(cpv, "'CPV'", Nothing), If(cplv, "'CPLV'", Nothing)}
             Dim sql As String = "SELECT c.* FROM Cotisation c LEFT JOIN Facture f ON f.IdCotisation = c.IdCotisation " &
                                 "WHERE c.IdTypeCotisation = @Type AND c.Annee = @Annee" &
                                 If(dept <= Departement.None, "", " AND SUBSTRING(c.NumeroTiers, 3, 2) = @Dept") &
                                 filtre("c.CotisationValidee", validee) & filtre("c.FactureAnnule", annulee) &
                                 filtre("(c.TypeFacture = 'P')", prelevement) & filtre("(f.NumeroTitre IS NOT NULL)", titree) &
+                                " AND c.CategorieEleveur IN (" & String.Join(", ", categories.Where(Function(c) c IsNot Nothing).DefaultIfEmpty("''")) & ")" &
                                 " ORDER BY c.NumeroTiers, c.IdCotisation"
             Dim result As New CotisationCollection
             Using w = NewLordarenDataWorker.NewInstance
                 For Each r As DataRow In w.GetDataTable(handler, CommandType.Text, sql, New SqlParameter("@Type", type.IdTypeCotisation),
                                                         New SqlParameter("@Annee", annee.AnneeNumber), New SqlParameter("@Dept", CInt(dept).ToString("00"))).Rows
-                    Dim c As Cotisation = Cotisation.FromRow(r)
-                    Dim lu As Object
-                    If avecArticles Then lu = c.ArticlesTous
-                    If avecFacture Then lu = c.Facture
-                    If avecDetails Then lu = c.DetailVolailles
-                    If avecTiers Then lu = c.Tiers
-                    result.Add(c)
+                    result.Add(Cotisation.FromRow(r))
                 Next
             End Using
             Return result
