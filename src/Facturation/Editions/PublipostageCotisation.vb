@@ -64,7 +64,7 @@ Namespace Facturation.Editions
                 doc.DocumentName = "{0} {1} {2:yyyyMMddHHmmss}".ToFormatInvariant(modele.Libelle, _Annee, Date.Now)
                 DernierDocument = doc.DocumentName
                 AddHandler doc.PrintPage, Sub(s, e)
-                                              Dessiner(e.Graphics, modele, pages.Dequeue())
+                                              Dessiner(e.Graphics, e.MarginBounds, modele, pages.Dequeue())
                                               e.HasMorePages = pages.Count > 0
                                           End Sub
                 RaiseEvent DataProcessing(Me, New GallaTor.Data.BeginExecQueryEventArgs(doc.DocumentName))
@@ -84,7 +84,7 @@ Namespace Facturation.Editions
             Next
         End Sub
 
-        Private Sub Dessiner(g As Graphics, modele As ModeleEdition, f As Facture)
+        Private Sub Dessiner(g As Graphics, m As Rectangle, modele As ModeleEdition, f As Facture)
             Dim cot As Cotisation = Cotisation.GetCotisation(f.IdCotisation)
             Dim lignes As New List(Of String) From {modele.Libelle.ToUpperInvariant() & " - " & _Annee, String.Empty}
             If cot IsNot Nothing Then
@@ -108,11 +108,15 @@ Namespace Facturation.Editions
                     lignes.Add("Sauf erreur de notre part, cette facture reste impayée à ce jour.")
             End Select
             lignes.Add("Montant : {0:C2} - Payé : {1:C2} - Reste à payer : {2:C2}".ToFormat(f.MontantTotal, f.TotalPaye, f.RestePayer))
+            ' Drawn in points within the margins (in hundredths of an inch): a long line wraps.
+            g.PageUnit = GraphicsUnit.Point
+            Dim zone As New RectangleF(m.X * 0.72F, m.Y * 0.72F, m.Width * 0.72F, m.Height * 0.72F)
             Using police As New Font("Sans", 11)
-                Dim y As Single = 60
+                Dim y As Single = zone.Top
                 For Each l As String In lignes
-                    g.DrawString(l, police, Brushes.Black, 60, y)
-                    y += police.GetHeight(g) + 4
+                    Dim hauteur As Single = Math.Max(police.GetHeight(g), g.MeasureString(l, police, CInt(zone.Width)).Height)
+                    g.DrawString(l, police, Brushes.Black, New RectangleF(zone.Left, y, zone.Width, hauteur))
+                    y += hauteur + 4
                 Next
             End Using
         End Sub
