@@ -151,7 +151,7 @@ Public Class FacturationCotisationTests
             DELETE FROM TypeCotisationArticle WHERE IdTypeCotisation = 730; DELETE FROM TypeCotisation WHERE IdTypeCotisation = 730;
             INSERT IGNORE INTO Organisme VALUES ('CRAHR', 'CRA Haut-Rhin'); INSERT IGNORE INTO Tiers (IdTiers, NumeroTiers, Denomination) VALUES (730, 'FR68073000', 'GAEC OPTION');
             INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, AvecArticleFacultatif) VALUES (730, " & Annee & ", 'CRAHR', 'BO', 'Cotisation avec option', 1);
-            INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle, Facultatif) VALUES (730, 'FIXE', 0, 0), (730, 'FIEL', 0, 1);
+            INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle, Facultatif, QuantiteFixe) VALUES (730, 'FIXE', 0, 0, 1), (730, 'FIEL', 0, 1, 0);
             INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, NumeroTiers, AvecAbonnementNotifElectronique) VALUES (731, 730, 'FR68073101', 1), (732, 730, 'FR68073202', 1), (733, 730, 'FR68073303', 1);
             INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva, Facultatif, AFacturer) VALUES
               (731, 'FIXE', 'Forfait', 1, 30, 0.2, 0, 1), (731, 'FIEL', 'Option', 1, 10, 0.2, 1, 0), (732, 'FIXE', 'Forfait', 1, 30, 0.2, 0, 1),

@@ -1257,6 +1257,273 @@ Namespace Facturation.Objets
 
 #End Region
 
+#Region " Herd's figures (the reload buttons of MajCotisation, and a new fee) "
+
+        ''' <summary>
+        ''' Loads the herd's figures that the type's articles count, each as the reload button of the
+        ''' article's section loads it. The herd's bovines are the ones the extraction counted; the
+        ''' circulation documents (a period the user types) are not loaded.
+        ''' </summary>
+        Public Sub ChargerDonnees()
+            Dim codes As New HashSet(Of String)(TypeCotisation.Articles.Select(Function(a) a.CodeModeDecompte))
+            If codes.Overlaps({"SMVT", "LBRE", "SQRE"}) Then ChargerMouvements()
+            If codes.Contains("REBO") Then ChargerStockN98()
+            If codes.Contains("CVOB") Then ChargerUbeBovins()
+            If codes.Overlaps({"SQAV", "SQAJ", "SQAX"}) Then ChargerPartsAsda()
+            If codes.Contains("FIEL") Then ChargerAbonnementsNotifElec()
+            If codes.Contains("VXCP") Then ChargerVeauxCpb()
+            If codes.Contains("FIRT") Then AppliquerCvoOvinsCaprins(RecensementOC.LoadMaxAnnee(Tiers, TypeCotisation.Campagne - 1))
+            If codes.Contains("FIOF") Then AppliquerCvoOvinsCaprins2015(RecensementOC.LoadMaxAnnee(Tiers, TypeCotisation.Campagne - 1))
+            If codes.Overlaps({"OCFM", "OCGD"}) Then AppliquerRecensementOC(RecensementOC.LoadMaxAnnee(Tiers))
+            If codes.Overlaps({"CVOV", "CDVO"}) Then ChargerDetailVolailles()
+            For Each code As String In codes
+                ChargerBoucles(code)
+            Next
+        End Sub
+
+        ''' <summary>The movements notified in the year before the campaign; Nothing (and no change) without its statistic.</summary>
+        Public Function ChargerMouvements() As StatTypeNotif
+            Dim stat As StatTypeNotif = Tiers.StatsTypeNotification.GetStatistiqueAnnee(Annee - 1)
+            If stat Is Nothing Then Return Nothing
+            ' All three movement counts are overwritten together from the same yearly statistic.
+            NombreMouvementPapier = stat.NombrePapier
+            NombreMouvementElectronique = stat.NombreElectronique
+            NombreMouvementIgnore = stat.NombreIgnore
+            Return stat
+        End Function
+
+        ''' <summary>The N98 tags delivered in the year before the campaign and not used; Nothing (and no change) when they can't be loaded.</summary>
+        Public Function ChargerStockN98() As BoucleNaissBovinCollection
+            ' The tag stock covers the whole previous year, from its first to its last day.
+            Dim lsnb As BoucleNaissBovinCollection = BoucleNaissBovinCollection.Load(Tiers, DateOnly.FromDateTime((Annee - 1).PremierJour), DateOnly.FromDateTime((Annee - 1).DernierJour))
+            ' An empty collection sets the total to 0; only a Nothing result is reported as an
+            ' error.
+            If lsnb IsNot Nothing Then NombreTotalN98 = lsnb.Count
+            Return lsnb
+        End Function
+
+        ''' <summary>The bovine UBE of the year before the campaign; Nothing (and no change) without its calculation.</summary>
+        Public Function ChargerUbeBovins() As CalculUbe
+            Dim calcul As CalculUbe = CalculUbe.Load(Tiers, Annee - 1)
+            If calcul Is Nothing Then Return Nothing
+            UbeVache = calcul.UbeVache
+            UbeAutreBovins = calcul.UbeAutresBovins
+            Return calcul
+        End Function
+
+        ''' <summary>The ASDA shares the herd pays on the value date.</summary>
+        Public Sub ChargerPartsAsda()
+            ' With no ASDA record, only the green share applies. With a record, green follows
+            ' AsdaVerte, yellow applies only when the holding is yellow and not green, and
+            ' both yellow and green set the combined flag while also keeping the green one.
+            Dim info = CheptelAsda.Load(New IdentifiantCheptel(NumeroTiers), DateValeur)
+
+            'AsdaVerte par défaut
+            AvecPartAsdaVerte = (info Is Nothing OrElse info.AsdaVerte)
+            'mais par fonction de la RG si info existe
+            AvecPartAsdaJaune = (info IsNot Nothing) AndAlso ((info.AsdaJaune) And (Not info.AsdaVerte))
+            AvecPartAsdaVerteJaune = (info IsNot Nothing) AndAlso ((info.AsdaVerte) And (info.AsdaJaune))
+        End Sub
+
+        ''' <summary>The herd's subscriptions to the electronic notification services.</summary>
+        Public Sub ChargerAbonnementsNotifElec()
+            Dim aboNotif = AboNotifElecCollection.Load(Tiers)
+            ' When nothing is loaded, the cotisation's subscription fields are left unchanged.
+            If aboNotif Is Nothing Then Return
+            EstAbonneEstElevageBovin = aboNotif.EstAbonneEstElevageBovin
+            EstAbonneEstElevageOvin = aboNotif.EstAbonneEstElevageOvin
+
+            EstAbonneSiteNeutreBovin = aboNotif.EstAbonneSiteNeutreBovin
+            EstAbonneSiteNeutreOvin = aboNotif.EstAbonneSiteNeutreOvin
+
+            EstAbonneFtp = aboNotif.EstAbonneFtp
+
+            Select Case CodeEspece
+                Case "BO"
+                    ' A bovine holding counts as subscribed if it has either a bovine
+                    ' subscription or an FTP subscription.
+                    AvecAbonnementNotifElectronique = (aboNotif.EstAbonneBovins) Or
+                                                       (aboNotif.EstAbonneFtp)
+
+                Case "OC"
+                    AvecAbonnementNotifElectronique = (aboNotif.EstAbonneOvins)
+                    ' From campaign 2012, an ovine holding that also has a bovine
+                    ' subscription loses the ovine notice flag, so only holdings that
+                    ' are entirely ovine are billed on this side.
+                    If (TypeCotisation.Campagne >= 2012 _
+                        And AvecAbonnementNotifElectronique) Then
+                        'Pour les campagne >= 2012 : pas de cumul de cotisation ovin et bovin, uniquement pour ceux "100% ovins"
+                        If aboNotif.EstAbonneBovins Then AvecAbonnementNotifElectronique = False
+                    End If
+            End Select
+        End Sub
+
+        ''' <summary>The CPB calves born in the year before the campaign, billed when there are some.</summary>
+        Public Sub ChargerVeauxCpb()
+            ' The calves counted are those of the year before the campaign. CShort raises an
+            ' overflow if the count goes above 32,767.
+            Dim col = BovinCollection.LoadVeauxCBP(New IdentifiantCheptel(NumeroTiers), Campagne - 1)
+            'On compte les veaux  "CPB" du cheptel
+            NombreVeauxCPB = If(col IsNot Nothing, CShort(col.Count), 0S)
+            ' Calf billing is switched on exactly when at least one CPB calf was found.
+            AvecFactVeauxCPB = (NombreVeauxCPB > 0)
+        End Sub
+
+        ''' <summary>
+        ''' The tags delivered to the herd in the year before the campaign, of type <paramref name="typeBoucle"/>
+        ''' ("4" birth, "8" R2): conventional, or electronic of <paramref name="technologie"/> (HDX, FDX).
+        ''' </summary>
+        Private Function NombreBoucles(typeBoucle As String, Optional technologie As String = Nothing) As Short
+            ' The window is the whole previous campaign (Campagne - 1), from its first day to its
+            ' last, as DateOnly without time of day. The labels built in the MajAffiche methods show
+            ' the same range.
+            Dim dd As DateOnly = DateOnly.FromDateTime((Campagne - 1).PremierJour)
+            Dim df As DateOnly = DateOnly.FromDateTime((Campagne - 1).DernierJour)
+            Dim id As New IdentifiantCheptel(NumeroTiers)
+            ' The same type is passed to the conventional and electronic loads. The electronic
+            ' loads are split by "HDX" and "FDX".
+            Dim lb As BoucleBovinCollection = If(technologie Is Nothing, BoucleBovinCollection.LoadConv(id, dd, df, typeBoucle), BoucleBovinCollection.LoadElec(id, dd, df, typeBoucle, technologie))
+            ' Count is narrowed with CShort, which throws OverflowException above 32767 rather than
+            ' truncating. A Nothing collection counts as 0.
+            Return If(lb IsNot Nothing, CShort(lb.Count), 0S)
+        End Function
+
+        ''' <summary>
+        ''' The tags the tag article <paramref name="code"/> bills (any other code changes nothing); the
+        ''' article is billed when there are some. Each article reloads only its own counts.
+        ''' </summary>
+        Public Sub ChargerBoucles(code As String)
+            Select Case code
+                Case "BNAI"
+                    NombreBouclesN98 = NombreBoucles("4")
+                    NombreBouclesN10Hdx = NombreBoucles("4", "HDX")
+                    NombreBouclesN10Fdx = NombreBoucles("4", "FDX")
+                    ' The flag is set only after all three counts are written, so it is read from the reloaded
+                    ' values.
+                    AvecFactBouclesNaissanceBovins = NombreBouclesNaissanceBovins <> 0
+                Case "BN98"
+                    NombreBouclesN98 = NombreBoucles("4")
+                    ' Only the N98 count is reloaded here. The N10 counts on the record are left as they were.
+                    AvecFactBouclesN98 = NombreBouclesN98 <> 0
+                Case "BN10", "N10H", "N10F"
+                    NombreBouclesN10Hdx = NombreBoucles("4", "HDX")
+                    NombreBouclesN10Fdx = NombreBoucles("4", "FDX")
+                    ' Unlike the combined reload, this handler writes only the HDX and FDX counts. The N98
+                    ' count on the record is not touched.
+                    AvecFactBouclesN10 = NombreBouclesN10 <> 0
+                Case "BREB"
+                    ' R2 uses "8" where the birth tags use "4". Conventional and electronic counts are stored
+                    ' separately.
+                    NombreBouclesR2Conv = NombreBoucles("8")
+                    NombreBouclesR2Hdx = NombreBoucles("8", "HDX")
+                    NombreBouclesR2Fdx = NombreBoucles("8", "FDX")
+                    ' The flag is set only after the conventional, HDX and FDX counts are all written.
+                    AvecFactBouclesR2 = NombreBouclesR2 <> 0
+                Case "BR2C"
+                    ' Only the conventional R2 count is reloaded. The electronic counts are left as they were.
+                    NombreBouclesR2Conv = NombreBoucles("8")
+                    AvecFactBouclesR2Conv = NombreBouclesR2Conv <> 0
+                Case "BR2E", "R2EH", "R2EF"
+                    NombreBouclesR2Hdx = NombreBoucles("8", "HDX")
+                    NombreBouclesR2Fdx = NombreBoucles("8", "FDX")
+                    ' Only the HDX and FDX counts are reloaded here. The conventional R2 count is left as it
+                    ' was.
+                    AvecFactBouclesR2Elec = NombreBouclesR2Elec <> 0
+            End Select
+        End Sub
+
+        ''' <summary>
+        ''' The sheep and goat CVO from a census (<paramref name="rec"/>), or the flat rate without one:
+        ''' every count is zeroed and the census year cleared so no figure from an earlier census
+        ''' survives next to the flat-rate flag.
+        ''' </summary>
+        Public Sub AppliquerCvoOvinsCaprins(rec As RecensementOC)
+            AppliquerRecensement(rec)
+            ' The flags are set from the UBE totals only after every count is assigned;
+            ' the flat rate applies only when both totals are zero, e.g. 12.5 sheep UBE
+            ' and 0 goat UBE gives sheep levy on, goat levy off, flat rate off.
+            AvecCvoOvins = UbeTotalOvins > 0
+            AvecCvoCaprins = UbeTotalCaprins > 0
+            AvecForfaitCvoOC = (UbeTotalOvins + UbeTotalCaprins) = 0
+        End Sub
+
+        ''' <summary>The sheep and goat CVO from 2015: billed per UBE only above the flat rate (article FIOF).</summary>
+        Public Sub AppliquerCvoOvinsCaprins2015(rec As RecensementOC)
+            AppliquerRecensement(rec)
+            ' Per-head CVO for a species applies only when the simulated amount is above
+            ' the flat-rate amount and that species has a non-zero UBE total. If neither
+            ' species qualifies, the flat rate is used.
+            AvecCvoOvins = (SimulationCvoOvinCaprinHT > MontantCvoForfaitHT) And ((UbeOvinsReproducteurs + UbeOvinsEngraissement) > 0)
+            AvecCvoCaprins = (SimulationCvoOvinCaprinHT > MontantCvoForfaitHT) And ((UbeCaprinsReproducteurs + UbeCaprinsEngraissement) > 0)
+            AvecNewForfaitCvoOC = Not (AvecCvoOvins Or AvecCvoCaprins)
+        End Sub
+
+        ''' <summary>The FMSE and GDS shares from a census: both on when it has at least one reproducer.</summary>
+        Public Sub AppliquerRecensementOC(rec As RecensementOC)
+            AppliquerRecensement(rec)
+            ' Evaluated after every count has been assigned, so both shares are turned on only
+            ' when the copied census has at least one reproducer.
+            AvecPartFmseOC = TotalReproducteurs > 0
+            AvecPartGdsOC = TotalReproducteurs > 0
+        End Sub
+
+        ''' <summary>The census's year and counts, all cleared without a census.</summary>
+        Private Sub AppliquerRecensement(rec As RecensementOC)
+            AnneeRecensementOC = rec?.AnneeBdni
+            OvinsLaitReproducteurs = If(rec?.OvinsLaitReproducteurs, 0)
+            OvinsViandeReproducteurs = If(rec?.OvinsViandeReproducteurs, 0)
+            OvinsLaitNesAnneePassee = If(rec?.OvinsLaitAnneePassee, 0)
+            OvinsViandeNesAnneePassee = If(rec?.OvinsViandeAnneePassee, 0)
+            OvinsEngraissesAnneePassee = If(rec?.OvinsEngraissesAnneePassee, 0)
+            CaprinsLaitReproducteurs = If(rec?.CaprinsLaitReproducteurs, 0)
+            CaprinsViandeReproducteurs = If(rec?.CaprinsViandeReproducteurs, 0)
+            CaprinsLaitNesAnneePassee = If(rec?.CaprinsLaitAnneePassee, 0)
+            CaprinsViandeNesAnneePassee = If(rec?.CaprinsViandeAnneePassee, 0)
+            CaprinsEngraissesAnneePassee = If(rec?.CaprinsEngraissesAnneePassee, 0)
+        End Sub
+
+        ''' <summary>
+        ''' The poultry details of the campaign's placements in place of the fee's, and the hardship-fund
+        ''' count they give; written at once for a fee that has its number, with a new fee otherwise.
+        ''' </summary>
+        Public Function ChargerDetailVolailles() As Boolean
+            ' Placements are read over the campaign itself. The census, notice period and CPB
+            ' calves use the year before the campaign instead.
+            Dim periode = TypeCotisation.Campagne
+            Dim cvoListeVolaillesCollection = CvoListeVolailleCollection.LoadCheptel(periode.PremierJour, periode.DernierJour, NumeroTiers)
+            With DetailVolailles
+                ' AndAlso stops at the first failure, so new details are only added once the
+                ' existing ones have been deleted and that deletion has been saved.
+                If .DeleteAll AndAlso .SaveToDatabase Then
+                    'Ajout des nouveau détails
+                    Dim detailCotisationVolailles = cvoListeVolaillesCollection.ToDetailCotisationVolailleCollection(TypeCotisation)
+                    For Each det In detailCotisationVolailles
+                        det.CodeCotisation = IdComplementCotisation
+                        .Add(det)
+                    Next
+
+                    'Nombre de caisse coup dur volaille
+                    If detailCotisationVolailles.QuantiteCaisseCoupDur = 0 Then
+                        NombreCaisseCoupDurVolaille = 0
+                        AvecCaisseCoupDurVolaille = False
+                    Else
+                        ' One hardship unit is counted per thousand birds, so 40,000 qualifying
+                        ' placements give 40.
+                        NombreCaisseCoupDurVolaille = (detailCotisationVolailles.QuantiteCaisseCoupDur / 1000)
+                        AvecCaisseCoupDurVolaille = True
+                    End If
+
+                    If IdCotisation = 0 OrElse .SaveToDatabase Then
+                        RegenererArticles()
+                        Return True
+                    End If
+                End If
+            End With
+            Return False
+        End Function
+
+#End Region
+
 #Region " Articles and totals "
 
         ''' <summary>The fee's articles by counting mode (loaded on first use).</summary>
@@ -1305,13 +1572,14 @@ Namespace Facturation.Objets
         Friend Function QuantiteArticle(code As String) As Decimal
             Dim si = Function(avec As Boolean, n As Decimal) If(avec, n, 0D)
             Select Case code
-                Case "LB", "LBHC", "LBCL", "LBAS", "LBGD", "LBFD", "LBCS", "LBC2", "LBRE", "SQ", "SQAS", "SQGD", "SQFD", "SQCS", "SQC2", "SQGA", "SQFM", "SQCD", "SQRE" : Return NombreBovins
+                Case "LB", "LBHC", "LBCL", "LBAS", "LBGD", "LBFD", "LBCS", "LBC2", "LBRE", "SQ", "SQAS", "SQGD", "SQFD", "SQCS", "SQC2", "SQGA", "SQFM", "SQCD", "SQRE", "NBBO" : Return NombreBovins
                 Case "SQAV" : Return si(AvecPartAsdaVerte, NombreBovins)
                 Case "SQAJ" : Return si(AvecPartAsdaJaune, NombreBovins)
                 Case "SQAX" : Return si(AvecPartAsdaVerteJaune, NombreBovins)
                 Case "SMVT" : Return si(AvecFactMouvements, NombreMouvementPapier)
                 Case "REBO" : Return NombreTotalN98
                 Case "REMI" : Return ArticlesTous(code).Quantite
+                Case "FIXE" : Return If(TypeCotisation?.Articles.FirstOrDefault(Function(a) a.CodeModeDecompte = code)?.QuantiteFixe, ArticlesTous(code).Quantite)
                 Case "CVOB" : Return si(AvecCvoBovins, UbeTotalBovins)
                 Case "CVOO" : Return si(AvecCvoOvins, UbeTotalOvins)
                 Case "CIOR" : Return si(AvecCvoOvins, UbeOvinsReproducteurs)
@@ -1395,7 +1663,7 @@ Namespace Facturation.Objets
         ''' <summary>
         ''' A new fee of <paramref name="type"/> for <paramref name="cheptel"/>: billed to the herd's billing
         ''' address (its name when it has none), with the type's articles at their prices, counted from the
-        ''' bovines present in the herd on <paramref name="dateRecherche"/>.
+        ''' bovines present in the herd on <paramref name="dateRecherche"/> and the herd's other figures as the reload buttons load them.
         ''' </summary>
         Public Shared Function Nouvelle(type As TypeCotisation, cheptel As Cheptel, dateRecherche As Date) As Cotisation
             Dim c As New Cotisation With {.IdTypeCotisation = type.IdTypeCotisation, .NumeroTiers = cheptel.NumeroTiers, .CodeOrganisme = type.CodeOrganisme,
@@ -1422,6 +1690,7 @@ Namespace Facturation.Objets
                                                                                  .PrixUnitaire = a.TarifMontantHT, .TauxTva = TauxTvaNormal, .Facultatif = a.Facultatif,
                                                                                  .AFacturer = Not a.Facultatif OrElse a.FacultatifActiveDefaut})
             Next
+            c.ChargerDonnees()
             c.DeterminerPrelevementAuto(False)
             c.RegenererArticles()
             Return c
@@ -1522,6 +1791,13 @@ Namespace Facturation.Objets
         ''' <summary>The articles are written after the fee (a new fee has its number then).</summary>
         Protected Overrides Sub SaveChildren(worker As SqlDataWorker)
             If _Articles IsNot Nothing Then _Articles.SaveToDatabase(Me, worker)
+            ' The poultry details a new fee was given are written under its number.
+            If _DetailVolailles IsNot Nothing AndAlso _DetailVolailles.Any(Function(d) d.CodeCotisation = 0) Then
+                For Each d As DetailCotisationVolaille In _DetailVolailles
+                    d.CodeCotisation = IdCotisation
+                Next
+                _DetailVolailles.SaveToDatabase()
+            End If
         End Sub
 
         ''' <summary>The fee's invoice, with its editions, goes with it.</summary>

@@ -149,18 +149,14 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 				Return
 			End If
 
-			Dim stat As StatTypeNotif = cheptel.StatsTypeNotification.GetStatistiqueAnnee(_Cotisation.Annee - 1)
+			Dim stat As StatTypeNotif = _Cotisation.ChargerMouvements()
 
 			If stat Is Nothing Then
                 UserMessage.MessageCritical("STATISTIQUE NON TROUVEE", "Aucune statistique de notification n'a pû être chargée pour la campagne '{0}'.", (_Cotisation.Annee - 1).Notation4Chiffres)
                 Return
             End If
 
-            ' All three movement counts are overwritten together from the same yearly statistic.
-            _Cotisation.NombreMouvementPapier = stat.NombrePapier
-                _Cotisation.NombreMouvementElectronique = stat.NombreElectronique
-                _Cotisation.NombreMouvementIgnore = stat.NombreIgnore
-                dBindCotisation.ResetCurrentItem()
+            dBindCotisation.ResetCurrentItem()
 		End Sub
 
 #End Region
@@ -203,17 +199,13 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 				Return
 			End If
 
-			' The tag stock covers the whole previous year, from its first to its last day.
-			Dim lsnb As BoucleNaissBovinCollection = BoucleNaissBovinCollection.Load(cheptel, DateOnly.FromDateTime((_Cotisation.Annee - 1).PremierJour), DateOnly.FromDateTime((_Cotisation.Annee - 1).DernierJour))
+			Dim lsnb As BoucleNaissBovinCollection = _Cotisation.ChargerStockN98()
 
 			If lsnb Is Nothing Then
 				UserMessage.MessageCritical("STOCK N98 NON CHARGE", "Aucun stock de boucles N98 n'a pû être chargé pour la campagne '{0}'.", (_Cotisation.Annee - 1).Notation4Chiffres)
 				Return
 			End If
 
-			' An empty collection sets the total to 0; only a Nothing result is reported as an
-			' error.
-			_Cotisation.NombreTotalN98 = lsnb.Count
 			dBindCotisation.ResetCurrentItem()
 		End Sub
 
@@ -272,15 +264,13 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 				Return
 			End If
 
-			Dim calcul As CalculUbe = CalculUbe.Load(cheptel, _Cotisation.Annee - 1)
+			Dim calcul As CalculUbe = _Cotisation.ChargerUbeBovins()
 
 			If calcul Is Nothing Then
 				UserMessage.MessageCritical("DONNEES C.V.O NON TROUVEE", "Aucune donnée de calcul C.V.O Bovins n'a pû être chargée pour la campagne '{0}'.", (_Cotisation.Annee - 1).Notation4Chiffres)
 				Return
 			End If
 
-			_Cotisation.UbeVache = calcul.UbeVache
-			_Cotisation.UbeAutreBovins = calcul.UbeAutresBovins
 			dBindCotisation.ResetCurrentItem()
 		End Sub
 
@@ -462,48 +452,10 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
         Private Sub MajCvoOvinsCaprins(rec As RecensementOC)
             Dim message As String
 
-            ' Every sheep and goat count is zeroed and the census year cleared so no figure from
-            ' an earlier census survives next to the flat-rate flag.
+            _Cotisation.AppliquerCvoOvinsCaprins(rec)
             If rec Is Nothing Then
-                With _Cotisation
-                    .AnneeRecensementOC = Nothing
-                    .OvinsLaitReproducteurs = 0
-                    .OvinsViandeReproducteurs = 0
-                    .OvinsLaitNesAnneePassee = 0
-                    .OvinsViandeNesAnneePassee = 0
-                    .OvinsEngraissesAnneePassee = 0
-                    .CaprinsLaitReproducteurs = 0
-                    .CaprinsViandeReproducteurs = 0
-                    .CaprinsLaitNesAnneePassee = 0
-                    .CaprinsViandeNesAnneePassee = 0
-                    .CaprinsEngraissesAnneePassee = 0
-                    .AvecCvoOvins = False
-                    .AvecCvoCaprins = False
-                    .AvecForfaitCvoOC = True
-                End With
-
                 message = "La C.V.O de cette cotisation est désormais calculée sur la base du forfait."
             Else
-                With _Cotisation
-                    .AnneeRecensementOC = rec.AnneeBdni
-                    .OvinsLaitReproducteurs = rec.OvinsLaitReproducteurs
-                    .OvinsViandeReproducteurs = rec.OvinsViandeReproducteurs
-                    .OvinsLaitNesAnneePassee = rec.OvinsLaitAnneePassee
-                    .OvinsViandeNesAnneePassee = rec.OvinsViandeAnneePassee
-                    .OvinsEngraissesAnneePassee = rec.OvinsEngraissesAnneePassee
-                    .CaprinsLaitReproducteurs = rec.CaprinsLaitReproducteurs
-                    .CaprinsViandeReproducteurs = rec.CaprinsViandeReproducteurs
-                    .CaprinsLaitNesAnneePassee = rec.CaprinsLaitAnneePassee
-                    .CaprinsViandeNesAnneePassee = rec.CaprinsViandeAnneePassee
-                    .CaprinsEngraissesAnneePassee = rec.CaprinsEngraissesAnneePassee
-                    ' The flags are set from the UBE totals only after every count is assigned;
-                    ' the flat rate applies only when both totals are zero, e.g. 12.5 sheep UBE
-                    ' and 0 goat UBE gives sheep levy on, goat levy off, flat rate off.
-                    .AvecCvoOvins = .UbeTotalOvins > 0
-                    .AvecCvoCaprins = .UbeTotalCaprins > 0
-                    .AvecForfaitCvoOC = (.UbeTotalOvins + .UbeTotalCaprins) = 0
-                End With
-
                 message = "La C.V.O de cette cotisation est désormais calculée sur la base recensement {0}.".ToFormatInvariant(rec.AnneeBdni.Notation4Chiffres)
             End If
 

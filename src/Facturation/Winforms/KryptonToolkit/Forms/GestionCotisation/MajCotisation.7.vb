@@ -40,47 +40,10 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 
             ' With no census, every sheep and goat count is zeroed and the cotisation falls back
             ' to the flat rate, so figures from an earlier load are not kept.
+            _Cotisation.AppliquerCvoOvinsCaprins2015(rec)
             If (rec Is Nothing) Then
-
-                With _Cotisation
-                    .AnneeRecensementOC = Nothing
-                    .OvinsLaitReproducteurs = 0
-                    .OvinsViandeReproducteurs = 0
-                    .OvinsLaitNesAnneePassee = 0
-                    .OvinsViandeNesAnneePassee = 0
-                    .OvinsEngraissesAnneePassee = 0
-                    .CaprinsLaitReproducteurs = 0
-                    .CaprinsViandeReproducteurs = 0
-                    .CaprinsLaitNesAnneePassee = 0
-                    .CaprinsViandeNesAnneePassee = 0
-                    .CaprinsEngraissesAnneePassee = 0
-                    .AvecCvoOvins = False
-                    .AvecCvoCaprins = False
-                    .AvecNewForfaitCvoOC = True
-                End With
-
                 txt = "La C.V.O de cette cotisation est désormais calculée sur la base du forfait."
             Else
-                With _Cotisation
-                    .AnneeRecensementOC = rec.AnneeBdni
-                    .OvinsLaitReproducteurs = rec.OvinsLaitReproducteurs
-                    .OvinsViandeReproducteurs = rec.OvinsViandeReproducteurs
-                    .OvinsLaitNesAnneePassee = rec.OvinsLaitAnneePassee
-                    .OvinsViandeNesAnneePassee = rec.OvinsViandeAnneePassee
-                    .OvinsEngraissesAnneePassee = rec.OvinsEngraissesAnneePassee
-                    .CaprinsLaitReproducteurs = rec.CaprinsLaitReproducteurs
-                    .CaprinsViandeReproducteurs = rec.CaprinsViandeReproducteurs
-                    .CaprinsLaitNesAnneePassee = rec.CaprinsLaitAnneePassee
-                    .CaprinsViandeNesAnneePassee = rec.CaprinsViandeAnneePassee
-                    .CaprinsEngraissesAnneePassee = rec.CaprinsEngraissesAnneePassee
-                    ' Per-head CVO for a species applies only when the simulated amount is above
-                    ' the flat-rate amount and that species has a non-zero UBE total. If neither
-                    ' species qualifies, the flat rate is used.
-                    .AvecCvoOvins = (.SimulationCvoOvinCaprinHT > .MontantCvoForfaitHT) And ((.UbeOvinsReproducteurs + .UbeOvinsEngraissement) > 0)
-                    .AvecCvoCaprins = (.SimulationCvoOvinCaprinHT > .MontantCvoForfaitHT) And ((.UbeCaprinsReproducteurs + .UbeCaprinsEngraissement) > 0)
-                    .AvecNewForfaitCvoOC = Not (.AvecCvoOvins Or .AvecCvoCaprins)
-                End With
-
                 If (_Cotisation.AvecNewForfaitCvoOC) Then
                     txt = "La C.V.O de cette cotisation est désormais calculée sur la base du forfait."
                 Else
@@ -133,17 +96,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
                 _Article.CodeModeDecompte = "SQAJ" OrElse
                 _Article.CodeModeDecompte = "SQAX") Then
 
-                ' With no ASDA record, only the green share applies. With a record, green follows
-                ' AsdaVerte, yellow applies only when the holding is yellow and not green, and
-                ' both yellow and green set the combined flag while also keeping the green one.
-                Dim info = CheptelAsda.Load(New IdentifiantCheptel(_Cotisation.NumeroTiers), _Cotisation.DateValeur)
-
-                'AsdaVerte par défaut
-                _Cotisation.AvecPartAsdaVerte = (info Is Nothing OrElse info.AsdaVerte)
-                'mais par fonction de la RG si info existe
-                _Cotisation.AvecPartAsdaJaune = (info IsNot Nothing) AndAlso ((info.AsdaJaune) And (Not info.AsdaVerte))
-                _Cotisation.AvecPartAsdaVerteJaune = (info IsNot Nothing) AndAlso ((info.AsdaVerte) And (info.AsdaJaune))
-
+                _Cotisation.ChargerPartsAsda()
             End If
 
             ' The properties were set directly on the object, so the bound controls need this
@@ -221,38 +174,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
                 UserMessage.MessageCritical("CHEPTEL NON TROUVE", "Les données du cheptel 'FR {0}' n'ont pas pû être chargées.", _Cotisation.NumeroTiers)
 
             Else
-                Dim aboNotif = AboNotifElecCollection.Load(cheptelTiers)
-                ' When nothing is loaded, the cotisation's subscription fields are left unchanged.
-                If aboNotif IsNot Nothing Then
-                    With _Cotisation
-                        .EstAbonneEstElevageBovin = aboNotif.EstAbonneEstElevageBovin
-                        .EstAbonneEstElevageOvin = aboNotif.EstAbonneEstElevageOvin
-
-                        .EstAbonneSiteNeutreBovin = aboNotif.EstAbonneSiteNeutreBovin
-                        .EstAbonneSiteNeutreOvin = aboNotif.EstAbonneSiteNeutreOvin
-
-                        .EstAbonneFtp = aboNotif.EstAbonneFtp
-
-                        Select Case _Cotisation.CodeEspece
-                            Case "BO"
-                                ' A bovine holding counts as subscribed if it has either a bovine
-                                ' subscription or an FTP subscription.
-                                .AvecAbonnementNotifElectronique = (aboNotif.EstAbonneBovins) Or
-                                                                   (aboNotif.EstAbonneFtp)
-
-                            Case "OC"
-                                .AvecAbonnementNotifElectronique = (aboNotif.EstAbonneOvins)
-                                ' From campaign 2012, an ovine holding that also has a bovine
-                                ' subscription loses the ovine notice flag, so only holdings that
-                                ' are entirely ovine are billed on this side.
-                                If (.TypeCotisation.Campagne >= 2012 _
-                                    And .AvecAbonnementNotifElectronique) Then
-                                    'Pour les campagne >= 2012 : pas de cumul de cotisation ovin et bovin, uniquement pour ceux "100% ovins"
-                                    If aboNotif.EstAbonneBovins Then .AvecAbonnementNotifElectronique = False
-                                End If
-                        End Select
-                    End With
-                End If
+                _Cotisation.ChargerAbonnementsNotifElec()
             End If
             Me.CursorSetDefaut()
 
@@ -308,13 +230,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
             If (_Cotisation Is Nothing) OrElse
                (_Cotisation.NumeroTiers Is Nothing) Then Exit Sub
 
-            ' The calves counted are those of the year before the campaign. CShort raises an
-            ' overflow if the count goes above 32,767.
-            Dim col = BovinCollection.LoadVeauxCBP(New IdentifiantCheptel(_Cotisation.NumeroTiers), _Cotisation.Campagne - 1)
-            'On compte les veaux  "CPB" du cheptel
-            _Cotisation.NombreVeauxCPB = If(col IsNot Nothing, CShort(col.Count), 0)
-            ' Calf billing is switched on exactly when at least one CPB calf was found.
-            _Cotisation.AvecFactVeauxCPB = (_Cotisation.NombreVeauxCPB > 0)
+            _Cotisation.ChargerVeauxCpb()
 
             dBindCotisation.ResetCurrentItem()
 
@@ -426,38 +342,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 
             Me.CursorSetHourglass()
 
-            ' Placements are read over the campaign itself. The census, notice period and CPB
-            ' calves use the year before the campaign instead.
-            Dim periode = _Cotisation.TypeCotisation.Campagne
-            Dim cvoListeVolaillesCollection = CvoListeVolailleCollection.LoadCheptel(periode.PremierJour, periode.DernierJour, _Cotisation.NumeroTiers)
-            With _Cotisation.DetailVolailles
-                ' AndAlso stops at the first failure, so new details are only added once the
-                ' existing ones have been deleted and that deletion has been saved.
-                If .DeleteAll AndAlso .SaveToDatabase Then
-                    'Ajout des nouveau détails
-                    Dim detailCotisationVolailles = cvoListeVolaillesCollection.ToDetailCotisationVolailleCollection(_Cotisation.TypeCotisation)
-                    For Each det In detailCotisationVolailles
-                        det.CodeCotisation = _Cotisation.IdComplementCotisation
-                        .Add(det)
-                    Next
-
-                    'Nombre de caisse coup dur volaille
-                    If detailCotisationVolailles.QuantiteCaisseCoupDur = 0 Then
-                        _Cotisation.NombreCaisseCoupDurVolaille = 0
-                        _Cotisation.AvecCaisseCoupDurVolaille = False
-                    Else
-                        ' One hardship unit is counted per thousand birds, so 40,000 qualifying
-                        ' placements give 40.
-                        _Cotisation.NombreCaisseCoupDurVolaille = (detailCotisationVolailles.QuantiteCaisseCoupDur / 1000)
-                        _Cotisation.AvecCaisseCoupDurVolaille = True
-                    End If
-
-                    If .SaveToDatabase Then
-                        _Cotisation.RegenererArticles()
-                        Me.CursorSetDefaut()
-                    End If
-                End If
-            End With
+            If _Cotisation.ChargerDetailVolailles() Then Me.CursorSetDefaut()
 
         End Sub
 

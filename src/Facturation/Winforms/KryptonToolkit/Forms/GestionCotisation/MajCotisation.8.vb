@@ -65,41 +65,10 @@ Partial Public NotInheritable Class MajCotisation
     Private Sub MajRecensementOvinsCaprins(rec As RecensementOC)
         Dim Message As String
 
+        _Cotisation.AppliquerRecensementOC(rec)
         If rec Is Nothing Then
-            With _Cotisation
-                .AnneeRecensementOC = Nothing
-                .OvinsLaitReproducteurs = 0
-                .OvinsViandeReproducteurs = 0
-                .OvinsLaitNesAnneePassee = 0
-                .OvinsViandeNesAnneePassee = 0
-                .OvinsEngraissesAnneePassee = 0
-                .CaprinsLaitReproducteurs = 0
-                .CaprinsViandeReproducteurs = 0
-                .CaprinsLaitNesAnneePassee = 0
-                .CaprinsViandeNesAnneePassee = 0
-                .CaprinsEngraissesAnneePassee = 0
-                .AvecPartFmseOC = False
-                .AvecPartGdsOC = False
-            End With
             Message = "Aucun recensement n'a été trouvé."
         Else
-            With _Cotisation
-                .AnneeRecensementOC = rec.AnneeBdni
-                .OvinsLaitReproducteurs = rec.OvinsLaitReproducteurs
-                .OvinsViandeReproducteurs = rec.OvinsViandeReproducteurs
-                .OvinsLaitNesAnneePassee = rec.OvinsLaitAnneePassee
-                .OvinsViandeNesAnneePassee = rec.OvinsViandeAnneePassee
-                .OvinsEngraissesAnneePassee = rec.OvinsEngraissesAnneePassee
-                .CaprinsLaitReproducteurs = rec.CaprinsLaitReproducteurs
-                .CaprinsViandeReproducteurs = rec.CaprinsViandeReproducteurs
-                .CaprinsLaitNesAnneePassee = rec.CaprinsLaitAnneePassee
-                .CaprinsViandeNesAnneePassee = rec.CaprinsViandeAnneePassee
-                .CaprinsEngraissesAnneePassee = rec.CaprinsEngraissesAnneePassee
-                ' Evaluated inside the With block after every count has been assigned, so both
-                ' shares are turned on only when the copied census has at least one reproducer.
-                .AvecPartFmseOC = .TotalReproducteurs > 0
-                .AvecPartGdsOC = .TotalReproducteurs > 0
-            End With
             ' The year is written in four-digit notation with invariant formatting, so the message
             ' does not depend on the user's culture.
             Message = "Cette prestation est désormais calculée sur la base recensement {0}.".ToFormatInvariant(rec.AnneeBdni.Notation4Chiffres)
@@ -228,25 +197,7 @@ Partial Public NotInheritable Class MajCotisation
     Private Sub btnReloadFacturationBouclesNaisBovin_Click(sender As Object, e As EventArgs) _
         Handles btnReloadFacturationBouclesNaisBovin.Click
         If _Cotisation Is Nothing OrElse _Cotisation.NumeroTiers Is Nothing Then Exit Sub
-        ' The window is the whole previous campaign (Campagne - 1), from its first day to its
-        ' last, as DateOnly without time of day. The labels built in the MajAffiche methods show
-        ' the same range.
-        Dim dd As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).PremierJour)
-        Dim df As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).DernierJour)
-        Dim id As New IdentifiantCheptel(_Cotisation.NumeroTiers)
-        ' The same "4" argument is passed to the conventional and electronic loads. The electronic
-        ' loads are split by "HDX" and "FDX".
-        Dim lb_98 As BoucleBovinCollection = BoucleBovinCollection.LoadConv(id, dd, df, "4")
-        Dim lb_10hdx As BoucleBovinCollection = BoucleBovinCollection.LoadElec(id, dd, df, "4", "HDX")
-        Dim lb_10fdx As BoucleBovinCollection = BoucleBovinCollection.LoadElec(id, dd, df, "4", "FDX")
-        ' Count is narrowed with CShort, which throws OverflowException above 32767 rather than
-        ' truncating. A Nothing collection counts as 0.
-        _Cotisation.NombreBouclesN98 = If(lb_98 IsNot Nothing, CShort(lb_98.Count), 0)
-        _Cotisation.NombreBouclesN10Hdx = If(lb_10hdx IsNot Nothing, CShort(lb_10hdx.Count), 0)
-        _Cotisation.NombreBouclesN10Fdx = If(lb_10fdx IsNot Nothing, CShort(lb_10fdx.Count), 0)
-        ' The flag is set only after all three counts are written, so it is read from the reloaded
-        ' values.
-        _Cotisation.AvecFactBouclesNaissanceBovins = _Cotisation.NombreBouclesNaissanceBovins <> 0
+        _Cotisation.ChargerBoucles("BNAI")
         ' The counts are set directly on the object rather than through the controls, so the bound
         ' controls must re-read the current item to show them.
         dBindCotisation.ResetCurrentItem()
@@ -264,13 +215,7 @@ Partial Public NotInheritable Class MajCotisation
     Private Sub btnReloadFacturationBouclesN98_Click(sender As Object, e As EventArgs) _
         Handles btnReloadFacturationBouclesN98.Click
         If _Cotisation Is Nothing OrElse _Cotisation.NumeroTiers Is Nothing Then Exit Sub
-        Dim dd As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).PremierJour)
-        Dim df As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).DernierJour)
-        Dim id As New IdentifiantCheptel(_Cotisation.NumeroTiers)
-        Dim lb_98 As BoucleBovinCollection = BoucleBovinCollection.LoadConv(id, dd, df, "4")
-        _Cotisation.NombreBouclesN98 = If(lb_98 IsNot Nothing, CShort(lb_98.Count), 0)
-        ' Only the N98 count is reloaded here. The N10 counts on the record are left as they were.
-        _Cotisation.AvecFactBouclesN98 = _Cotisation.NombreBouclesN98 <> 0
+        _Cotisation.ChargerBoucles("BN98")
         dBindCotisation.ResetCurrentItem()
     End Sub
 
@@ -314,16 +259,7 @@ Partial Public NotInheritable Class MajCotisation
     Private Sub btnReloadFacturationN10_Click(sender As Object, e As EventArgs) _
         Handles btnReloadFacturationN10.Click
         If _Cotisation Is Nothing OrElse _Cotisation.NumeroTiers Is Nothing Then Exit Sub
-        Dim dd As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).PremierJour)
-        Dim df As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).DernierJour)
-        Dim id As New IdentifiantCheptel(_Cotisation.NumeroTiers)
-        Dim lb_10hdx As BoucleBovinCollection = BoucleBovinCollection.LoadElec(id, dd, df, "4", "HDX")
-        Dim lb_10fdx As BoucleBovinCollection = BoucleBovinCollection.LoadElec(id, dd, df, "4", "FDX")
-        _Cotisation.NombreBouclesN10Hdx = If(lb_10hdx IsNot Nothing, CShort(lb_10hdx.Count), 0)
-        _Cotisation.NombreBouclesN10Fdx = If(lb_10fdx IsNot Nothing, CShort(lb_10fdx.Count), 0)
-        ' Unlike the combined reload, this handler writes only the HDX and FDX counts. The N98
-        ' count on the record is not touched.
-        _Cotisation.AvecFactBouclesN10 = _Cotisation.NombreBouclesN10 <> 0
+        _Cotisation.ChargerBoucles("BN10")
         dBindCotisation.ResetCurrentItem()
     End Sub
 
@@ -342,19 +278,7 @@ Partial Public NotInheritable Class MajCotisation
     Private Sub btnReloadFacturationR2_Click(sender As Object, e As EventArgs) _
         Handles btnReloadFacturationR2.Click
         If _Cotisation Is Nothing OrElse _Cotisation.NumeroTiers Is Nothing Then Exit Sub
-        Dim dd As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).PremierJour)
-        Dim df As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).DernierJour)
-        Dim id As New IdentifiantCheptel(_Cotisation.NumeroTiers)
-        ' R2 uses "8" where the birth tags use "4". Conventional and electronic counts are stored
-        ' separately.
-        Dim lb_r2conv As BoucleBovinCollection = BoucleBovinCollection.LoadConv(id, dd, df, "8")
-        Dim lb_r2elech As BoucleBovinCollection = BoucleBovinCollection.LoadElec(id, dd, df, "8", "HDX")
-        Dim lb_r2elecf As BoucleBovinCollection = BoucleBovinCollection.LoadElec(id, dd, df, "8", "FDX")
-        _Cotisation.NombreBouclesR2Conv = If(lb_r2conv IsNot Nothing, CShort(lb_r2conv.Count), 0)
-        _Cotisation.NombreBouclesR2Hdx = If(lb_r2elech IsNot Nothing, CShort(lb_r2elech.Count), 0)
-        _Cotisation.NombreBouclesR2Fdx = If(lb_r2elecf IsNot Nothing, CShort(lb_r2elecf.Count), 0)
-        ' The flag is set only after the conventional, HDX and FDX counts are all written.
-        _Cotisation.AvecFactBouclesR2 = _Cotisation.NombreBouclesR2 <> 0
+        _Cotisation.ChargerBoucles("BREB")
         dBindCotisation.ResetCurrentItem()
     End Sub
 
@@ -369,13 +293,7 @@ Partial Public NotInheritable Class MajCotisation
     Private Sub btnReloadFacturationR2Conv_Click(sender As Object, e As EventArgs) _
         Handles btnReloadFacturationR2Conv.Click
         If _Cotisation Is Nothing OrElse _Cotisation.NumeroTiers Is Nothing Then Exit Sub
-        Dim dd As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).PremierJour)
-        Dim df As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).DernierJour)
-        Dim id As New IdentifiantCheptel(_Cotisation.NumeroTiers)
-        Dim lb_r2conv As BoucleBovinCollection = BoucleBovinCollection.LoadConv(id, dd, df, "8")
-        ' Only the conventional R2 count is reloaded. The electronic counts are left as they were.
-        _Cotisation.NombreBouclesR2Conv = If(lb_r2conv IsNot Nothing, CShort(lb_r2conv.Count), 0)
-        _Cotisation.AvecFactBouclesR2Conv = _Cotisation.NombreBouclesR2Conv <> 0
+        _Cotisation.ChargerBoucles("BR2C")
         dBindCotisation.ResetCurrentItem()
     End Sub
 
@@ -417,16 +335,7 @@ Partial Public NotInheritable Class MajCotisation
     Private Sub btnReloadFacturationR2Elec_Click(sender As Object, e As EventArgs) _
         Handles btnReloadFacturationR2Elec.Click
         If _Cotisation Is Nothing OrElse _Cotisation.NumeroTiers Is Nothing Then Exit Sub
-        Dim dd As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).PremierJour)
-        Dim df As DateOnly = DateOnly.FromDateTime((_Cotisation.Campagne - 1).DernierJour)
-        Dim id As New IdentifiantCheptel(_Cotisation.NumeroTiers)
-        Dim lb_r2elech As BoucleBovinCollection = BoucleBovinCollection.LoadElec(id, dd, df, "8", "HDX")
-        Dim lb_r2elecf As BoucleBovinCollection = BoucleBovinCollection.LoadElec(id, dd, df, "8", "FDX")
-        _Cotisation.NombreBouclesR2Hdx = If(lb_r2elech IsNot Nothing, CShort(lb_r2elech.Count), 0)
-        _Cotisation.NombreBouclesR2Fdx = If(lb_r2elecf IsNot Nothing, CShort(lb_r2elecf.Count), 0)
-        ' Only the HDX and FDX counts are reloaded here. The conventional R2 count is left as it
-        ' was.
-        _Cotisation.AvecFactBouclesR2Elec = _Cotisation.NombreBouclesR2Elec <> 0
+        _Cotisation.ChargerBoucles("BR2E")
         dBindCotisation.ResetCurrentItem()
     End Sub
 
