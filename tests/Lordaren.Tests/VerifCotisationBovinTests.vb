@@ -40,6 +40,15 @@ Public Class VerifCotisationBovinTests
             INSERT INTO AboNotifElec VALUES ('FR67011011', 'EEB', 'Est-Elevage bovins', '2024-03-01', NULL), ('FR67011011', 'FTP', 'Logiciel', '2022-01-01', '2024-12-31');")
     End Sub
 
+    ''' <summary>Two more fees with no cattle left: 3 cancelled, 4 whose invoice is titled and put into billing.</summary>
+    Private Shared Sub AnnuleeEtMiseEnFacturation()
+        Sql("Lordaren", "INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, NumeroTiers, TypeTiers, CodeOrganisme, Annee, FactureCommune, NombreMouvementPapier, FactureAnnule) VALUES
+              (3, 1, 'FR67011011', 3, 'EDE67', 2026, 'SELESTAT', 2, 1), (4, 1, 'FR67012012', 3, 'EDE67', 2026, 'HAGUENAU', 2, 0);
+            INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, Annule, NumeroTitre, DateTitre, DateMiseFacturation, IdCotisation)
+              SELECT IdTiers, 'EDE67', 'COT', 1600 + c.IdCotisation, 2026, 'Cotisation IPG bovins', 'Titrée', 10, c.FactureAnnule, IF(c.IdCotisation = 4, 'T-4', NULL), IF(c.IdCotisation = 4, '2026-02-01', NULL),
+                     IF(c.IdCotisation = 4, '2026-02-02', NULL), c.IdCotisation FROM Tiers t JOIN Cotisation c ON c.NumeroTiers = t.NumeroTiers WHERE c.IdCotisation IN (3, 4);")
+    End Sub
+
     Private Shared Function Ecran(Of T As Form)() As T
         Dim f = Ouvrir(Of T)(GetType(T).Name)
         Ctl(Of AnneeSelector)(f, "ctlAnnee").Annee = New Annee(2026)
@@ -89,6 +98,16 @@ Public Class VerifCotisationBovinTests
     End Sub
 
     <Fact>
+    Public Sub VerifMvt_ListsOnlyTheActiveFeesNotPutIntoBilling()
+        Donnees()
+        AnnuleeEtMiseEnFacturation()
+        Using f = Ecran(Of VerifCotisationMvtBovin)()
+            Ctl(Of KryptonButton)(f, "Btn_Rechercher").PerformClick()
+            Assert.Equal({"STRASBOURG", "COLMAR"}, Lignes(f, "CommuneDataGridViewTextBoxColumn"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub VerifMvt_DoubleClick_RowShowsTheSavedFee()
         Donnees()
         Using f = Ecran(Of VerifCotisationMvtBovin)()
@@ -118,6 +137,17 @@ Public Class VerifCotisationBovinTests
             Assert.Equal(False, Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells(0).Value)
         End Using
         Assert.Equal("", Valeur("Lordaren", "SELECT MotifAnnulation FROM Cotisation WHERE IdCotisation = 2 AND NOT FactureAnnule"))
+    End Sub
+
+    <Fact>
+    Public Sub VerifEff_ListsOnlyTheFeesNotPutIntoBilling()
+        Donnees()
+        AnnuleeEtMiseEnFacturation()
+        Using f = Ecran(Of VerifCotisationEffBovin)()
+            Ctl(Of KryptonRadioButton)(f, "rd_CheptVide").Checked = True
+            Ctl(Of KryptonButton)(f, "Btn_Rechercher").PerformClick()
+            Assert.Equal({"SELESTAT", "COLMAR"}, Lignes(f, "CommuneDataGridViewTextBoxColumn"))
+        End Using
     End Sub
 
     <Fact>

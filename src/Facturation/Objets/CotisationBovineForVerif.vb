@@ -51,8 +51,8 @@ Namespace Facturation.Objets
         Inherits EntityCollection(Of CotisationBovineForVerif)
 
         ''' <summary>
-        ''' The fees of <paramref name="type"/>: with cattle and not cancelled, or with no cattle left
-        ''' (cancelled or not), or billed on another number of bovines than calculated, or with the
+        ''' The fees of <paramref name="type"/> not put into billing (as the screen says): with cattle and
+        ''' not cancelled, or with no cattle left (cancelled or not), or billed on another number of bovines than calculated, or with the
         ''' electronic discount below the type's minimum share, or subscribed to the electronic notification
         ''' without electronic movements (else all of them).
         ''' </summary>
@@ -66,7 +66,7 @@ Namespace Facturation.Objets
             If abonneElecSansMvtElec Then filtre = " AND AvecAbonnementNotifElectronique AND NombreMouvementElectronique = 0"
             Dim result As New CotisationBovineForVerifCollection
             Using w = NewLordarenDataWorker.NewInstance
-                For Each r As DataRow In w.GetDataTable(handler, CommandType.Text, "SELECT * FROM Cotisation WHERE IdTypeCotisation = @Type" & filtre & " ORDER BY NumeroTiers, IdCotisation",
+                For Each r As DataRow In w.GetDataTable(handler, CommandType.Text, "SELECT * FROM Cotisation WHERE IdTypeCotisation = @Type AND " & CotisationCollection.NonMiseEnFacturation & filtre & " ORDER BY NumeroTiers, IdCotisation",
                                                         New SqlParameter("@Type", type.IdTypeCotisation), New SqlParameter("@TauxMin", type.TauxMinRemiseNotifElectronique / 100D)).Rows
                     Dim c As CotisationBovineForVerif = Cotisation.FromRow(Of CotisationBovineForVerif)(r)
                     If Not factDiffCalc OrElse c.DifferenceBovins <> 0 Then result.Add(c)

@@ -39,13 +39,14 @@ Namespace Facturation.Objets
         End Function
 
         ''' <summary>
-        ''' The fees of <paramref name="type"/> to check, by state (UseDefault: either): cancelled, billing
-        ''' their movements, with paper movements, with electronic movements.
+        ''' The fees of <paramref name="type"/> to check, active and not put into billing (as the screen
+        ''' says), by state (UseDefault: either): cancelled, billing their movements, with paper movements,
+        ''' with electronic movements.
         ''' </summary>
         Public Shared Function LoadForVerif(type As TypeCotisation, annulee As TriState, factMvt As TriState, mvtPapier As TriState,
                                             mvtElectronique As TriState, handler As EventHandler(Of DataProcessingEventArgs)) As CotisationCollection
             Dim filtre = Function(colonne As String, t As TriState) If(t = TriState.True, " AND " & colonne, If(t = TriState.False, " AND NOT " & colonne, ""))
-            Dim sql As String = "SELECT * FROM Cotisation WHERE IdTypeCotisation = @Type" & filtre("FactureAnnule", annulee) &
+            Dim sql As String = "SELECT * FROM Cotisation WHERE IdTypeCotisation = @Type AND NOT FactureAnnule AND " & NonMiseEnFacturation & filtre("FactureAnnule", annulee) &
                                 filtre("AvecFactMouvements", factMvt) & filtre("(NombreMouvementPapier > 0)", mvtPapier) &
                                 filtre("(NombreMouvementElectronique > 0)", mvtElectronique) & " ORDER BY NumeroTiers, IdCotisation"
             Dim result As New CotisationCollection
@@ -56,6 +57,10 @@ Namespace Facturation.Objets
             End Using
             Return result
         End Function
+
+        ''' <summary>The fee's invoice (if any) is not put into billing.</summary>
+        Friend Const NonMiseEnFacturation As String =
+            "NOT EXISTS (SELECT 1 FROM Facture f WHERE f.IdCotisation = Cotisation.IdCotisation AND f.DateMiseFacturation IS NOT NULL)"
 
     End Class
 
