@@ -62,6 +62,7 @@ Public Class MainWindow
         Entree(gestionCotisation, "CotisationBilan", "Bilan et extractions par type de cotisation", Function(s) New CotisationBilan(s))
         Entree(gestionCotisation, "CotisationBilanPeriode", "Bilan et extractions par bordereau", Function(s) New CotisationBilanPeriode(s))
         Entree(gestionCotisation, "CotisationPrintListe", "Impression des listes", Function(s) New CotisationPrintListe(s))
+        Entree(gestionCotisation, "CotisationPrintListeImpayes", "Impression des listes des impayés", Function(s) ListeImpayes(s))
         Entree(gestionCotisation, "FactListeCompta", "Liste pour comptabilité", Function(s) New FactListeCompta(s))
         Entree(gestionCotisation, "GestBordereaux", "Gestion des bordereaux", Function(s) New GestBordereaux(s))
         Entree(gestionCotisation, "ValidePaiementBordereau", "Validation des cotisations pour bordereaux", Function(s) New ValidePaiementBordereau(s))
@@ -85,6 +86,13 @@ Public Class MainWindow
     Private Shared Function SuiviImpayes(s As IServiceProvider, mode As ModeSuiviImpayeTiers) As Form
         Dim f As New SuiviImpayeTiers(s, s.GetService(Of BaseMajFormLoader)())
         f.Init(mode)
+        Return f
+    End Function
+
+    ''' <summary>The fee lists' screen in its unpaid mode.</summary>
+    Private Shared Function ListeImpayes(s As IServiceProvider) As Form
+        Dim f As New CotisationPrintListe(s)
+        f.Init(True)
         Return f
     End Function
 

@@ -157,6 +157,23 @@ Public Class CotisationListesTests
     End Sub
 
     <Fact>
+    Public Sub CotisationPrintListe_Impayes_PrintsTheTitledUnpaidInvoices()
+        Cotisations()
+        Dim msgs = Messages()
+        Dim avant As String() = BordereauAtmTests.PdfAvant()
+        Using f = Ecran(Of CotisationPrintListe)("CotisationPrintListeImpayes")
+            Ctl(Of PrinterSelector)(f, "ctlPrinter").SelectedValue = "PDF"
+            Assert.Equal("Cotisation bovine - Liste des impayés", Ctl(Of Label)(f, "lblTypeImpression").Text)
+            Cliquer(f, "Btn_Print")
+        End Using
+        Dim texte As String = BordereauAtmTests.PdfImprime(avant, "Liste des cotisations factur")
+        Assert.Contains("EARL B", texte)
+        Assert.DoesNotContain("GAEC A", texte)
+        Assert.Contains("62,40", texte.Replace(".", ","))
+        Assert.Empty(msgs)
+    End Sub
+
+    <Fact>
     Public Sub FactListeCompta_PrintsNumberedVersions_AndExtractsTheListToXls()
         Cotisations()
         Dim msgs = Messages()

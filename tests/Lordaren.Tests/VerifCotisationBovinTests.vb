@@ -45,7 +45,7 @@ Public Class VerifCotisationBovinTests
         Sql("Lordaren", "INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, NumeroTiers, TypeTiers, CodeOrganisme, Annee, FactureCommune, NombreMouvementPapier, FactureAnnule) VALUES
               (3, 1, 'FR67011011', 3, 'EDE67', 2026, 'SELESTAT', 2, 1), (4, 1, 'FR67012012', 3, 'EDE67', 2026, 'HAGUENAU', 2, 0);
             INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, Annule, NumeroTitre, DateTitre, DateMiseFacturation, IdCotisation)
-              SELECT IdTiers, 'EDE67', 'COT', 1600 + c.IdCotisation, 2026, 'Cotisation IPG bovins', 'Titrée', 10, c.FactureAnnule, IF(c.IdCotisation = 4, 'T-4', NULL), IF(c.IdCotisation = 4, '2026-02-01', NULL),
+              SELECT IdTiers, 'EDE67', 'COT', 1600 + c.IdCotisation, 2026, 'Cotisation IPG bovins', 'TitrÃ©e', 10, c.FactureAnnule, IF(c.IdCotisation = 4, 'T-4', NULL), IF(c.IdCotisation = 4, '2026-02-01', NULL),
                      IF(c.IdCotisation = 4, '2026-02-02', NULL), c.IdCotisation FROM Tiers t JOIN Cotisation c ON c.NumeroTiers = t.NumeroTiers WHERE c.IdCotisation IN (3, 4);")
     End Sub
 

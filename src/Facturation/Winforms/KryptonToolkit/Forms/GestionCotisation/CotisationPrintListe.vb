@@ -185,7 +185,7 @@ Public NotInheritable Class CotisationPrintListe
         If _Impaye Then
             ' The unpaid list differs from the full list only in the third and fourth TriState
             ' arguments. The full list leaves them Undefined.
-            oFactureCollection = FactureCollection.LoadCotisations(oTypeCotisation, ctlDepartement.Departement, GallaTor.Objets.Core.TriState.True, GallaTor.Objets.Core.TriState.True, GallaTor.Objets.Core.TriState.False, GallaTor.Objets.Core.TriState.True, True, True, True, True, AddressOf HandleBaseFormEvents)
+            oFactureCollection = FactureCollection.LoadCotisations(oTypeCotisation, ctlDepartement.Departement, GallaTor.Objets.Core.TriState.True, GallaTor.Objets.Core.TriState.True, GallaTor.Objets.Core.TriState.False, GallaTor.Objets.Core.TriState.False, True, True, True, True, AddressOf HandleBaseFormEvents)
         Else
             oFactureCollection = FactureCollection.LoadCotisations(oTypeCotisation, ctlDepartement.Departement, GallaTor.Objets.Core.TriState.True, GallaTor.Objets.Core.TriState.True, GallaTor.Objets.Core.TriState.Undefined, GallaTor.Objets.Core.TriState.Undefined, True, True, True, True, AddressOf HandleBaseFormEvents)
         End If
