@@ -102,6 +102,21 @@ Public Class CotisationListesTests
     End Sub
 
     <Fact>
+    Public Sub CotisationBilan_ACancelledInvoiceHasNothingLeftToPay()
+        Cotisations()
+        Using f = Ecran(Of CotisationBilan)("CotisationBilan")
+            Ctl(Of LabeledComboBox)(f, "cmbTypeSelection").SelectedValue = "ANNULE"
+            Dim reste As Object = Nothing
+            QuandOuvert(Of DetailLot)(Sub(d)
+                                          reste = Ctl(Of DataGridView)(d, "dGrid_Factures").Rows(0).Cells("RestePayer").Value
+                                          d.Close()
+                                      End Sub)
+            Cliquer(f, "btnBilan")
+            Assert.Equal(0D, reste)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CotisationBilanPeriode_ShowsTheFeesPaidLastMonth_AndExportsThemToXlsx()
         Cotisations()
         Dim msgs = Messages()

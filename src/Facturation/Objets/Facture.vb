@@ -38,9 +38,10 @@ Namespace Facturation.Objets
         Private _Lignes As List(Of FactureLigne)
         Private _Commande As Commande
 
+        ''' <summary>Nothing is left to pay on a cancelled invoice.</summary>
         Public ReadOnly Property RestePayer As Decimal
             Get
-                Return MontantTotal - TotalPaye
+                Return If(Annule, 0D, MontantTotal - TotalPaye)
             End Get
         End Property
 
