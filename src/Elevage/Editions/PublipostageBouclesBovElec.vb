@@ -75,7 +75,7 @@ Namespace Elevage.Editions
             g.PageUnit = GraphicsUnit.Point
             Dim m As Rectangle = e.MarginBounds
             Dim zone As New RectangleF(m.X * 0.72F, m.Y * 0.72F, m.Width * 0.72F, m.Height * 0.72F)
-            Using titre As New Font("Arial", 14, FontStyle.Bold), gras As New Font("Arial", 10, FontStyle.Bold), normal As New Font("Arial", 10)
+            Using titre As New Font("Arial", 12, FontStyle.Bold), gras As New Font("Arial", 10, FontStyle.Bold), normal As New Font("Arial", 10)
                 Dim h As Single = normal.GetHeight(g) * 1.2F
                 Dim y As Single = zone.Top
                 Dim ecrire = Sub(texte As String, police As Font, x As Single)
