@@ -72,11 +72,21 @@ Namespace Facturation.Objets
             Return v
         End Function
 
+        ''' <summary>
+        ''' A value changed: when it really did (a blank taking the default it showed already is no
+        ''' change), the articles loaded are counted again from the figures, so the totals follow.
+        ''' </summary>
         Private Sub SetValeur(name As String, value As Object)
-            If Object.Equals(GetValeur(name), value) Then Return
+            Dim avant As Object = GetValeur(name)
+            If Object.Equals(avant, value) Then Return
             _Valeurs(name) = value
             Modifie(name)
+            If _Articles IsNot Nothing AndAlso Not (EstVide(avant) AndAlso EstVide(value)) Then RecompterArticles()
         End Sub
+
+        Private Shared Function EstVide(v As Object) As Boolean
+            Return v Is Nothing OrElse Object.Equals(v, "") OrElse (v.GetType().IsValueType AndAlso v.Equals(Activator.CreateInstance(v.GetType())))
+        End Function
 
         ''' <summary>The fee changed: it is marked modified and the bound controls are told.</summary>
         Private Sub Modifie(name As String)
@@ -1617,10 +1627,15 @@ Namespace Facturation.Objets
 
         ''' <summary>Counts each article again from the fee's figures.</summary>
         Public Sub RegenererArticles()
+            RecompterArticles()
+            Modifie("Articles")
+        End Sub
+
+        ''' <summary>Counts each article again from the fee's figures; only an article whose number changes tells it.</summary>
+        Private Sub RecompterArticles()
             For Each a As CotisationArticle In ArticlesTous.Values
                 a.Quantite = QuantiteArticle(a.CodeModeDecompte)
             Next
-            Modifie("Articles")
         End Sub
 
         ''' <summary>The totals follow the articles, counted again from the figures.</summary>
