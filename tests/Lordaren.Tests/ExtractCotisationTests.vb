@@ -80,18 +80,19 @@ Public Class ExtractCotisationTests
             INSERT INTO Boucle (NumBoucle, NumCheptel, TypeBoucle, Technologie, DateLivraison) VALUES
               ('FR6701101191', 'FR67011011', '4', 'CONV', '2025-03-01'), ('FR6701101192', 'FR67011011', '4', 'HDX', '2025-05-01'), ('FR6701101193', 'FR67011011', '4', 'CONV', '2024-12-01');")
         Sql("Lordaren", "INSERT INTO TarifArticle (IdTarifArticle, CodeOrganisme, LibelleReference, PrixHT, DateDebut) VALUES
-              (903, 'EDE67', 'Forfait', 12.50, '2020-01-01'), (904, 'EDE67', 'Bovin', 1.20, '2020-01-01'), (905, 'EDE67', 'Mouvement', 0.50, '2020-01-01'), (906, 'EDE67', 'Boucle', 0.25, '2020-01-01');
-            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection, AvecFactMouvements) VALUES
-              (2, 2026, 'EDE67', 'BO', 'Cotisation GDS bovins', 'LB', 'AL', 1);
-            INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle, QuantiteFixe) VALUES (2, 'FIXE', 903, 2), (2, 'NBBO', 904, 0), (2, 'SMVT', 905, 0), (2, 'BNAI', 906, 0);")
+              (903, 'EDE67', 'Forfait', 12.50, '2020-01-01'), (904, 'EDE67', 'Bovin', 1.20, '2020-01-01'), (905, 'EDE67', 'Mouvement', 0.50, '2020-01-01'), (906, 'EDE67', 'Boucle', 0.25, '2020-01-01'),
+              (907, 'EDE67', 'Remise notification électronique', -0.20, '2020-01-01');
+            INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection, AvecFactMouvements, AvecRemiseNotifElectronique) VALUES
+              (2, 2026, 'EDE67', 'BO', 'Cotisation GDS bovins', 'LB', 'AL', 1, 1);
+            INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle, QuantiteFixe) VALUES (2, 'FIXE', 903, 2), (2, 'NBBO', 904, 0), (2, 'SMVT', 905, 0), (2, 'BNAI', 906, 0), (2, 'LBRE', 907, 0);")
         Using f = Ecran()
             Ctl(Of LabeledComboBox)(f, "cmbTypeCotisation").SelectedValue = 2
             Ctl(Of TiersSelector)(f, "ctlSaisieCheptel").Controls.OfType(Of TextBox).Single().Text = "FR67011011"
             Ctl(Of KryptonButton)(f, "btnExtractCheptel").PerformClick()
             Assert.Equal({"FR67011011 STRASBOURG"}, Lignes(f))
         End Using
-        ' 2 x 12.50 + 3 bovines x 1.20 + 40 paper movements x 0.50 + 2 tags delivered in 2025 x 0.25 = 49.10 HT, with 20 % VAT
-        Assert.Equal(58.92D, CDec(Valeur("Lordaren", "SELECT MontantTotal FROM Facture f JOIN Cotisation c ON c.IdCotisation = f.IdCotisation WHERE c.IdTypeCotisation = 2")))
+        ' 2 x 12.50 + 3 bovines x 1.20 + 40 paper movements x 0.50 + 2 tags delivered in 2025 x 0.25 - the type's discount 3 x 0.20 = 48.50 HT, with 20 % VAT
+        Assert.Equal(58.2D, CDec(Valeur("Lordaren", "SELECT MontantTotal FROM Facture f JOIN Cotisation c ON c.IdCotisation = f.IdCotisation WHERE c.IdTypeCotisation = 2")))
     End Sub
 
     <Fact>

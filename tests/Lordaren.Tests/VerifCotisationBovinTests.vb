@@ -153,13 +153,20 @@ Public Class VerifCotisationBovinTests
     <Fact>
     Public Sub VerifEff_DiscountBelowTheMinimumShare_RemoveAndSetSaved()
         Donnees()
+        Sql("Lordaren", "INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle) VALUES (1, 'LBRE', 201);
+            INSERT INTO CotisationArticle (IdCotisation, CodeModeDecompte, Libelle, Quantite, PrixUnitaire, TauxTva) VALUES (1, 'LB', 'Cot. IPG', 12, 1.50, 0.20), (1, 'LBRE', 'Remise', 12, -0.50, 0.20)")
+        Dim montant = Function() CDec(Valeur("Lordaren", "SELECT MontantTotal FROM Facture WHERE IdCotisation = 1"))
         Using f = Ecran(Of VerifCotisationEffBovin)()
             Ctl(Of KryptonRadioButton)(f, "rd_TxNotifElecNotEnough").Checked = True
             Ctl(Of KryptonButton)(f, "Btn_Rechercher").PerformClick()
             Assert.Equal({"STRASBOURG"}, Lignes(f, "CommuneDataGridViewTextBoxColumn"))
             Commande(f, "Retirer la remise électronique")
             Assert.False(CBool(Valeur("Lordaren", "SELECT AvecRemiseNotifElectronique FROM Cotisation WHERE IdCotisation = 1")))
+            ' 12 bovines x 1.50 HT, with 20 % VAT
+            Assert.Equal(21.6D, montant())
             Commande(f, "Octroyer la remise électronique")
+            ' 12 x 1.50 - 12 x 0.50 HT, with 20 % VAT
+            Assert.Equal(14.4D, montant())
             Assert.Equal(True, Ctl(Of DataGridView)(f, "dGridCotisations").Rows(0).Cells("col_AvecRemiseNotifElectronique").Value)
         End Using
         Assert.True(CBool(Valeur("Lordaren", "SELECT AvecRemiseNotifElectronique FROM Cotisation WHERE IdCotisation = 1")))

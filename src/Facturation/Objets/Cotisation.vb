@@ -1582,7 +1582,8 @@ Namespace Facturation.Objets
         Friend Function QuantiteArticle(code As String) As Decimal
             Dim si = Function(avec As Boolean, n As Decimal) If(avec, n, 0D)
             Select Case code
-                Case "LB", "LBHC", "LBCL", "LBAS", "LBGD", "LBFD", "LBCS", "LBC2", "LBRE", "SQ", "SQAS", "SQGD", "SQFD", "SQCS", "SQC2", "SQGA", "SQFM", "SQCD", "SQRE", "NBBO" : Return NombreBovins
+                Case "LB", "LBHC", "LBCL", "LBAS", "LBGD", "LBFD", "LBCS", "LBC2", "SQ", "SQAS", "SQGD", "SQFD", "SQCS", "SQC2", "SQGA", "SQFM", "SQCD", "NBBO" : Return NombreBovins
+                Case "LBRE", "SQRE" : Return si(AvecRemiseNotifElectronique, NombreBovins)
                 Case "SQAV" : Return si(AvecPartAsdaVerte, NombreBovins)
                 Case "SQAJ" : Return si(AvecPartAsdaJaune, NombreBovins)
                 Case "SQAX" : Return si(AvecPartAsdaVerteJaune, NombreBovins)
@@ -1682,7 +1683,8 @@ Namespace Facturation.Objets
         ''' </summary>
         Public Shared Function Nouvelle(type As TypeCotisation, cheptel As Cheptel, dateRecherche As Date) As Cotisation
             Dim c As New Cotisation With {.IdTypeCotisation = type.IdTypeCotisation, .NumeroTiers = cheptel.NumeroTiers, .CodeOrganisme = type.CodeOrganisme,
-                                          .Annee = type.Campagne, .TypeFacture = "F", .DateValeur = Date.Today, .AvecFactMouvements = type.AvecFactMouvements}
+                                          .Annee = type.Campagne, .TypeFacture = "F", .DateValeur = Date.Today, .AvecFactMouvements = type.AvecFactMouvements,
+                                          .AvecRemiseNotifElectronique = type.AvecRemiseNotifElectronique}
             c._TypeCotisation = type
             c._Tiers = cheptel
             Dim adr As IAdresse = cheptel.AdresseFacturation
