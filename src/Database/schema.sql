@@ -980,7 +980,8 @@ INSERT IGNORE INTO RefFacturationDivers (TypeRef, ValRef, LibRef, Ordre) VALUES
 -- ---------------------------------------------------------------------------------------------
 -- Gestion cotisation, payment slips: the payment of a fee validated in a mode (references FATYPA)
 -- before it joins a slip; the slips (bordereaux) of an organisme's accounting year, each holding
--- the payments of one type of fee validated in one mode; validating a slip books its payments.
+-- the payments of one type of fee validated in one mode; validating a slip books its payments (an
+-- invoice keeps the day of its last payment before, given back when the validation is removed).
 -- The organismes' parameters (GDS, accounting) and accounting options (from a day on).
 -- ---------------------------------------------------------------------------------------------
 USE lordaren;
@@ -991,7 +992,8 @@ INSERT INTO RefFacturationDivers (TypeRef, ValRef, LibRef, Ordre) VALUES
     ('FATYPA', 'D', 'Divers', 7);
 
 ALTER TABLE Facture ADD PaiementCodeTypeValidation CHAR(1) NULL, ADD PaiementDateValidation DATE NULL,
-    ADD PaiementMontantPayeValidation DECIMAL(12,2) NOT NULL DEFAULT 0, ADD IdBordereau INT NULL;
+    ADD PaiementMontantPayeValidation DECIMAL(12,2) NOT NULL DEFAULT 0, ADD IdBordereau INT NULL,
+    ADD DateDernierPaiementAvantBordereau DATE NULL;
 
 CREATE TABLE Bordereau (
     IdBordereau            INT          NOT NULL AUTO_INCREMENT PRIMARY KEY,

@@ -11,7 +11,7 @@ Public Class BordereauCotisationTests
 
     ''' <summary>
     ''' A CRAEL type of fee (710, listed after the other tests' types) with four unpaid fees: 7101 and 7102 paid by cheque and validated,
-    ''' 7103 validated by transfer, 7104 not validated; the CRAEL's accounting takes no cash.
+    ''' 7103 validated by transfer, 7104 not validated (7102 had a payment ten days ago); the CRAEL's accounting takes no cash.
     ''' </summary>
     Private Shared Sub Paiements()
         Sql("Lordaren", "DELETE FROM Bordereau; DELETE FROM Facture WHERE IdFacture BETWEEN 7101 AND 7104; DELETE FROM Cotisation WHERE IdTypeCotisation = 710;
@@ -25,11 +25,11 @@ Public Class BordereauCotisationTests
             INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, CodeOrganismePrestation, Libelle) VALUES (710, " & Annee & ", 'CRAEL', 'BO', 'CRAEL', 'Paiements par bordereaux');
             INSERT INTO Cotisation (IdCotisation, IdTypeCotisation) VALUES (7101, 710), (7102, 710), (7103, 710), (7104, 710);
             INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, IdCotisation,
-                                 PaiementCodeTypeValidation, PaiementDateValidation, PaiementMontantPayeValidation) VALUES
-              (7101, 71, 'CRAEL', 'COT', 101, " & Annee & ", 'Cotisation', 'Emise', 40, 0, 7101, 'C', CURDATE(), 40),
-              (7102, 72, 'CRAEL', 'COT', 102, " & Annee & ", 'Cotisation', 'Emise', 50, 10, 7102, 'C', CURDATE(), 40),
-              (7103, 72, 'CRAEL', 'COT', 103, " & Annee & ", 'Cotisation', 'Emise', 30, 0, 7103, 'V', CURDATE(), 30),
-              (7104, 71, 'CRAEL', 'COT', 124, " & Annee & ", 'Cotisation', 'Emise', 45.5, 0, 7104, NULL, NULL, 0);")
+                                 PaiementCodeTypeValidation, PaiementDateValidation, PaiementMontantPayeValidation, DateDernierPaiement) VALUES
+              (7101, 71, 'CRAEL', 'COT', 101, " & Annee & ", 'Cotisation', 'Emise', 40, 0, 7101, 'C', CURDATE(), 40, NULL),
+              (7102, 72, 'CRAEL', 'COT', 102, " & Annee & ", 'Cotisation', 'Emise', 50, 10, 7102, 'C', CURDATE(), 40, CURDATE() - INTERVAL 10 DAY),
+              (7103, 72, 'CRAEL', 'COT', 103, " & Annee & ", 'Cotisation', 'Emise', 30, 0, 7103, 'V', CURDATE(), 30, NULL),
+              (7104, 71, 'CRAEL', 'COT', 124, " & Annee & ", 'Cotisation', 'Emise', 45.5, 0, 7104, NULL, NULL, 0, NULL);")
     End Sub
 
     Private Shared Sub Cliquer(f As Form, bouton As String)
@@ -100,14 +100,18 @@ Public Class BordereauCotisationTests
             Assert.Equal("T-0101", Valeur("Lordaren", "SELECT NumeroTitre FROM Facture WHERE IdFacture = 7101"))
             Assert.Equal(1, grille.Rows(0).Cells("colNombreTitresRenseignes").Value)
 
-            ' Validated: the payments are booked; a validated slip can't be deleted; unvalidated, unbooked.
+            ' Validated: the payments are booked, paid today; a validated slip can't be deleted; unvalidated, unbooked,
+            ' each invoice paid last when it was before.
             DoubleClic(grille)
             Cliquer(f, "Btn_Valider")
             Assert.Equal(50D, CDec(Valeur("Lordaren", "SELECT TotalPaye FROM Facture WHERE IdFacture = 7102")))
+            Assert.Equal(Date.Today, Valeur("Lordaren", "SELECT DateDernierPaiement FROM Facture WHERE IdFacture = 7102"))
             Assert.NotNull(grille.Rows(0).Cells("colDtValidation").Value)
             Assert.False(Ctl(Of Button)(f, "Btn_Supprimer").Enabled)
             Cliquer(f, "Btn_OterValidation")
             Assert.Equal(10D, CDec(Valeur("Lordaren", "SELECT TotalPaye FROM Facture WHERE IdFacture = 7102")))
+            Assert.Equal(Date.Today.AddDays(-10), Valeur("Lordaren", "SELECT DateDernierPaiement FROM Facture WHERE IdFacture = 7102"))
+            Assert.Null(Valeur("Lordaren", "SELECT DateDernierPaiement FROM Facture WHERE IdFacture = 7101"))
 
             ' Deleted: its payments wait for another slip.
             Cliquer(f, "Btn_Supprimer")

@@ -233,15 +233,19 @@ Namespace Facturation.Objets
             If n = 0 Then Throw New InvalidOperationException("Aucun paiement validé de ce type de cotisation et de ce mode de paiement n'attend de bordereau.")
         End Sub
 
-        ''' <summary>Saves the slip; a validation books its payments on the invoices, its removal unbooks them.</summary>
+        ''' <summary>
+        ''' Saves the slip; a validation books its payments on the invoices (their last payment on the
+        ''' day of validation), its removal unbooks them and gives each invoice back its last payment before.
+        ''' </summary>
         Protected Overrides Sub Update(worker As SqlDataWorker)
             worker.ExecuteNonQuery(CommandType.Text, "UPDATE Bordereau SET DateEmission = @Emission, Description = @Description, DateValidation = @Validation WHERE IdBordereau = @Id",
                                    New SqlParameter("@Emission", _DateEmission), New SqlParameter("@Description", _Description),
                                    New SqlParameter("@Validation", If(HasValidation, CObj(_DateValidation), DBNull.Value)), New SqlParameter("@Id", _IdBordereau))
             If HasValidation = (_DateValidationLue <> Date.MinValue) Then Return
             worker.ExecuteNonQuery(CommandType.Text,
-                "UPDATE Facture SET TotalPaye = TotalPaye " & If(HasValidation, "+", "-") & " PaiementMontantPayeValidation, DateDernierPaiement = @Jour WHERE IdBordereau = @Id",
-                New SqlParameter("@Jour", If(HasValidation, CObj(_DateValidation), DBNull.Value)), New SqlParameter("@Id", _IdBordereau))
+                "UPDATE Facture SET TotalPaye = TotalPaye " & If(HasValidation, "+ PaiementMontantPayeValidation, DateDernierPaiementAvantBordereau = DateDernierPaiement, DateDernierPaiement = @Jour",
+                "- PaiementMontantPayeValidation, DateDernierPaiement = DateDernierPaiementAvantBordereau") & " WHERE IdBordereau = @Id",
+                New SqlParameter("@Jour", _DateValidation), New SqlParameter("@Id", _IdBordereau))
         End Sub
 
         ''' <summary>Deletes the slip and frees its payments; a validated slip is refused.</summary>
