@@ -191,10 +191,9 @@ Namespace Facturation.Objets
         Private Const Requete As String =
             "SELECT f.*, o.LibelleCourt AS LibelleOrganisme FROM Facture f LEFT JOIN Organisme o ON o.IdOrganisme = f.IdOrganisme "
 
-        ''' <summary>Every invoice of <paramref name="tiers"/>, the latest first.</summary>
-        Public Shared Function Load(tiers As Tiers) As FactureCollection
-            Return Charger(Requete & "WHERE f.IdTiers = @IdTiers ORDER BY f.Annee DESC, f.NumeroOrdre DESC",
-                           New SqlParameter("@IdTiers", tiers.IdTiers))
+        ''' <summary>The invoices that <paramref name="suivi"/> counts as unpaid for its holder, read afresh.</summary>
+        Public Shared Function Load(suivi As SuiviImpaye) As FactureCollection
+            Return suivi.ChargerFactures()
         End Function
 
         ''' <summary>The unpaid invoices of the holder <paramref name="idTiers"/> (see CritereImpaye).</summary>

@@ -119,10 +119,15 @@ Namespace Facturation.Objets
         ''' <summary>The holder's unpaid invoices counted here (loaded on first use).</summary>
         Public ReadOnly Property Factures As FactureCollection
             Get
-                If _Factures Is Nothing Then _Factures = FactureCollection.LoadImpayes(Cheptel.IdTiers, _DtMax, _Ipg)
+                If _Factures Is Nothing Then _Factures = ChargerFactures()
                 Return _Factures
             End Get
         End Property
+
+        ''' <summary>The holder's unpaid invoices counted here, read afresh.</summary>
+        Friend Function ChargerFactures() As FactureCollection
+            Return FactureCollection.LoadImpayes(Cheptel.IdTiers, _DtMax, _Ipg)
+        End Function
 
         Friend Shared Function FromRow(r As DataRow, dtMax As Date, ipg As Boolean) As SuiviImpaye
             Return New SuiviImpaye With {

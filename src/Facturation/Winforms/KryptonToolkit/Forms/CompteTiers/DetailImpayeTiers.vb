@@ -168,7 +168,7 @@ Public NotInheritable Class DetailImpayeTiers
             End Select
             ' The statement uses invoices freshly loaded for the farm, not the collection bound to
             ' the grid.
-            factures = FactureCollection.Load(_Suivi.Cheptel)
+            factures = FactureCollection.Load(_Suivi)
 
             ' The print form is disposed once its modal display ends.
             Using fEtat As New PrintEtatFactureImpayeTiers(Services)
