@@ -84,8 +84,9 @@ Namespace Facturation.Editions.Etats
                 Dim factures As List(Of Facture) = _Tiers(_IndexTiers).Value
                 g.DrawString(tiers.FormattedNumeroTiers & "  " & tiers.Denomination, fGras, Brushes.Black, zone.Left, y)
                 y += fGras.GetHeight(g)
-                g.DrawString(tiers.AdresseCompleteAvecPaysTelFaxFormatted, fTexte, Brushes.Black, zone.Left, y)
-                y += fTexte.GetHeight(g) * 5
+                Dim adresse As String = tiers.AdresseCompleteAvecPaysTelFaxFormatted
+                g.DrawString(adresse, fTexte, Brushes.Black, zone.Left, y)
+                y += g.MeasureString(adresse, fTexte).Height + fTexte.GetHeight(g) / 2
                 If _Modele = ModeleListeFactureImpaye.ControleLaitier Then
                     g.DrawString("Secteur C.L : " & tiers.NomAgentCL, fTexte, Brushes.Black, zone.Left, y)
                 ElseIf tiers.InfoCheptel IsNot Nothing AndAlso tiers.InfoCheptel.EstFlaguePasseport Then
@@ -94,16 +95,27 @@ Namespace Facturation.Editions.Etats
                 y += fTexte.GetHeight(g) * 2
 
                 Dim colonnes As New List(Of String) From {"Org.", "N° ordre", "Année", "Prestation", "N° titre", "Date titre"}
-                Dim poids As New List(Of Single) From {0.8, 0.9, 0.6, 2.6, 1, 1.1}
-                If _Modele = ModeleListeFactureImpaye.ControleLaitier Then colonnes.Add("Mois CL") : poids.Add(0.9)
+                If _Modele = ModeleListeFactureImpaye.ControleLaitier Then colonnes.Add("Mois CL")
                 colonnes.AddRange({"Total TTC", "Payé", "Reste dû"})
-                poids.AddRange({1.1, 1.1, 1.1})
-                Dim ligne = Sub(valeurs As IList(Of String), police As Font)
+                Dim valeurs = Function(f As Facture)
+                                  Dim v As New List(Of String) From {f.LibelleOrganismeNomCourt, f.LibelleNumeroOrdre, f.LibelleAnnee, f.LibelleTypePrestation, f.LibelleNumeroTitre, f.LibelleDateTitre}
+                                  If _Modele = ModeleListeFactureImpaye.ControleLaitier Then v.Add(f.LibelleAnneeMoisCL)
+                                  v.AddRange({f.MontantTotal.ToString("C2"), f.TotalPaye.ToString("C2"), f.RestePayer.ToString("C2")})
+                                  Return v
+                              End Function
+                ' Each column is as wide as its widest text plus a gap; the services take what is left, cut short if need be.
+                Dim ecart As Single = fTexte.GetHeight(g) / 2
+                Dim largeurs As List(Of Single) = colonnes.Select(Function(c, i) Math.Max(g.MeasureString(c, fGras).Width,
+                    factures.Max(Function(f) g.MeasureString(valeurs(f)(i), fTexte).Width)) + ecart).ToList()
+                largeurs(3) = zone.Width - largeurs.Sum() + largeurs(3)
+                Dim ligne = Sub(textes As IList(Of String), police As Font)
                                 Dim x As Single = zone.Left
-                                For i As Integer = 0 To valeurs.Count - 1
-                                    g.DrawString(valeurs(i), police, Brushes.Black, x, y)
-                                    x += zone.Width * poids(i) / poids.Sum()
-                                Next
+                                Using format As New StringFormat(StringFormatFlags.NoWrap) With {.Trimming = StringTrimming.EllipsisCharacter}
+                                    For i As Integer = 0 To textes.Count - 1
+                                        g.DrawString(textes(i), police, Brushes.Black, New RectangleF(x, y, Math.Max(largeurs(i) - ecart, 0), police.GetHeight(g)), format)
+                                        x += largeurs(i)
+                                    Next
+                                End Using
                                 y += police.GetHeight(g) + 2
                             End Sub
                 ligne(colonnes, fGras)
@@ -111,11 +123,7 @@ Namespace Facturation.Editions.Etats
                 y += 2
 
                 While _IndexFacture < factures.Count AndAlso y + fTexte.GetHeight(g) * 3 < zone.Bottom
-                    Dim f As Facture = factures(_IndexFacture)
-                    Dim valeurs As New List(Of String) From {f.LibelleOrganismeNomCourt, f.LibelleNumeroOrdre, f.LibelleAnnee, f.LibelleTypePrestation, f.LibelleNumeroTitre, f.LibelleDateTitre}
-                    If _Modele = ModeleListeFactureImpaye.ControleLaitier Then valeurs.Add(f.LibelleAnneeMoisCL)
-                    valeurs.AddRange({f.MontantTotal.ToString("C2"), f.TotalPaye.ToString("C2"), f.RestePayer.ToString("C2")})
-                    ligne(valeurs, fTexte)
+                    ligne(valeurs(factures(_IndexFacture)), fTexte)
                     _IndexFacture += 1
                 End While
 
