@@ -62,6 +62,41 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
             RaiseEvent FormLoaded(Me, EventArgs.Empty)
         End Sub
 
+        Protected Overrides Sub OnLoad(e As EventArgs)
+            For Each etiquette As Label In Etiquettes(Me)
+                AddHandler etiquette.Paint, AddressOf PeindreLigneCoupee
+            Next
+            MyBase.OnLoad(e)
+        End Sub
+
+        Private Shared Iterator Function Etiquettes(parent As Control) As IEnumerable(Of Label)
+            For Each c As Control In parent.Controls
+                If TypeOf c Is Label Then Yield DirectCast(c, Label)
+                For Each etiquette As Label In Etiquettes(c)
+                    Yield etiquette
+                Next
+            Next
+        End Function
+
+        ''' <summary>
+        ''' Mono's label lays out whole lines only, so a label lower than its font's line paints nothing
+        ''' where Windows paints the line clipped: that line is painted here, placed as Windows does.
+        ''' </summary>
+        Private Shared Sub PeindreLigneCoupee(sender As Object, e As PaintEventArgs)
+            Dim etiquette As Label = DirectCast(sender, Label)
+            Dim lignes As Integer
+            Using entieres As New StringFormat(StringFormatFlags.LineLimit)
+                e.Graphics.MeasureString(etiquette.Text, etiquette.Font, etiquette.ClientSize, entieres, 0, lignes)
+            End Using
+            If lignes > 0 OrElse etiquette.Text.Length = 0 Then Return
+            ' ContentAlignment: one bit a place, three a row (top, middle, bottom).
+            Dim rang As Integer = CInt(Math.Log(etiquette.TextAlign, 2))
+            Using format As New StringFormat(StringFormatFlags.NoWrap) With {.Alignment = CType(rang Mod 4, StringAlignment), .LineAlignment = CType(rang \ 4, StringAlignment)},
+                  pinceau As New SolidBrush(etiquette.ForeColor)
+                e.Graphics.DrawString(etiquette.Text, etiquette.Font, pinceau, etiquette.ClientRectangle, format)
+            End Using
+        End Sub
+
         ''' <summary>Shows the form as a dialog of <paramref name="owner"/>, placed as asked.</summary>
         Public Overloads Function ShowDialog(position As GallaTor.Winforms.Core.InitialFormPosition, owner As IWin32Window) As DialogResult Implements IBaseForm.ShowDialog
             StartPosition = If(position = GallaTor.Winforms.Core.InitialFormPosition.CentreEcran OrElse
