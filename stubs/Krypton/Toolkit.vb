@@ -267,9 +267,17 @@ Namespace Krypton.Toolkit
     Public Class KryptonCheckBox
         Inherits CheckBox
 
+        ''' <summary>Grows to its content but keeps the size the designer gave (Mono's check box leaves its box out of its size: one labelled by an image alone would shrink to the image).</summary>
         Public Sub New()
             Values = New ContentValues(Me)
             AutoSize = True
+            SetAutoSizeMode(AutoSizeMode.GrowOnly)
+        End Sub
+
+        ''' <summary>In front of its neighbours: a label laid over the box's edge would hide it (Mono paints the label's background).</summary>
+        Protected Overrides Sub OnParentChanged(e As EventArgs)
+            MyBase.OnParentChanged(e)
+            BringToFront()
         End Sub
 
         Public ReadOnly Property Values As ContentValues
