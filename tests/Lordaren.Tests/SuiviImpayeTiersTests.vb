@@ -22,6 +22,7 @@ Public Class SuiviImpayeTiersTests
               (1, 'FR67001001', 'GAEC DU RIED', 'SELESTAT', 'M. SCHMITT', 1, 1, 0, NULL),
               (2, 'FR67002002', 'EARL DES VOSGES', 'SCHIRMECK', NULL, 0, 1, 1, 'https://octagri.example/E2'),
               (3, 'FR67003003', 'FERME DU KOCHERSBERG', 'TRUCHTERSHEIM', 'Mme WEBER', 0, 0, 1, NULL);
+            UPDATE Tiers SET Adresse = '3 rue des Prés', CodePostal = '67600', Pays = 'FRANCE', Telephone = '03 88 00 00 01', Fax = '03 88 00 00 02' WHERE IdTiers = 1;
             INSERT INTO Commande VALUES (1, 2, 'CDE-0042', '2026-03-10', 'Boucles');
             INSERT INTO CommandeLigne (IdCommande, Article, Quantite, PrixUnitaire) VALUES (1, 'Boucles bovines', 20, 3.10);
             INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal,
@@ -75,6 +76,8 @@ Public Class SuiviImpayeTiersTests
             Ctl(Of LabeledDateSelector)(f, "txtDtMaxRech").Value = New Date(2026, 6, 30)
             Ctl(Of Button)(f, "btnRechercher").PerformClick()
             Assert.Equal({"FR67001001", "FR67002002"}, Cheptels(f))
+            Dim noms = {"ckBovins", "ckOvins", "ckCaprins", "ckPorcins", "ckVolaille", "ckFlagPasseport"}
+            Assert.Equal(noms.Select(Function(n) n & " 35x18 True"), CasesImage(f, noms))
             Ctl(Of CheckBox)(f, "ckOvins").Checked = True
             Assert.Equal({"FR67002002"}, Cheptels(f))
             Ctl(Of CheckBox)(f, "ckOvins").Checked = False
@@ -183,6 +186,76 @@ Public Class SuiviImpayeTiersTests
             Assert.Contains("001301", pdf)
             Assert.DoesNotContain("001302", pdf)
             Assert.Equal({"https://octagri.example/E2"}, liens)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Each box labelled by an image alone: its size, as the designer gave it (35 x 18), and whether
+    ''' it is the control found under its box (a click reaches it).
+    ''' </summary>
+    Private Shared Function CasesImage(f As Form, ParamArray noms As String()) As String()
+        Return noms.Select(Function(n)
+                               Dim c = Ctl(Of CheckBox)(f, n)
+                               Return n & " " & c.Width & "x" & c.Height & " " & (c.Parent.GetChildAtPoint(c.Location + New Drawing.Size(6, 9)) Is c)
+                           End Function).ToArray()
+    End Function
+
+    ''' <summary>The red pixels that <paramref name="etiquette"/> paints.</summary>
+    Private Shared Function PixelsRouges(etiquette As Label) As Integer
+        Using b As New Drawing.Bitmap(etiquette.Width, etiquette.Height)
+            etiquette.DrawToBitmap(b, New Drawing.Rectangle(Drawing.Point.Empty, etiquette.Size))
+            Return Enumerable.Range(0, b.Width * b.Height).Count(Function(i)
+                                                                    Dim c = b.GetPixel(i Mod b.Width, i \ b.Width)
+                                                                    Return c.R > 200 AndAlso c.G < 80 AndAlso c.B < 80
+                                                                End Function)
+        End Using
+    End Function
+
+    <Theory>
+    <InlineData("SuiviImpayeTiersIpg", "Impression d'une liste d'impayés IPG/CPB d'un tiers", "^Cheptel .+ I\.P\.G \(passeports retenus\)$")>
+    <InlineData("SuiviImpayeTiersCL", "Impression d'une liste d'impayés d'un tiers", "^Secteur C\.L : M\. SCHMITT$")>
+    Public Sub Detail_ShowsItsTotalAndItsStatementPrintsItsInvoicesEachLineApart(entree As String, titre As String, ligneModele As String)
+        Donnees()
+        Messages()
+        Using f = Ouvert(entree)
+            If entree = "SuiviImpayeTiersIpg" Then
+                Ctl(Of LabeledDateSelector)(f, "txtDtMaxRech").Value = New Date(2026, 6, 30)
+            Else
+                Ctl(Of LabeledDecimalTextBox)(f, "txtNbMoisRech").Value = 4
+            End If
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            Ctl(Of DataGridView)(f, "dGrid_Impayes").CurrentCell = Ctl(Of DataGridView)(f, "dGrid_Impayes").Rows(0).Cells("colCheptel")
+            Dim numeros As String() = Nothing, montant As String = Nothing, rouges As Integer, pdf As String = Nothing
+            Dim taille As Drawing.Size, cases As String() = Nothing
+            QuandOuvert(Of DetailImpayeTiers)(
+                Sub(d)
+                    numeros = Ctl(Of DataGridView)(d, "dGrid_Factures").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Col_NumOrdre").Value)).ToArray()
+                    Dim lblMontant = Ctl(Of Label)(d, "lblMontantImpaye")
+                    montant = lblMontant.Text
+                    taille = lblMontant.Size
+                    rouges = PixelsRouges(lblMontant)
+                    cases = CasesImage(d, "ckBovins", "ckOvins", "ckCaprins", "ckPorcins", "ckVolaille")
+                    QuandOuvert(Of PrintEtatFactureImpayeTiers)(Sub(p) Ctl(Of Button)(p, "btnImprimer").PerformClick())
+                    pdf = PdfImprime(titre, Sub() Ctl(Of Button)(d, "btnPrintListeFactImpaye").PerformClick())
+                    d.Close()
+                End Sub)
+            Ctl(Of Button)(f, "btnViewDetail").PerformClick()
+            ' The amount, in a label of the designer's size, painted.
+            Assert.Equal(If(entree = "SuiviImpayeTiersIpg", 380D, 630.5D).ToString("C2") & " TTC", montant)
+            Assert.Equal(New Drawing.Size(300, 19), taille)
+            Assert.True(rouges > 50, rouges & " red pixels")
+            Assert.Equal({"ckBovins", "ckOvins", "ckCaprins", "ckPorcins", "ckVolaille"}.Select(Function(n) n & " 35x18 True"), cases)
+            ' The statement: the detail's invoices and total (today's invoice, and in IPG mode the CL one, left out).
+            pdf = pdf.Replace(ChrW(&HA0), " ").Replace(ChrW(&H202F), " ")
+            Assert.Equal(numeros.OrderBy(Function(n) n), Text.RegularExpressions.Regex.Matches(pdf, "\b00\d{4}\b").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Value).OrderBy(Function(n) n))
+            Assert.Contains("Total impayé : " & montant.Replace(ChrW(&HA0), " ").Replace(ChrW(&H202F), " "), pdf)
+            ' Each line and column apart.
+            Dim lignes = pdf.Split({vbLf}, StringSplitOptions.None).Select(Function(l) l.Trim()).ToList()
+            Assert.Contains("Tél. : 03 88 00 00 01", lignes)
+            Assert.Contains("Fax : 03 88 00 00 02", lignes)
+            Assert.Contains(lignes, Function(l) Text.RegularExpressions.Regex.IsMatch(l, ligneModele))
+            Assert.Matches("Org\. +N° ordre +Année +Prestation +N° titre +Date titre +(Mois CL +)?Total TTC +Payé +Reste dû", pdf)
+            Assert.Matches("CAIA +001201 +2025 +\S.* +T1 +15/10/2025 +" & 480D.ToString("N2") & " € +" & 100D.ToString("N2") & " € +" & 380D.ToString("N2") & " €", pdf)
         End Using
     End Sub
 
