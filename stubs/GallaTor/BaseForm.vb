@@ -287,7 +287,7 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
 
 #End Region
 
-        ''' <summary>Adds to <paramref name="dGrid"/> a text column bound to <paramref name="dataPropertyName"/>.</summary>
+        ''' <summary>Adds to <paramref name="dGrid"/> a text column bound to <paramref name="dataPropertyName"/>; an empty date (Date.MinValue) shows nothing.</summary>
         Public Shared Sub CreateColumn(dGrid As System.Windows.Forms.DataGridView, dataPropertyName As String, headerText As String, width As Integer,
                                        frozen As Boolean, [readOnly] As Boolean, format As String, alignment As DataGridViewContentAlignment, sortable As Boolean)
             dGrid.AutoGenerateColumns = False
@@ -297,6 +297,11 @@ Namespace GallaTor.Winforms.KryptonToolkit.Forms
             col.DefaultCellStyle.Alignment = alignment
             dGrid.Columns.Add(col)
             col.Frozen = frozen
+            AddHandler dGrid.CellFormatting, Sub(sender, e)
+                                                 If e.ColumnIndex <> col.Index OrElse Not Equals(e.Value, Date.MinValue) Then Return
+                                                 e.Value = String.Empty
+                                                 e.FormattingApplied = True
+                                             End Sub
         End Sub
 
     End Class

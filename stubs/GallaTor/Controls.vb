@@ -46,7 +46,21 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             Controls.Add(_Label)
             ' Mono hands a source DBNull for an empty value even where its property is a String, which
             ' fails the control's validation (and so every close of its form); .NET hands Nothing.
-            AddHandler DataBindings.CollectionChanged, Sub(s, e) If TypeOf e.Element Is Binding Then DirectCast(e.Element, Binding).DataSourceNullValue = Nothing
+            ' Mono's bindings don't read the value again when their BindingSource tells that an item's
+            ' property changed, as .NET's do: the control reads its binding of that property (unless it
+            ' is being edited).
+            AddHandler DataBindings.CollectionChanged,
+                Sub(s, e)
+                    Dim b As Binding = TryCast(e.Element, Binding)
+                    If b Is Nothing Then Return
+                    b.DataSourceNullValue = Nothing
+                    Dim source As BindingSource = TryCast(b.DataSource, BindingSource)
+                    If source Is Nothing OrElse e.Action <> CollectionChangeAction.Add Then Return
+                    AddHandler source.ListChanged, Sub(s2, e2)
+                                                       If e2.ListChangedType = ListChangedType.ItemChanged AndAlso e2.PropertyDescriptor IsNot Nothing AndAlso
+                                                          e2.PropertyDescriptor.Name = b.BindingMemberInfo.BindingField AndAlso b.Control Is Me AndAlso Not ContainsFocus Then b.ReadValue()
+                                                   End Sub
+                End Sub
         End Sub
 
         Public Property LabelText As String

@@ -86,9 +86,14 @@ Public Class BordereauAtmTests
             Assert.Equal(2L, Valeur("Lordaren", "SELECT COUNT(*) FROM BilanCvo WHERE IdBordereauAtm = " & id))
             Assert.Equal("2", Ctl(Of LabeledTextBox)(f, "txtNbBordereaux").Text)
             Assert.Equal(1, Ctl(Of DataGridView)(f, "dGrid_Bordereaux").Rows.Count)
+            Assert.Equal("", Ctl(Of DataGridView)(f, "dGrid_Bordereaux").Rows(0).Cells("DateValidation").FormattedValue)
 
+            ' Validated: the date shows at once in the slip's field and in the list; removed, the field is emptied.
+            Dim dtValidation = Ctl(Of LabeledDateSelector)(f, "txtDtValidation")
             Cliquer(f, "Btn_Valider")
             Assert.Equal(Date.Today, Valeur("Lordaren", "SELECT DateValidation FROM BordereauAtm WHERE IdBordereauAtm = " & id))
+            Assert.Equal(Date.Today, dtValidation.Value)
+            Assert.Equal(Date.Today.ToString("d"), Ctl(Of DataGridView)(f, "dGrid_Bordereaux").Rows(0).Cells("DateValidation").FormattedValue)
             Assert.False(Ctl(Of Button)(f, "Btn_Supprimer").Enabled)
 
             QuandOuvert(Of PrintEtatBordereauAtm)(Sub(p)
@@ -104,6 +109,7 @@ Public Class BordereauAtmTests
 
             Cliquer(f, "Btn_OterValidation")
             Assert.Null(Valeur("Lordaren", "SELECT DateValidation FROM BordereauAtm WHERE IdBordereauAtm = " & id))
+            Assert.False(dtValidation.Checked)
             Cliquer(f, "Btn_Supprimer")
             Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM BordereauAtm"))
             Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM BilanCvo WHERE IdBordereauAtm IS NOT NULL"))

@@ -60,9 +60,14 @@ Public Class BordereauTransDetteAtmTests
             Assert.Equal(0L, pendant)
             Assert.Equal(3L, Transferees())
             Assert.Equal("3", Ctl(Of LabeledTextBox)(f, "txtNbBordereaux").Text)
+            Dim ligne = Ctl(Of DataGridView)(f, "dGrid_Bordereaux").Rows(0)
+            Assert.Equal("", ligne.Cells("DateValidation").FormattedValue)
 
+            ' Validated: the date shows at once in the slip's field and in the list.
             Cliquer(f, "Btn_Valider")
             Assert.Equal(Date.Today, Valeur("Lordaren", "SELECT DateValidation FROM BordereauTransDetteAtm"))
+            Assert.Equal(Date.Today, Ctl(Of LabeledDateSelector)(f, "txtDtValidation").Value)
+            Assert.Equal(Date.Today.ToString("d"), Ctl(Of DataGridView)(f, "dGrid_Bordereaux").Rows(0).Cells("DateValidation").FormattedValue)
             QuandOuvert(Of PrintEtatBordereauTransDetteAtm)(Sub(p)
                                                                 Ctl(Of LabeledComboBox)(p, "cmbImprimante").SelectedValue = "PDF"
                                                                 Cliquer(p, "btnImprimer")
@@ -81,6 +86,7 @@ Public Class BordereauTransDetteAtmTests
 
             GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl(Of DataGridView)(f, "dGrid_Bordereaux"), {EventArgs.Empty})
             Cliquer(f, "Btn_OterValidation")
+            Assert.False(Ctl(Of LabeledDateSelector)(f, "txtDtValidation").Checked)
             Cliquer(f, "Btn_Supprimer")
             Assert.Equal(0L, Valeur("Lordaren", "SELECT COUNT(*) FROM BordereauTransDetteAtm"))
             Assert.Equal(0L, Transferees())

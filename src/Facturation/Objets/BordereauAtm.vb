@@ -14,8 +14,10 @@ Namespace Facturation.Objets
     ''' point at it from BilanCvo).
     ''' </summary>
     Public Class BordereauAtm
+        Implements INotifyPropertyChanged
 
         Private _Supprime As Boolean
+        Private _DateValidation As Date
         Private _Bordereaux As New List(Of BilanCvoBordereau)
         Private _Factures As New List(Of BilanCvoFacture)
 
@@ -27,7 +29,18 @@ Namespace Facturation.Objets
         Public Property DateCreation As Date = Date.Today
         ''' <summary>Pieces dated after this day are not offered (Date.MinValue: no limit).</summary>
         Public Property DateClotureCompte As Date
+        ''' <summary>The day the slip was validated (Date.MinValue while it is not); a change is told to the bound controls.</summary>
         Public Property DateValidation As Date
+            Get
+                Return _DateValidation
+            End Get
+            Set(value As Date)
+                _DateValidation = value
+                RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(NameOf(DateValidation)))
+            End Set
+        End Property
+
+        Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
         Public ReadOnly Property Organisme As Organisme
             Get
@@ -108,7 +121,9 @@ Namespace Facturation.Objets
         End Function
 
         Public Function Copy() As BordereauAtm
-            Return DirectCast(MemberwiseClone(), BordereauAtm)
+            Dim c As BordereauAtm = DirectCast(MemberwiseClone(), BordereauAtm)
+            c.PropertyChangedEvent = Nothing
+            Return c
         End Function
 
         Public Sub ValiderBordereauAtm()

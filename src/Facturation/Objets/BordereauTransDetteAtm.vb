@@ -20,8 +20,10 @@ Namespace Facturation.Objets
     ''' BilanCvoCotisation).
     ''' </summary>
     Public Class BordereauTransDetteAtm
+        Implements INotifyPropertyChanged
 
         Private _Supprime As Boolean
+        Private _DateValidation As Date
         Private _Cotisations As New BilanCvoCotisationCollection
 
         Public Property IdBordereauTransDetteAtm As Integer
@@ -32,7 +34,18 @@ Namespace Facturation.Objets
         Public Property NumeroOrdre As Integer
         Public Property Description As String = String.Empty
         Public Property DateCreation As Date = Date.Today
+        ''' <summary>The day the slip was validated (Date.MinValue while it is not); a change is told to the bound controls.</summary>
         Public Property DateValidation As Date
+            Get
+                Return _DateValidation
+            End Get
+            Set(value As Date)
+                _DateValidation = value
+                RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(NameOf(DateValidation)))
+            End Set
+        End Property
+
+        Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
         Public Property HasEnvois As Boolean
 
         Public ReadOnly Property Organisme As Organisme
@@ -85,7 +98,9 @@ Namespace Facturation.Objets
         End Property
 
         Public Function Copy() As BordereauTransDetteAtm
-            Return DirectCast(MemberwiseClone(), BordereauTransDetteAtm)
+            Dim c As BordereauTransDetteAtm = DirectCast(MemberwiseClone(), BordereauTransDetteAtm)
+            c.PropertyChangedEvent = Nothing
+            Return c
         End Function
 
         Public Sub ValiderBordereauAtm()
