@@ -35,7 +35,7 @@ UPDATE Presence SET DateNotifSortie = DATE_ADD(DateSortie, INTERVAL 12 DAY)
 INSERT INTO Filiation (NumBovin, RacePere) VALUES ('FR6800100101', '56'), ('FR6800100102', '38');
 
 -- Compta: two organismes, a billing request, four pieces with their CVO (two payment slips, two
--- invoices) to remit to the ATM this year.
+-- invoices) to remit to the ATM this year; the payment slips are GDS68's (see the payment slips below).
 USE lordaren;
 
 INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('GDS68', 'GDS du Haut-Rhin'), ('ATMRU', 'ATM Ruminants');
@@ -43,11 +43,11 @@ INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('GDS68', 'GDS d
 INSERT INTO DemandeFacturation (CodeOrganisme, AnneeComptable, NumeroDemande, Objet, TypeFacture) VALUES
     ('GDS68', YEAR(CURDATE()), 1, 'Cotisations bovines', 'Cotisation');
 
-INSERT INTO BilanCvo (TypePiece, CodeOrganisme, AnneeComptable, DatePiece, LibellePiece, Campagne, IdDemandeFacturation, NumeroTiers, NomTiers, IdFacture) VALUES
-    ('B', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 20), 'Bordereau 001', YEAR(CURDATE()), NULL, 'FR68001001', 'GAEC DU HAUT RHIN', NULL),
-    ('B', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 45), 'Bordereau 002', YEAR(CURDATE()), NULL, 'FR68002002', 'EARL DES PRES', NULL),
-    ('F', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 30), 'Facture 00012', YEAR(CURDATE()), 1, 'FR68001001', 'GAEC DU HAUT RHIN', 20),
-    ('F', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 60), 'Facture 00013', YEAR(CURDATE()), 1, 'FR68002002', 'EARL DES PRES', 21);
+INSERT INTO BilanCvo (TypePiece, CodeOrganisme, AnneeComptable, DatePiece, LibellePiece, Campagne, IdDemandeFacturation, NumeroTiers, NomTiers, IdFacture, IdBordereau) VALUES
+    ('B', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 20), 'Bordereau 001', YEAR(CURDATE()), NULL, 'FR68001001', 'GAEC DU HAUT RHIN', NULL, 2),
+    ('B', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 45), 'Bordereau 002', YEAR(CURDATE()), NULL, 'FR68002002', 'EARL DES PRES', NULL, 3),
+    ('F', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 30), 'Facture 00012', YEAR(CURDATE()), 1, 'FR68001001', 'GAEC DU HAUT RHIN', 20, NULL),
+    ('F', 'GDS68', YEAR(CURDATE()), MAKEDATE(YEAR(CURDATE()), 60), 'Facture 00013', YEAR(CURDATE()), 1, 'FR68002002', 'EARL DES PRES', 21, NULL);
 
 
 INSERT INTO BilanCvoLigne (IdBilanCvo, Espece, NombrePieces, Ube, MontantHT, MontantTVA) VALUES
@@ -317,6 +317,17 @@ INSERT INTO Bordereau (IdBordereau, CodeOrganisme, AnneeComptable, NumeroOrdre, 
     (1, 'CRAEL', YEAR(CURDATE()), 1, CURDATE() - INTERVAL 5 DAY, 1, 'V', 'Virements reçus');
 UPDATE Facture SET PaiementCodeTypeValidation = 'C', PaiementDateValidation = CURDATE() - INTERVAL 2 DAY, PaiementMontantPayeValidation = 62.40 WHERE IdFacture = 31;
 UPDATE Facture SET PaiementCodeTypeValidation = 'V', PaiementDateValidation = CURDATE() - INTERVAL 6 DAY, PaiementMontantPayeValidation = 25.20, IdBordereau = 1 WHERE IdFacture = 32;
+-- GDS68's two payment slips of this year (its pieces "B" of the CVO balance), validated: slip 001 holds
+-- the payment of fee 901 (holder 1), slip 002 the payments of fees 902 and 903 (holder 2), all paid.
+INSERT INTO Bordereau (IdBordereau, CodeOrganisme, AnneeComptable, NumeroOrdre, DateEmission, IdTypeCotisation, CodeTypeBordereau, Description, DateValidation) VALUES
+    (2, 'GDS68', YEAR(CURDATE()), 1, MAKEDATE(YEAR(CURDATE()), 20), 900, 'C', 'Chèques de janvier', MAKEDATE(YEAR(CURDATE()), 20)),
+    (3, 'GDS68', YEAR(CURDATE()), 2, MAKEDATE(YEAR(CURDATE()), 45), 900, 'V', 'Virements de février', MAKEDATE(YEAR(CURDATE()), 45));
+INSERT INTO Cotisation (IdCotisation, IdTypeCotisation, Departement, CategorieEleveur) VALUES (901, 900, 68, 'HCP'), (902, 900, 68, 'HCP'), (903, 900, 68, 'CPL');
+INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, DateDernierPaiement, Annule, IdCotisation,
+                     PaiementCodeTypeValidation, PaiementDateValidation, PaiementMontantPayeValidation, IdBordereau) VALUES
+    (22, 1, 'GDS68', 'COT', 14, YEAR(CURDATE()), 'CVO bovine ATM', 'Emise', 54.00, 54.00, MAKEDATE(YEAR(CURDATE()), 20), 0, 901, 'C', MAKEDATE(YEAR(CURDATE()), 18), 54.00, 2),
+    (23, 2, 'GDS68', 'COT', 15, YEAR(CURDATE()), 'CVO bovine ATM', 'Emise', 36.00, 36.00, MAKEDATE(YEAR(CURDATE()), 45), 0, 902, 'V', MAKEDATE(YEAR(CURDATE()), 43), 36.00, 3),
+    (24, 2, 'GDS68', 'COT', 16, YEAR(CURDATE()), 'CVO bovine ATM', 'Emise', 12.00, 12.00, MAKEDATE(YEAR(CURDATE()), 45), 0, 903, 'V', MAKEDATE(YEAR(CURDATE()), 44), 12.00, 3);
 
 -- Checking bovine fees (VerifCotisationMvtBovin, VerifCotisationEffBovin): the IPG type of EDE67 bills
 -- movements and knows the electronic notification (discount from 50 % of electronic movements); its

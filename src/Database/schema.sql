@@ -284,8 +284,8 @@ CREATE TABLE FactureLigne (
 
 -- ---------------------------------------------------------------------------------------------
 -- Compta: ATM remittance slips and debt-transfer slips. The organismes, the billing requests, the
--- CVO balance of each accounting piece (payment slip "B" or invoice/title "F") by species, and the
--- CVO part of each fee, with the slip that holds each one.
+-- CVO balance of each accounting piece (payment slip "B", IdBordereau, or invoice/title "F", IdFacture)
+-- by species, and the CVO part of each fee, with the slip that holds each one.
 -- ---------------------------------------------------------------------------------------------
 USE lordaren;
 
@@ -326,7 +326,8 @@ CREATE TABLE BilanCvo (
     NumeroTiers          VARCHAR(12)  NULL,
     NomTiers             VARCHAR(100) NULL,
     IdFacture            INT          NULL,
-    IdBordereauAtm       INT          NULL
+    IdBordereauAtm       INT          NULL,
+    IdBordereau          INT          NULL
 );
 
 -- Espece: Bovin, Ovin, Caprin, ForfaitOC, OvinCaprin, Equin or Volaille.

@@ -7,21 +7,27 @@ Public Class BordereauAtmTests
 
     Private Shared ReadOnly Annee As Integer = Date.Today.Year
 
-    ''' <summary>An organisme with two payment slips and one invoice to remit this year, and one slip of last year.</summary>
+    ''' <summary>
+    ''' An organisme with two payment slips (their invoices 51, then 52) and one invoice to remit this year, and one slip of
+    ''' last year.
+    ''' </summary>
     Private Shared Sub Pieces()
         Sql("Lordaren", "DELETE FROM BilanCvoLigne; DELETE FROM BilanCvo; DELETE FROM BordereauAtm; DELETE FROM DemandeFacturation; DELETE FROM Organisme;
             INSERT INTO Organisme VALUES ('GDS68', 'GDS du Haut-Rhin');
             INSERT INTO DemandeFacturation VALUES (7, 'GDS68', " & Annee & ", 1, 'Cotisations', 'Cotisation'), (8, 'GDS68', " & Annee & ", 2, 'Analyses', 'Prestation');
-            DELETE FROM Facture WHERE IdFacture = 50; DELETE FROM Tiers WHERE IdTiers = 50 OR NumeroTiers = 'FR68002002';
+            DELETE FROM Facture WHERE IdFacture IN (50, 51, 52); DELETE FROM Bordereau WHERE IdBordereau IN (61, 62); DELETE FROM Tiers WHERE IdTiers = 50 OR NumeroTiers = 'FR68002002';
             INSERT INTO Tiers (IdTiers, NumeroTiers, Denomination) VALUES (50, 'FR68002002', 'EARL B');
-            INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye) VALUES
-              (50, 50, 'GDS68', 'CPB', 13, " & Annee & ", 'Analyses', 'Titrée', 90, 40);
-            INSERT INTO BilanCvo (IdBilanCvo, TypePiece, CodeOrganisme, AnneeComptable, DatePiece, LibellePiece, Campagne, IdDemandeFacturation, NumeroTiers, NomTiers, IdFacture) VALUES
-              (1, 'B', 'GDS68', " & Annee & ", '" & Annee & "-01-10', 'Bordereau 001', " & Annee & ", NULL, 'FR68001001', 'GAEC A', NULL),
-              (2, 'B', 'GDS68', " & Annee & ", '" & Annee & "-01-20', 'Bordereau 002', " & Annee & ", NULL, 'FR68002002', 'EARL B', NULL),
-              (3, 'F', 'GDS68', " & Annee & ", '" & Annee & "-01-15', 'Facture 00012', " & Annee & ", 7, 'FR68001001', 'GAEC A', NULL),
-              (5, 'F', 'GDS68', " & Annee & ", '" & Annee & "-01-16', 'Facture 00013', " & Annee & ", 8, 'FR68002002', 'EARL B', 50),
-              (4, 'B', 'GDS68', " & Annee - 1 & ", '" & Annee - 1 & "-03-01', 'Bordereau ancien', " & Annee - 1 & ", NULL, 'FR68001001', 'GAEC A', NULL);
+            INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, TotalPaye, IdBordereau) VALUES
+              (50, 50, 'GDS68', 'CPB', 13, " & Annee & ", 'Analyses', 'Titrée', 90, 40, NULL),
+              (51, 50, 'GDS68', 'COT', 21, " & Annee & ", 'CVO', 'Emise', 54, 54, 61), (52, 50, 'GDS68', 'COT', 22, " & Annee & ", 'CVO', 'Emise', 36, 30, 62);
+            INSERT INTO Bordereau (IdBordereau, CodeOrganisme, AnneeComptable, NumeroOrdre, DateEmission, IdTypeCotisation, CodeTypeBordereau, DateValidation) VALUES
+              (61, 'GDS68', " & Annee & ", 1, '" & Annee & "-01-10', 1, 'C', '" & Annee & "-01-10'), (62, 'GDS68', " & Annee & ", 2, '" & Annee & "-01-20', 1, 'V', '" & Annee & "-01-20');
+            INSERT INTO BilanCvo (IdBilanCvo, TypePiece, CodeOrganisme, AnneeComptable, DatePiece, LibellePiece, Campagne, IdDemandeFacturation, NumeroTiers, NomTiers, IdFacture, IdBordereau) VALUES
+              (1, 'B', 'GDS68', " & Annee & ", '" & Annee & "-01-10', 'Bordereau 001', " & Annee & ", NULL, 'FR68001001', 'GAEC A', NULL, 61),
+              (2, 'B', 'GDS68', " & Annee & ", '" & Annee & "-01-20', 'Bordereau 002', " & Annee & ", NULL, 'FR68002002', 'EARL B', NULL, 62),
+              (3, 'F', 'GDS68', " & Annee & ", '" & Annee & "-01-15', 'Facture 00012', " & Annee & ", 7, 'FR68001001', 'GAEC A', NULL, NULL),
+              (5, 'F', 'GDS68', " & Annee & ", '" & Annee & "-01-16', 'Facture 00013', " & Annee & ", 8, 'FR68002002', 'EARL B', 50, NULL),
+              (4, 'B', 'GDS68', " & Annee - 1 & ", '" & Annee - 1 & "-03-01', 'Bordereau ancien', " & Annee - 1 & ", NULL, 'FR68001001', 'GAEC A', NULL, NULL);
             INSERT INTO BilanCvoLigne VALUES (1, 'Bovin', 3, 12.5, 45, 9), (1, 'Ovin', 1, 0.8, 6, 1.2), (2, 'Bovin', 2, 8, 30, 6), (3, 'Caprin', 1, 1.5, 10, 2), (4, 'Bovin', 1, 1, 1, 0);")
     End Sub
 
@@ -87,6 +93,16 @@ Public Class BordereauAtmTests
             Assert.Equal("2", Ctl(Of LabeledTextBox)(f, "txtNbBordereaux").Text)
             Assert.Equal(1, Ctl(Of DataGridView)(f, "dGrid_Bordereaux").Rows.Count)
             Assert.Equal("", Ctl(Of DataGridView)(f, "dGrid_Bordereaux").Rows(0).Cells("DateValidation").FormattedValue)
+
+            ' The bilan of a slip of payment slips: the invoices whose payments they hold.
+            Dim bilan As String() = Nothing
+            QuandOuvert(Of DetailLot)(Sub(d)
+                                          bilan = Ctl(Of DataGridView)(d, "dGrid_Factures").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("LibelleNumeroOrdre").Value.ToString()).
+                                              Append(Ctl(Of Label)(d, "lblTotaux").Text).ToArray()
+                                          d.Close()
+                                      End Sub)
+            Cliquer(f, "Btn_Bilan")
+            Assert.Equal({"000021", "000022", "Nb factures : 2 - Total : 90,00 - Payé : 84,00 - Reste à payer : 6,00"}, bilan)
 
             ' Validated: the date shows at once in the slip's field and in the list; removed, the field is emptied.
             Dim dtValidation = Ctl(Of LabeledDateSelector)(f, "txtDtValidation")

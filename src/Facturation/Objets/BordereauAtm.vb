@@ -115,7 +115,7 @@ Namespace Facturation.Objets
             End Get
         End Property
 
-        ''' <summary>The invoices of the titles the slip holds.</summary>
+        ''' <summary>The invoices of the titles and of the payment slips the slip holds.</summary>
         Public Function LoadFactures() As FactureCollection
             Return FactureCollection.LoadBordereauAtm(IdBordereauAtm)
         End Function

@@ -202,9 +202,10 @@ Namespace Facturation.Objets
                            New SqlParameter("@IdTiers", idTiers), New SqlParameter("@DtMax", dtMax), New SqlParameter("@Ipg", If(ipg, 1, 0)))
         End Function
 
-        ''' <summary>The invoices that the ATM remittance slip <paramref name="idBordereauAtm"/> holds (BilanCvo pieces of kind "F").</summary>
+        ''' <summary>The invoices that the ATM remittance slip <paramref name="idBordereauAtm"/> holds: those of its BilanCvo pieces of kind "F", and those of the payment slips of its pieces "B".</summary>
         Friend Shared Function LoadBordereauAtm(idBordereauAtm As Integer) As FactureCollection
-            Return Charger(Requete & "WHERE f.IdFacture IN (SELECT b.IdFacture FROM BilanCvo b WHERE b.IdBordereauAtm = @Id) ORDER BY f.Annee, f.NumeroOrdre",
+            Return Charger(Requete & "WHERE f.IdFacture IN (SELECT b.IdFacture FROM BilanCvo b WHERE b.IdBordereauAtm = @Id) " &
+                           "OR f.IdBordereau IN (SELECT b.IdBordereau FROM BilanCvo b WHERE b.IdBordereauAtm = @Id) ORDER BY f.Annee, f.NumeroOrdre",
                            New SqlParameter("@Id", idBordereauAtm))
         End Function
 
