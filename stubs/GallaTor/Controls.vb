@@ -28,7 +28,11 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
         Inherits UserControl
         Implements ISupportInitialize
 
-        Private ReadOnly _Label As New Label With {.Dock = DockStyle.Left, .AutoSize = True, .TextAlign = ContentAlignment.MiddleLeft}
+        ' The caption keeps the labelled controls' caption font (that of the designers' labelled controls),
+        ' whatever Font a designer gives the control for its box, so that the box keeps the room its
+        ' designer gave it.
+        Private Shared ReadOnly PoliceTitre As New Font("Arial", 8.25F)
+        Private ReadOnly _Label As New Label With {.Dock = DockStyle.Left, .AutoSize = True, .TextAlign = ContentAlignment.MiddleLeft, .Font = PoliceTitre}
 
         ''' <summary>Titre is the caption under another name.</summary>
         Public Property Titre As String

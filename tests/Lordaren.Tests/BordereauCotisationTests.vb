@@ -165,9 +165,12 @@ Public Class BordereauCotisationTests
             Assert.Equal(4, grille.Rows.Count)
             Assert.Equal("2", Ctl(Of LabeledTextBox)(f, "txtNbValides").Text)
 
-            ' The name search goes from row to row holding the name, and stops at the end of the list.
+            ' The name search goes from row to row holding the name, and stops at the end of the list. Its box,
+            ' beside its long caption, is wide enough to read a name whole.
             Dim bind = DirectCast(grille.DataSource, BindingSource)
             Ctl(Of LabeledTextBox)(f, "txtRechercheNom").Text = "beta"
+            Dim saisie As TextBox = Ctl(Of LabeledTextBox)(f, "txtRechercheNom").Controls.OfType(Of TextBox)().Single()
+            Assert.InRange(TextRenderer.MeasureText("EARL BETA", saisie.Font).Width, 1, saisie.ClientSize.Width)
             Cliquer(f, "btnRechNomDown")
             Assert.Equal(1, bind.Position)
             Cliquer(f, "btnRechNomDown")
