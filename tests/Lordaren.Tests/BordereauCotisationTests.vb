@@ -14,7 +14,7 @@ Public Class BordereauCotisationTests
     ''' 7103 validated by transfer, 7104 not validated (7102 had a payment ten days ago); the CRAEL's accounting takes no cash.
     ''' </summary>
     Private Shared Sub Paiements()
-        Sql("Lordaren", "DELETE FROM Bordereau; DELETE FROM Facture WHERE IdFacture BETWEEN 7101 AND 7104; DELETE FROM Cotisation WHERE IdTypeCotisation = 710;
+        Sql("Lordaren", "DELETE FROM Bordereau; UPDATE Facture SET IdBordereau = NULL; DELETE FROM Facture WHERE IdFacture BETWEEN 7101 AND 7104; DELETE FROM Cotisation WHERE IdTypeCotisation = 710;
             DELETE FROM TypeCotisation WHERE IdTypeCotisation = 710; DELETE FROM Tiers WHERE IdTiers IN (71, 72);
             DELETE FROM OrganismeParametre; DELETE FROM OrganismeOptionsComptabilite; DELETE FROM Comptabilite WHERE IdComptabilite = 'QUA';
             INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('CRAEL', 'CRA');
