@@ -125,12 +125,40 @@ Public Class SuiviImpayeTiersTests
             Assert.StartsWith("ATTENTION !|A partir du 01/01/2019", msgs.First())
             Ctl(Of LabeledDecimalTextBox)(f, "txtNbMoisRech").Value = 4
             Ctl(Of Button)(f, "btnRechercher").PerformClick()
-            ' Holder 2 has no CL agent; holder 1's invoice of today is too recent; holder 3's cancelled and paid ones are left out.
-            Assert.Equal({"FR67001001", "FR67003003"}, Cheptels(f))
+            ' Holder 2 has no CL agent; holder 1's invoice of today is too recent; the CL invoices of 2025, cancelled and paid ones are left out.
+            Assert.Equal({"FR67001001"}, Cheptels(f))
             Dim lignes = Ctl(Of DataGridView)(f, "dGrid_Impayes").Rows
-            Assert.Equal({2, 1}, lignes.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("colFactureNombre").Value)))
-            Assert.Equal({630.5D, 310D}, lignes.Cast(Of DataGridViewRow).Select(Function(r) CDec(r.Cells("colTotalImpaye").Value)))
+            Assert.Equal({1}, lignes.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("colFactureNombre").Value)))
+            Assert.Equal({380D}, lignes.Cast(Of DataGridViewRow).Select(Function(r) CDec(r.Cells("colTotalImpaye").Value)))
             Assert.Equal("M. SCHMITT", lignes(0).Cells("colNomAgentCL").Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ControleLaitier_CountsTheIpgInvoicesAndTheOthersOfBefore2019_InTheListTheDetailAndTheStatement()
+        Donnees()
+        Sql("Lordaren", "INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, Annule, DateTitre) VALUES
+            (9, 3, 'CAIAE', 'IPG', 1404, 2026, 'Identification', 'Titrée', 55, 0, '2026-03-31'), (10, 3, 'CRAEL', 'CL', 1405, 2018, 'Contrôle laitier', 'Titrée', 20, 0, '2018-12-31')")
+        Messages()
+        Using f = Ouvert("SuiviImpayeTiersCL")
+            Ctl(Of LabeledDecimalTextBox)(f, "txtNbMoisRech").Value = 4
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            Dim grille = Ctl(Of DataGridView)(f, "dGrid_Impayes")
+            Assert.Equal({"FR67001001", "FR67003003"}, Cheptels(f))
+            Assert.Equal(75D, CDec(grille.Rows(1).Cells("colTotalImpaye").Value))
+            grille.CurrentCell = grille.Rows(1).Cells("colCheptel")
+            Dim numeros As String = Nothing, pdf As String = Nothing
+            QuandOuvert(Of DetailImpayeTiers)(
+                Sub(d)
+                    numeros = String.Join(",", Ctl(Of DataGridView)(d, "dGrid_Factures").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Col_NumOrdre").Value)))
+                    QuandOuvert(Of PrintEtatFactureImpayeTiers)(Sub(p) Ctl(Of Button)(p, "btnImprimer").PerformClick())
+                    pdf = PdfImprime("Impression d'une liste d'impayés d'un tiers", Sub() Ctl(Of Button)(d, "btnPrintListeFactImpaye").PerformClick())
+                    d.Close()
+                End Sub)
+            Ctl(Of Button)(f, "btnViewDetail").PerformClick()
+            ' The CL invoice of 2025 (001401) is left out.
+            Assert.Equal("001405,001404", numeros)
+            Assert.Equal({"001404", "001405"}, Text.RegularExpressions.Regex.Matches(pdf, "\b00\d{4}\b").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Value).OrderBy(Function(n) n))
         End Using
     End Sub
 
@@ -241,11 +269,11 @@ Public Class SuiviImpayeTiersTests
                 End Sub)
             Ctl(Of Button)(f, "btnViewDetail").PerformClick()
             ' The amount, in a label of the designer's size, painted.
-            Assert.Equal(If(entree = "SuiviImpayeTiersIpg", 380D, 630.5D).ToString("C2") & " TTC", montant)
+            Assert.Equal(380D.ToString("C2") & " TTC", montant)
             Assert.Equal(New Drawing.Size(300, 19), taille)
             Assert.True(rouges > 50, rouges & " red pixels")
             Assert.Equal({"ckBovins", "ckOvins", "ckCaprins", "ckPorcins", "ckVolaille"}.Select(Function(n) n & " 35x18 True"), cases)
-            ' The statement: the detail's invoices and total (today's invoice, and in IPG mode the CL one, left out).
+            ' The statement: the detail's invoices and total (today's invoice and the CL one of 2025 left out).
             pdf = pdf.Replace(ChrW(&HA0), " ").Replace(ChrW(&H202F), " ")
             Assert.Equal(numeros.OrderBy(Function(n) n), Text.RegularExpressions.Regex.Matches(pdf, "\b00\d{4}\b").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Value).OrderBy(Function(n) n))
             Assert.Contains("Total impayé : " & montant.Replace(ChrW(&HA0), " ").Replace(ChrW(&H202F), " "), pdf)

@@ -182,11 +182,14 @@ Namespace Facturation.Objets
         Inherits SelectableCollection(Of Facture)
 
         ''' <summary>
-        ''' The unpaid invoices: not cancelled, not fully paid, titled on or before @DtMax; only those of
-        ''' the IPG and the CPB when @Ipg is 1.
+        ''' The unpaid invoices: not cancelled, not fully paid, titled on or before @DtMax; those of the IPG
+        ''' and the CPB, and when @Ipg is 0 the others titled before @FinAutres (from 2019 on, the
+        ''' milk-recording invoices are no longer followed here).
         ''' </summary>
         Friend Const CritereImpaye As String =
-            "f.Annule = 0 AND f.MontantTotal > f.TotalPaye AND f.DateTitre <= @DtMax AND (@Ipg = 0 OR f.TypeFacture IN ('IPG', 'CPB'))"
+            "f.Annule = 0 AND f.MontantTotal > f.TotalPaye AND f.DateTitre <= @DtMax AND (f.TypeFacture IN ('IPG', 'CPB') OR @Ipg = 0 AND f.DateTitre < @FinAutres)"
+
+        Friend Const FinAutres As Date = #1/1/2019#
 
         Private Const Requete As String =
             "SELECT f.*, o.LibelleCourt AS LibelleOrganisme FROM Facture f LEFT JOIN Organisme o ON o.IdOrganisme = f.IdOrganisme "
@@ -199,7 +202,8 @@ Namespace Facturation.Objets
         ''' <summary>The unpaid invoices of the holder <paramref name="idTiers"/> (see CritereImpaye).</summary>
         Friend Shared Function LoadImpayes(idTiers As Integer, dtMax As Date, ipg As Boolean) As FactureCollection
             Return Charger(Requete & "WHERE f.IdTiers = @IdTiers AND " & CritereImpaye & " ORDER BY f.DateTitre, f.NumeroOrdre",
-                           New SqlParameter("@IdTiers", idTiers), New SqlParameter("@DtMax", dtMax), New SqlParameter("@Ipg", If(ipg, 1, 0)))
+                           New SqlParameter("@IdTiers", idTiers), New SqlParameter("@DtMax", dtMax), New SqlParameter("@Ipg", If(ipg, 1, 0)),
+                           New SqlParameter("@FinAutres", FinAutres))
         End Function
 
         ''' <summary>The invoices that the ATM remittance slip <paramref name="idBordereauAtm"/> holds: those of its BilanCvo pieces of kind "F", and those of the payment slips of its pieces "B".</summary>

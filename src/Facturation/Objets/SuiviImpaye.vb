@@ -181,7 +181,7 @@ Namespace Facturation.Objets
                     "FROM Facture f JOIN Tiers t ON t.IdTiers = f.IdTiers " &
                     "WHERE " & FactureCollection.CritereImpaye & " AND " & critereTiers & " " &
                     "GROUP BY t.IdTiers ORDER BY t.NumeroTiers",
-                    New SqlParameter("@DtMax", dtMax), New SqlParameter("@Ipg", If(ipg, 1, 0)))
+                    New SqlParameter("@DtMax", dtMax), New SqlParameter("@Ipg", If(ipg, 1, 0)), New SqlParameter("@FinAutres", FactureCollection.FinAutres))
                 For Each r As DataRow In dt.Rows
                     result.Add(SuiviImpaye.FromRow(r, dtMax, ipg))
                 Next
