@@ -83,6 +83,20 @@ Public Class ImportationCalculUbeTests
     End Sub
 
     <Fact>
+    Public Sub Integrer_ReadsANumberWrittenAsTextTheFrenchWay()
+        UbeExistants()
+        Dim texte = Ligne("07003003", 7)
+        texte(2) = "1234,75"
+        texte(8) = "12,5"
+        Messages()
+        Using f = Ouvrir(Of ImportationCalculUbe)("ImportationCalculUbe")
+            Charger(f, Fichier("ube-texte.xls", Entete, texte))
+            Ctl(Of Button)(f, "Btn_Integration").PerformClick()
+        End Using
+        Assert.Equal("1234.75 12.50 3.50", Valeur("Lordaren", "SELECT CONCAT_WS(' ', CotisationBovine, UbeVache, UbeAutresBovins) FROM MIL_UBE WHERE Annee = 2024 AND NumeroCheptel = '07003003'"))
+    End Sub
+
+    <Fact>
     Public Sub Integrer_WhenALineCannotBeSaved_KeepsTheFiguresStoredBefore()
         UbeExistants()
         Dim chemin = Fichier("ube-double.xls", Entete, Ligne("07001001", 7), Ligne("07001001", 7))

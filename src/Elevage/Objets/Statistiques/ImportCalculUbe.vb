@@ -158,8 +158,8 @@ Namespace Elevage.Objets.Statistiques
                     For Each nom As String In ImportCalculUbe.Colonnes.Skip(1)
                         Dim texteValeur As String = Texte(row.GetCell(index(nom)))
                         Dim valeur As Decimal
-                        If Not Decimal.TryParse(texteValeur, NumberStyles.Number, CultureInfo.InvariantCulture, valeur) AndAlso
-                           Not Decimal.TryParse(texteValeur, NumberStyles.Number, CultureInfo.CurrentCulture, valeur) Then
+                        If Not Decimal.TryParse(texteValeur, NumberStyles.Number, CultureInfo.CurrentCulture, valeur) AndAlso
+                           Not Decimal.TryParse(texteValeur, NumberStyles.Number, CultureInfo.InvariantCulture, valeur) Then
                             Throw New InvalidDataException(String.Format("Ligne {0}, colonne '{1}' : la valeur '{2}' n'est pas un nombre.", ligne + 1, nom, texteValeur))
                         End If
                         Dim propriete = GetType(ImportCalculUbe).GetProperty(nom)
