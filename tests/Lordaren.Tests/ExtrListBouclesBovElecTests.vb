@@ -85,6 +85,27 @@ Public Class ExtrListBouclesBovElecTests
     End Function
 
     <Fact>
+    Public Sub Rechercher_AfterALowerRowWasCurrent_ListsTheHerdsOfTheNewPeriod()
+        Sql("Ede", "DELETE FROM CommandeBoucleElec; DELETE FROM Cheptel WHERE NumCheptel LIKE 'FR6708%';
+            INSERT INTO Cheptel (NumCheptel, Nom) VALUES ('FR67080001', 'A'), ('FR67080002', 'B'), ('FR67080003', 'C'), ('FR67080004', 'D'), ('FR67080005', 'E'), ('FR67080006', 'F');
+            INSERT INTO CommandeBoucleElec (NumCheptel, DateCommande, NumeroBoucle, TypeBoucle, Technologie) VALUES
+              ('FR67080001', '2026-02-01', 'FR6708000111', 'N10', 'HDX'), ('FR67080002', '2026-02-01', 'FR6708000211', 'N10', 'HDX'),
+              ('FR67080003', '2026-02-01', 'FR6708000311', 'N10', 'HDX'), ('FR67080004', '2026-02-01', 'FR6708000411', 'N10', 'HDX'),
+              ('FR67080005', '2026-02-01', 'FR6708000511', 'N10', 'HDX'), ('FR67080006', '2025-02-01', 'FR6708000611', 'R2', 'FDX');")
+        Dim msgs = Messages()
+        Using f = Ouvrir(Of ExtrListBouclesBovElec)("ExtrListBouclesBovElec")
+            Dim grid = Ctl(Of DataGridView)(f, "dGridMvt")
+            Periode(f, New Date(2026, 1, 1), New Date(2026, 12, 31))
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            grid.CurrentCell = grid.Rows(3).Cells(1)
+            Periode(f, New Date(2025, 1, 1), New Date(2025, 12, 31))
+            Ctl(Of Button)(f, "btnRechercher").PerformClick()
+            Assert.Equal({"FR67080006"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(1).Value).ToArray())
+        End Using
+        Assert.Empty(msgs)
+    End Sub
+
+    <Fact>
     Public Sub Rechercher_RefusesAMissingOrReversedPeriod()
         Dim msgs = Messages()
         Using f = Ouvrir(Of ExtrListBouclesBovElec)("ExtrListBouclesBovElec")

@@ -97,7 +97,8 @@ Partial Public NotInheritable Class ExtrListBouclesBovElec
             EffacerResultats()
             UserMessage.MessageInformation("Pas d'�l�ments trouv�s !", "Aucun �l�ment n'a �t� trouv� pour cette recherche.")
         Else
-            ' Sinon placer dans le ramassage
+            ' Sinon placer dans le ramassage (from the first row: Mono's grid, rebuilding its rows, moves to the current row of the old list)
+            dBindResultats.Position = 0
             dBindResultats.DataSource = _Resultats
             dBindResultats.ResetBindings(False)
         End If
