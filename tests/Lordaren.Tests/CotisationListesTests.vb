@@ -172,6 +172,21 @@ Public Class CotisationListesTests
     End Sub
 
     <Fact>
+    Public Sub CotisationPrintListe_PrintsAmountsOfThousandsAndTheHeadingsWhole()
+        Cotisations()
+        Sql("Lordaren", "UPDATE Facture SET MontantTotal = 1234.5 WHERE IdFacture = 61; UPDATE Facture SET MontantTotal = 12345.6 WHERE IdFacture = 62")
+        Dim avant As String() = BordereauAtmTests.PdfAvant()
+        Using f = Ecran(Of CotisationPrintListe)("CotisationPrintListe")
+            Ctl(Of DepartementSelector)(f, "ctlDepartement").SelectedValue = 68
+            Ctl(Of PrinterSelector)(f, "ctlPrinter").SelectedValue = "PDF"
+            Cliquer(f, "Btn_Print")
+        End Using
+        Dim texte As String = BordereauAtmTests.PdfImprime(avant, "Liste des cotisations factur").Replace(ChrW(&HA0), " ").Replace(ChrW(&H202F), " ")
+        Dim attendus As String() = {"Montant", "Payé", "Reste", "1 234,50", "12 345,60", "13 580,10", "13 532,10"}
+        Assert.Equal(attendus, attendus.Where(Function(t) texte.Contains(t)))
+    End Sub
+
+    <Fact>
     Public Sub CotisationPrintListe_Impayes_PrintsTheTitledUnpaidInvoices()
         Cotisations()
         Dim msgs = Messages()

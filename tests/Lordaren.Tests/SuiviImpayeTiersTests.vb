@@ -27,7 +27,7 @@ Public Class SuiviImpayeTiersTests
             INSERT INTO CommandeLigne (IdCommande, Article, Quantite, PrixUnitaire) VALUES (1, 'Boucles bovines', 20, 3.10);
             INSERT INTO Facture (IdFacture, IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal,
                                  TotalPaye, DateDernierPaiement, Annule, NumeroTitre, DateTitre, AnneeMoisCL, IdCommande) VALUES
-              (1, 1, 'CAIAE', 'IPG', 1201, 2025, 'Identification', 'Titrée', 480, 100, '2026-02-12', 0, 'T1', '2025-10-15', NULL, NULL),
+              (1, 1, 'CAIAE', 'IPG', 1201, 2025, 'Traçabilité et passeports des bovins du troupeau', 'Titrée', 480, 100, '2026-02-12', 0, 'T1', '2025-10-15', NULL, NULL),
               (2, 1, 'CRAEL', 'CL', 1202, 2025, 'Contrôle laitier', 'Titrée', 250.50, 0, NULL, 0, 'T2', '2025-11-20', '2025-10', NULL),
               (3, 2, 'EDE67', 'IPG', 1301, 2026, 'Boucles', 'Titrée', 62, 0, NULL, 0, 'T3', '2026-04-02', NULL, 1),
               (4, 2, 'GDS67', 'CPB', 1302, 2025, 'Analyses', 'Titrée', 120, 20, '2026-01-05', 0, 'T4', '2025-12-01', NULL, NULL),
@@ -284,6 +284,8 @@ Public Class SuiviImpayeTiersTests
             Assert.Contains(lignes, Function(l) Text.RegularExpressions.Regex.IsMatch(l, ligneModele))
             Assert.Matches("Org\. +N° ordre +Année +Prestation +N° titre +Date titre +(Mois CL +)?Total TTC +Payé +Reste dû", pdf)
             Assert.Matches("CAIA +001201 +2025 +\S.* +T1 +15/10/2025 +" & 480D.ToString("N2") & " € +" & 100D.ToString("N2") & " € +" & 380D.ToString("N2") & " €", pdf)
+            ' The services whole, wrapped.
+            Assert.Contains("troupeau", pdf)
         End Using
     End Sub
 

@@ -45,7 +45,7 @@ Namespace Facturation.Editions
             g.PageUnit = GraphicsUnit.Point
             Dim m As Rectangle = e.MarginBounds
             Dim zone As New Rectangle(CInt(m.X * 0.72), CInt(m.Y * 0.72), CInt(m.Width * 0.72), CInt(m.Height * 0.72))
-            Using fTitre As New Font("Arial", 12, FontStyle.Bold), fTexte As New Font("Arial", 8), fGras As New Font("Arial", 8, FontStyle.Bold)
+            Using fTitre As New Font("Arial", 12, FontStyle.Bold), fTexte As New Font("Arial", 7), fGras As New Font("Arial", 7, FontStyle.Bold)
                 Dim y As Single = zone.Top
                 g.DrawString(Titre, fTitre, Brushes.Black, zone.Left, y)
                 y += fTitre.GetHeight(g) + 6
@@ -58,6 +58,7 @@ Namespace Facturation.Editions
                 DessinerLigne(g, Colonnes.Select(Function(c) c.Libelle).ToArray(), fGras, zone.Left, y, zone.Width)
                 y += h
                 g.DrawLine(Pens.Black, zone.Left, y, zone.Right, y)
+                y += 2
                 Dim i As Integer = premiere
                 While i < Lignes.Count AndAlso y + 2 * h < zone.Bottom
                     DessinerLigne(g, Lignes(i), fTexte, zone.Left, y, zone.Width)

@@ -103,20 +103,21 @@ Namespace Facturation.Editions.Etats
                                   v.AddRange({f.MontantTotal.ToString("C2"), f.TotalPaye.ToString("C2"), f.RestePayer.ToString("C2")})
                                   Return v
                               End Function
-                ' Each column is as wide as its widest text plus a gap; the services take what is left, cut short if need be.
+                ' Each column is as wide as its widest text plus a gap; the services take what is left, wrapped if need be.
                 Dim ecart As Single = fTexte.GetHeight(g) / 2
                 Dim largeurs As List(Of Single) = colonnes.Select(Function(c, i) Math.Max(g.MeasureString(c, fGras).Width,
                     factures.Max(Function(f) g.MeasureString(valeurs(f)(i), fTexte).Width)) + ecart).ToList()
                 largeurs(3) = zone.Width - largeurs.Sum() + largeurs(3)
                 Dim ligne = Sub(textes As IList(Of String), police As Font)
                                 Dim x As Single = zone.Left
-                                Using format As New StringFormat(StringFormatFlags.NoWrap) With {.Trimming = StringTrimming.EllipsisCharacter}
+                                Dim hauteur As Single = Math.Max(police.GetHeight(g), g.MeasureString(textes(3), police, New SizeF(Math.Max(largeurs(3) - ecart, 0), zone.Height)).Height)
+                                Using format As New StringFormat(StringFormatFlags.NoWrap) With {.Trimming = StringTrimming.EllipsisCharacter}, retour As New StringFormat()
                                     For i As Integer = 0 To textes.Count - 1
-                                        g.DrawString(textes(i), police, Brushes.Black, New RectangleF(x, y, Math.Max(largeurs(i) - ecart, 0), police.GetHeight(g)), format)
+                                        g.DrawString(textes(i), police, Brushes.Black, New RectangleF(x, y, Math.Max(largeurs(i) - ecart, 0), hauteur), If(i = 3, retour, format))
                                         x += largeurs(i)
                                     Next
                                 End Using
-                                y += police.GetHeight(g) + 2
+                                y += hauteur + 2
                             End Sub
                 ligne(colonnes, fGras)
                 g.DrawLine(Pens.Black, zone.Left, y, zone.Right, y)

@@ -26,11 +26,11 @@ Namespace Facturation.Editions.Etats
         Friend Shared Sub AjouterFactures(etat As EtatListe, factures As FactureCollection)
             etat.AjouterColonne("N° Fact.", 70)
             etat.AjouterColonne("N° tiers", 110)
-            etat.AjouterColonne("Nom", 160)
-            etat.AjouterColonne("Commune", 110)
-            etat.AjouterColonne("Montant", 70, True)
-            etat.AjouterColonne("Payé", 70, True)
-            etat.AjouterColonne("Reste", 70, True)
+            etat.AjouterColonne("Nom", 130)
+            etat.AjouterColonne("Commune", 95)
+            etat.AjouterColonne("Montant", 90, True)
+            etat.AjouterColonne("Payé", 90, True)
+            etat.AjouterColonne("Reste", 90, True)
             etat.AjouterColonne("Titre", 80)
             For Each f As Facture In factures
                 etat.Lignes.Add({f.LibelleNumeroOrdre, f.NumeroTiers, f.NomTiers, f.CommuneTiers, f.MontantTotal.ToString("N2"), f.TotalPaye.ToString("N2"),
