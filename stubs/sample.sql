@@ -194,7 +194,8 @@ INSERT INTO MvtDocCirc (CodeTypeOperation, DateOperation, ModeRetrait, NombreDoc
     ('E', '2026-12-01 16:00', 1, 2, NULL, 'Feuillets abîmés');
 
 -- Gestion cotisation: organismes, their services and prices of this year, a bovine type with two
--- articles and a used ovine type (it has a fee) for the CRAEL.
+-- articles and a used ovine type (it has a fee) for the CRAEL; the services of the EDE67 and GDS68,
+-- one for each species of their types below (ids 5 to 8).
 USE lordaren;
 
 INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('CRAEL', 'Chambre d''agriculture d''Alsace'),
@@ -202,7 +203,9 @@ INSERT IGNORE INTO Organisme (IdOrganisme, LibelleCourt) VALUES ('CRAEL', 'Chamb
 
 INSERT INTO Prestation (CodeOrganisme, CodeTypePrestation, LibellePrestation, DateDebut) VALUES
     ('CRAEL', 'COBO', 'Cotisation bovine', '2004-01-01'), ('CRAEL', 'COBO', 'Identification bovine', '2004-01-01'),
-    ('CRAEL', 'COOC', 'Cotisation ovine - caprine', '2004-01-01'), ('ALSVO', 'COVO', 'Cotisation volailles', '2004-01-01');
+    ('CRAEL', 'COOC', 'Cotisation ovine - caprine', '2004-01-01'), ('ALSVO', 'COVO', 'Cotisation volailles', '2004-01-01'),
+    ('EDE67', 'COBO', 'Cotisation bovine', '2004-01-01'), ('EDE67', 'COOC', 'Cotisation ovine - caprine', '2004-01-01'), ('EDE67', 'COVO', 'Cotisation volailles', '2004-01-01'),
+    ('GDS68', 'COBO', 'C.V.O bovine', '2004-01-01');
 
 INSERT INTO TarifArticle (CodeOrganisme, LibelleReference, PrixHT, DateDebut, Actif) VALUES
     ('CRAEL', 'Forfait élevage', 25.00, '2004-01-01', 1), ('CRAEL', 'Par bovin', 1.20, '2004-01-01', 1),
@@ -221,8 +224,8 @@ INSERT INTO Cotisation (IdTypeCotisation) VALUES (2);
 -- Compta: an ATM bovine CVO fee type billed by GDS68, and three of its fees whose CVO is unpaid
 -- (one turned into a title), to transfer to the ATM.
 USE lordaren;
-INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, CodeOrganismePrestation, Libelle) VALUES
-    (900, YEAR(CURDATE()), 'ATMRU', 'BO', 'GDS68', 'CVO bovine ATM');
+INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, CodeOrganismePrestation, Libelle, CodePrestation) VALUES
+    (900, YEAR(CURDATE()), 'ATMRU', 'BO', 'GDS68', 'CVO bovine ATM', 8);
 INSERT INTO BilanCvoCotisation (IdTypeCotisation, CodeOrganisme, NumeroOrdre, NumeroTiers, Destinataire, Commune, HasTitre, CvoUbe, CvoHT, CvoTVA) VALUES
     (900, 'GDS68', 101, 'FR68001001', 'GAEC DU HAUT RHIN', 'MULHOUSE', 0, 10.00, 40.00, 8.00),
     (900, 'GDS68', 102, 'FR68002002', 'EARL DES PRES', 'COLMAR', 1, 5.00, 20.00, 4.00),
@@ -273,8 +276,8 @@ INSERT INTO TarifArticle (IdTarifArticle, CodeOrganisme, LibelleReference, PrixH
     (101, 'EDE67', 'Cotisation IPG par bovin', 1.50, '2020-01-01'), (102, 'EDE67', 'C.V.O par UBE bovin', 0.90, '2020-01-01'),
     (103, 'EDE67', 'Boucle de naissance', 0.25, '2020-01-01'), (104, 'EDE67', 'Mouvement notifié sur papier', 0.40, '2020-01-01'),
     (105, 'EDE67', 'Forfait notification électronique', 12.00, '2020-01-01');
-INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection, DateRechercheActifOC) VALUES
-    (101, 2026, 'EDE67', 'BO', 'Cotisation IPG bovins', 'LB', 'AL', '2025-12-31');
+INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeOrganismePrestation, CodePrestation, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection, DateRechercheActifOC) VALUES
+    (101, 2026, 'EDE67', 'EDE67', 5, 'BO', 'Cotisation IPG bovins', 'LB', 'AL', '2025-12-31');
 INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle, Facultatif) VALUES
     (101, 'LB', 101, 0), (101, 'CVOB', 102, 0), (101, 'BNAI', 103, 0), (101, 'SMVT', 104, 0), (101, 'FIEL', 105, 1);
 
@@ -375,9 +378,9 @@ INSERT INTO CvoListeVolaille (NumeroTiers, CodeTypeVolaille, DateMiseEnPlace, Qu
 INSERT INTO TarifArticle (IdTarifArticle, CodeOrganisme, LibelleReference, PrixHT, DateDebut) VALUES
     (106, 'EDE67', 'C.V.O par UBE ovin ou caprin', 0.90, '2020-01-01'), (107, 'EDE67', 'Forfait C.V.O ovins caprins', 10.00, '2020-01-01'),
     (108, 'EDE67', 'C.V.O volailles', 5.00, '2020-01-01'), (109, 'EDE67', 'Caisse coup dur volailles (par 1000)', 2.00, '2020-01-01');
-INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection) VALUES
-    (105, 2026, 'EDE67', 'BO', 'Cotisation GDS et boucles bovins', 'SQ', 'AL'), (106, 2026, 'EDE67', 'OC', 'Cotisation ovins caprins', 'LB', 'AL'),
-    (107, 2026, 'EDE67', 'VO', 'Cotisation volailles', 'LB', 'AL');
+INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeOrganismePrestation, CodePrestation, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection) VALUES
+    (105, 2026, 'EDE67', 'EDE67', 5, 'BO', 'Cotisation GDS et boucles bovins', 'SQ', 'AL'), (106, 2026, 'EDE67', 'EDE67', 6, 'OC', 'Cotisation ovins caprins', 'LB', 'AL'),
+    (107, 2026, 'EDE67', 'EDE67', 7, 'VO', 'Cotisation volailles', 'LB', 'AL');
 INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle) VALUES
     (105, 'SQAV', 101), (105, 'REBO', 103), (105, 'BN98', 103), (105, 'BN10', 103), (105, 'BREB', 103), (105, 'BR2C', 103), (105, 'BR2E', 103),
     (105, 'FICP', 105), (105, 'VXCP', 103),

@@ -124,6 +124,7 @@ Public Class ExtractCotisationTests
             Ctl(Of LabeledComboBox)(f, "cmbDepartement").SelectedValue = "67"
             Ctl(Of KryptonButton)(f, "btnExtract").PerformClick()
             Assert.Equal({"FR67012012 "}, Lignes(f))
+            Assert.Equal("67 CPL", Valeur("Lordaren", "SELECT CONCAT(Departement, ' ', CategorieEleveur) FROM Cotisation WHERE NumeroTiers = 'FR67012012'"))
             Ctl(Of KryptonButton)(f, "btnExtract").PerformClick()
             Assert.Equal(1, Lignes(f).Length)
             Ctl(Of TiersSelector)(f, "ctlSaisieCheptel").Controls.OfType(Of TextBox).Single().Text = "FR67012012"

@@ -40,7 +40,7 @@ Namespace Facturation.Objets
             "NombreBouclesR2Conv", "NombreBouclesR2Hdx", "NombreBouclesR2Fdx", "AvecFactBouclesNaissanceBovins",
             "AvecFactBouclesN98", "AvecFactBouclesN10", "AvecFactBouclesR2", "AvecFactBouclesR2Conv",
             "AvecFactBouclesR2Elec", "IdBordereauTransDetteAtm", "MontantCvoRetireHT", "AvecFactMouvements",
-            "AvecRemiseNotifElectronique"}
+            "AvecRemiseNotifElectronique", "Departement", "CategorieEleveur"}
 
         ''' <summary>UBE of one animal: sheep or goat reproducer, fattened sheep or goat.</summary>
         Public Const UbeReproducteurOC As Decimal = 0.15D
@@ -1133,8 +1133,8 @@ Namespace Facturation.Objets
                 Dim idBordereau As Integer = CInt(t.Rows(0)(0))
                 w.ExecuteNonQuery(CommandType.Text,
                     "INSERT INTO BilanCvoCotisation (IdTypeCotisation, CodeOrganisme, NumeroOrdre, NumeroTiers, Destinataire, Commune, HasTitre, CvoUbe, CvoHT, CvoTVA, IdBordereauTransDetteAtm) " &
-                    "VALUES (@Type, @Org, @Id, @Tiers, @Dest, @Commune, @Titre, @Ube, @HT, @TVA, @Bordereau)",
-                    New SqlParameter("@Type", IdTypeCotisation), New SqlParameter("@Org", CodeOrganisme), New SqlParameter("@Id", IdCotisation),
+                    "VALUES (@Type, @Org, @Numero, @Tiers, @Dest, @Commune, @Titre, @Ube, @HT, @TVA, @Bordereau)",
+                    New SqlParameter("@Type", IdTypeCotisation), New SqlParameter("@Org", CodeOrganisme), New SqlParameter("@Numero", Facture.NumeroOrdre),
                     New SqlParameter("@Tiers", IdentifiantTiers), New SqlParameter("@Dest", If(FactureDestinataire1, "")), New SqlParameter("@Commune", If(FactureCommune, "")),
                     New SqlParameter("@Titre", Facture IsNot Nothing AndAlso Facture.HasTitre), New SqlParameter("@Ube", cvo.Sum(Function(a) a.Quantite)),
                     New SqlParameter("@HT", cvo.Sum(Function(a) a.ReelHT)), New SqlParameter("@TVA", cvo.Sum(Function(a) a.ReelTva)), New SqlParameter("@Bordereau", idBordereau))
@@ -1701,6 +1701,12 @@ Namespace Facturation.Objets
                 c.FacturePays = adr.Pays
             End If
             c.NombreBovins = NombreBovinsPresents(cheptel.NumeroCheptel, dateRecherche)
+            ' The herd's department (from its number) and dairy category (HCP when it has none), as the extraction selects them.
+            c.SetValeur("Departement", CInt(cheptel.NumeroCheptel.Substring(2, 2)))
+            Using w = Lordaren.Data.NewEdeDataWorker.NewInstance
+                c.SetValeur("CategorieEleveur", w.GetDataTable(Nothing, CommandType.Text, "SELECT COALESCE((SELECT Categorie FROM CategorieCheptel WHERE NumCheptel = @Num), 'HCP')",
+                                                               New SqlParameter("@Num", cheptel.NumeroCheptel)).Rows(0)(0))
+            End Using
             c._Articles = New CotisationArticleCollection
             For Each a As TypeCotisationArticle In type.Articles
                 c._Articles.Add(a.ModeDecompte.ValRef, New CotisationArticle With {.Parent = c, .CodeModeDecompte = a.ModeDecompte.ValRef, .Libelle = a.ModeDecompte.LibRef,

@@ -92,11 +92,12 @@ Namespace Facturation.Process.Extractions
             Return result
         End Function
 
-        ''' <summary>The fee's invoice, for the holder of the fee's number (added to the holders when unknown).</summary>
+        ''' <summary>The fee's invoice, for the holder of the fee's number (added to the holders with the fee's billing address when unknown).</summary>
         Private Sub Facturer(cot As Cotisation, type As TypeCotisation)
             Dim w As SqlDataWorker = _Worker
-                w.ExecuteNonQuery(CommandType.Text, "INSERT IGNORE INTO Tiers (NumeroTiers, TypeTiers, Denomination) VALUES (@Num, @Type, @Nom)",
-                                  New SqlParameter("@Num", cot.IdentifiantTiers), New SqlParameter("@Type", CInt(TypeTiersEnum.Cheptel)), New SqlParameter("@Nom", If(cot.FactureDestinataire1, cot.IdentifiantTiers)))
+                w.ExecuteNonQuery(CommandType.Text, "INSERT IGNORE INTO Tiers (NumeroTiers, TypeTiers, Denomination, Adresse, CodePostal, Commune) VALUES (@Num, @Type, @Nom, @Voie, @CodePostal, @Commune)",
+                                  New SqlParameter("@Num", cot.IdentifiantTiers), New SqlParameter("@Type", CInt(TypeTiersEnum.Cheptel)), New SqlParameter("@Nom", If(cot.FactureDestinataire1, cot.IdentifiantTiers)),
+                                  New SqlParameter("@Voie", cot.FactureAdresseVoie), New SqlParameter("@CodePostal", cot.FactureCodePostal), New SqlParameter("@Commune", cot.FactureCommune))
                 w.ExecuteNonQuery(CommandType.Text,
                     "INSERT INTO Facture (IdTiers, IdOrganisme, TypeFacture, NumeroOrdre, Annee, TypePrestation, Statut, MontantTotal, IdCotisation) " &
                     "SELECT t.IdTiers, @Org, 'COT', (SELECT COALESCE(MAX(NumeroOrdre), 0) + 1 FROM Facture WHERE IdOrganisme = @Org), @Annee, @Prestation, 'Emise', @Total, @Id " &

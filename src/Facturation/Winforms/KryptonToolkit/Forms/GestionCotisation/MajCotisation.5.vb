@@ -471,7 +471,13 @@ Partial Public NotInheritable Class MajCotisation
     Private Sub Ck_Annule_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ck_Annule.CheckedChanged
         ' MajAffiche_Annulation does not set Ck_Annule.Checked, so this handler does not trigger
         ' itself again.
+        Dim change As Boolean = _Cotisation.FactureAnnule <> Ck_Annule.Checked
         _Cotisation.FactureAnnule = Ck_Annule.Checked
+        ' A change of the box records when and by whom the fee was cancelled (cleared when the cancellation is removed).
+        If change Then
+            _Cotisation.DateAnnulation = If(Ck_Annule.Checked, Date.Today, Date.MinValue)
+            _Cotisation.UtilisateurAnnulation = If(Ck_Annule.Checked, Services.GetRequiredService(Of GestIpgRuntimeSettings).User.Nom, Nothing)
+        End If
         MajAffiche_Annulation()
         If Ck_Annule.Checked Then txtMotifAnnulation.Focus()
     End Sub
