@@ -73,6 +73,7 @@ Public Class StockDocCircTests
             Assert.Equal("892", Ctl(Of Label)(f, "lblNbStockDocRestant").Text.Replace(" ", ""))
 
             ' Filtered by herd, then unfiltered.
+            grille.CurrentCell = grille.Rows(2).Cells(1)
             Ctl(Of TiersSelector)(f, "ctlTiersFilter").NumeroTiers = New NumeroTiers("FR68001001", Core.Entities.TypeTiersEnum.Cheptel)
             Ctl(Of Button)(f, "btnFilterExploitation").PerformClick()
             Assert.Equal(1, grille.Rows.Count)

@@ -78,6 +78,7 @@ Public Class SuiviImpayeTiersTests
             Assert.Equal({"FR67001001", "FR67002002"}, Cheptels(f))
             Dim noms = {"ckBovins", "ckOvins", "ckCaprins", "ckPorcins", "ckVolaille", "ckFlagPasseport"}
             Assert.Equal(noms.Select(Function(n) n & " 35x18 True"), CasesImage(f, noms))
+            Ctl(Of DataGridView)(f, "dGrid_Impayes").CurrentCell = Ctl(Of DataGridView)(f, "dGrid_Impayes").Rows(1).Cells("colCheptel")
             Ctl(Of CheckBox)(f, "ckOvins").Checked = True
             Assert.Equal({"FR67002002"}, Cheptels(f))
             Ctl(Of CheckBox)(f, "ckOvins").Checked = False

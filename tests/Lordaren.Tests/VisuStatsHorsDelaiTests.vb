@@ -35,6 +35,7 @@ Public Class VisuStatsHorsDelaiTests
             Ctl(Of RadioButton)(f, "ckSorties").Checked = True
             Ctl(Of Button)(f, "Btn_Rechercher").PerformClick()
             Assert.Equal({"FR0700100102", "FR0700100103"}, Bovins(f))
+            grid.CurrentCell = grid.Rows(1).Cells("NumeroBovin")
             Ctl(Of LabeledComboBox)(f, "cmbTypeMvtSorties").SelectedValue = "M"
             Ctl(Of Button)(f, "Btn_Rechercher").PerformClick()
             Assert.Equal({"FR0700100102"}, Bovins(f))

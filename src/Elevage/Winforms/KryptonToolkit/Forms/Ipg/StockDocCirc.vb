@@ -362,6 +362,7 @@ Public NotInheritable Class StockDocCirc
         Dim TiersSelectionne As Tiers = Me.ctlTiersFilter.Tiers
         ' Without a filter the full list is bound and the filtered collection is emptied, so
         ' nothing stale from an earlier filter remains.
+        Me.dBindInventaire.Position = 0
         If TiersSelectionne Is Nothing Then
             Me.dBindInventaire.DataSource = Me._MvtInventaire
             Me._MvtInventaireFiltre = InventaireDocCircCollection.NewInstance

@@ -165,6 +165,7 @@ Public NotInheritable Class ImportationCalculUbe
                 _DonneesGeremie.SelectAll()
                 ' Every row starts selected, so the integration button is enabled as soon as data
                 ' is shown and a sheet name is typed.
+                dBind_DonneesUbeGeremie.Position = 0
                 dBind_DonneesUbeGeremie.DataSource = _DonneesGeremie
 
             End If

@@ -214,6 +214,7 @@ Partial Public NotInheritable Class VisuStatsHorsDelai
             UserMessage.MessageInformation("Pas de mouvements trouvés !", "Aucun mouvement  n'a été trouvé pour cette recherche.")
 
         Else
+            dBindMvts.Position = 0
             dBindMvts.DataSource = _Mouvements
             ' Only the rows changed, not the columns, so the metadata is not reset.
             Me.dBindMvts.ResetBindings(False)

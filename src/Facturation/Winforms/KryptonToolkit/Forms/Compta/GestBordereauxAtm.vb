@@ -57,6 +57,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.Compta
             ucMajBordereauAtm.Reset()
             ucMajBordereauAtm.CodeAnnee = If(ctlAnnee.Annee Is Nothing, String.Empty, ctlAnnee.Annee.Notation2Chiffres)
             ucMajBordereauAtm.CodeOrganisme = If(org Is Nothing, String.Empty, org.IdOrganisme)
+            dBindBordereaux.Position = 0
             If org Is Nothing OrElse ctlAnnee.Annee Is Nothing Then
                 dBindBordereaux.DataSource = GetType(BordereauAtm)
             Else
@@ -72,6 +73,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.Compta
 
         Private Sub ucMajBordereauAtm_BordereauAtmUpdated(sender As Object, e As BordereauAtmUpdatedEventArgs) Handles ucMajBordereauAtm.BordereauAtmUpdated
             Dim org As Organisme = cmbOrganisme.GiveSelectedModel(Of Organisme)()
+            dBindBordereaux.Position = 0
             If org IsNot Nothing AndAlso ctlAnnee.Annee IsNot Nothing Then dBindBordereaux.DataSource = BordereauAtmCollection.Load(ctlAnnee.Annee, org)
         End Sub
 

@@ -59,6 +59,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.Compta
             ucMajBordereauTransDetteAtm.Reset()
             ucMajBordereauTransDetteAtm.CodeAnnee = If(ctlAnnee.Annee Is Nothing, String.Empty, ctlAnnee.Annee.Notation2Chiffres)
             ucMajBordereauTransDetteAtm.CodeOrganisme = If(org Is Nothing, String.Empty, org.IdOrganisme)
+            dBindBordereaux.Position = 0
             If org Is Nothing OrElse ctlAnnee.Annee Is Nothing Then
                 dBindBordereaux.DataSource = GetType(BordereauTransDetteAtm)
             Else
@@ -74,6 +75,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.Compta
 
         Private Sub ucMajBordereauTransDetteAtm_BordereauTransDetteAtmUpdated(sender As Object, e As BordereauTransDetteAtmUpdatedEventArgs) Handles ucMajBordereauTransDetteAtm.BordereauTransDetteAtmUpdated
             Dim org As Organisme = cmbOrganisme.GiveSelectedModel(Of Organisme)()
+            dBindBordereaux.Position = 0
             If org IsNot Nothing AndAlso ctlAnnee.Annee IsNot Nothing Then dBindBordereaux.DataSource = BordereauTransDetteAtmCollection.Load(ctlAnnee.Annee, org)
         End Sub
 

@@ -470,6 +470,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
                 _ImpayesFiltre = SuiviImpayeCollection.NewInstance(listeImpayes)
                 ' From here on, select all/none and printing act only on rows that pass the
                 ' filters.
+                dBindImpayes.Position = 0
                 dBindImpayes.DataSource = _ImpayesFiltre
 
                 Call CompteElements()

@@ -337,6 +337,7 @@ Public NotInheritable Class ExtractCotisation
                     ' Removing an item from this list is kept apart from deleting it.
                     ' Btn_Supprimer_Click calls Delete and SaveToDatabase itself before RemoveAt.
                     _CotExtraites.DeleteOnListRemove = False
+                    dBindCotisations.Position = 0
                     dBindCotisations.DataSource = _CotExtraites
                 End If
                 CompteElements()

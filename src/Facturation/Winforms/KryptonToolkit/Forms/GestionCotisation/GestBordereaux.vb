@@ -117,6 +117,7 @@ Public NotInheritable Class GestBordereaux
         Me._Bordereaux.Fill(True, False, vBordereaux.OrderByDescending(Function(b) b.NumeroOrdre), False)
       End If
 
+      Me.dBindBordereaux.Position = 0
       Me.dBindBordereaux.DataSource = Me._Bordereaux
 
       Me.InitBordereaux()

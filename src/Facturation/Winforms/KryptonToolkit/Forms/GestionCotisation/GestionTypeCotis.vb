@@ -295,6 +295,7 @@ Public NotInheritable Class GestionTypeCotis
         If _TypeCotisations Is Nothing Then
             dBindTypeCotisations.DataSource = GetType(TypeCotisation)
         Else
+            dBindTypeCotisations.Position = 0
             dBindTypeCotisations.DataSource = _TypeCotisations
         End If
 
