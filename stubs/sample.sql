@@ -277,7 +277,7 @@ INSERT INTO TarifArticle (IdTarifArticle, CodeOrganisme, LibelleReference, PrixH
     (103, 'EDE67', 'Boucle de naissance', 0.25, '2020-01-01'), (104, 'EDE67', 'Mouvement notifié sur papier', 0.40, '2020-01-01'),
     (105, 'EDE67', 'Forfait notification électronique', 12.00, '2020-01-01');
 INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeOrganismePrestation, CodePrestation, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection, DateRechercheActifOC) VALUES
-    (101, 2026, 'EDE67', 'EDE67', 5, 'BO', 'Cotisation IPG bovins', 'LB', 'AL', '2025-12-31');
+    (101, 2026, 'EDE67', 'EDE67', 5, 'BO', 'Cotisation IPG bovins', 'LB', '67', '2025-12-31');
 INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle, Facultatif) VALUES
     (101, 'LB', 101, 0), (101, 'CVOB', 102, 0), (101, 'BNAI', 103, 0), (101, 'SMVT', 104, 0), (101, 'FIEL', 105, 1);
 
@@ -379,8 +379,8 @@ INSERT INTO TarifArticle (IdTarifArticle, CodeOrganisme, LibelleReference, PrixH
     (106, 'EDE67', 'C.V.O par UBE ovin ou caprin', 0.90, '2020-01-01'), (107, 'EDE67', 'Forfait C.V.O ovins caprins', 10.00, '2020-01-01'),
     (108, 'EDE67', 'C.V.O volailles', 5.00, '2020-01-01'), (109, 'EDE67', 'Caisse coup dur volailles (par 1000)', 2.00, '2020-01-01');
 INSERT INTO TypeCotisation (IdTypeCotisation, Annee, CodeOrganisme, CodeOrganismePrestation, CodePrestation, CodeEspece, Libelle, CodeModeSelection, CodeDepartementSelection) VALUES
-    (105, 2026, 'EDE67', 'EDE67', 5, 'BO', 'Cotisation GDS et boucles bovins', 'SQ', 'AL'), (106, 2026, 'EDE67', 'EDE67', 6, 'OC', 'Cotisation ovins caprins', 'LB', 'AL'),
-    (107, 2026, 'EDE67', 'EDE67', 7, 'VO', 'Cotisation volailles', 'LB', 'AL');
+    (105, 2026, 'EDE67', 'EDE67', 5, 'BO', 'Cotisation GDS et boucles bovins', 'SQ', '67'), (106, 2026, 'EDE67', 'EDE67', 6, 'OC', 'Cotisation ovins caprins', 'LB', '67'),
+    (107, 2026, 'EDE67', 'EDE67', 7, 'VO', 'Cotisation volailles', 'LB', '67');
 INSERT INTO TypeCotisationArticle (IdTypeCotisation, CodeModeDecompte, CodeTarifArticle) VALUES
     (105, 'SQAV', 101), (105, 'REBO', 103), (105, 'BN98', 103), (105, 'BN10', 103), (105, 'BREB', 103), (105, 'BR2C', 103), (105, 'BR2E', 103),
     (105, 'FICP', 105), (105, 'VXCP', 103),
@@ -428,3 +428,5 @@ UPDATE Cotisation SET AvecAbonnementNotifElectronique = 1 WHERE IdCotisation IN 
 UPDATE Cotisation SET AvecCvoBovins = 1, UbeVache = 12 WHERE IdCotisation = 102;
 UPDATE CotisationArticle SET AFacturer = 0 WHERE IdCotisation = 102 AND CodeModeDecompte = 'FIEL';
 UPDATE Facture SET MontantTotal = 57.96 WHERE IdCotisation = 102;
+-- Each fee carries its herd's department, as the extraction writes it (the sample herds have no dairy category: HCP).
+UPDATE Cotisation SET Departement = CAST(SUBSTRING(NumeroTiers, 3, 2) AS SIGNED) WHERE NumeroTiers LIKE 'FR__%';

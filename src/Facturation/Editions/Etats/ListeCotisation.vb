@@ -25,13 +25,13 @@ Namespace Facturation.Editions.Etats
         ''' <summary>The columns and lines of <paramref name="factures"/> shared by the fee lists.</summary>
         Friend Shared Sub AjouterFactures(etat As EtatListe, factures As FactureCollection)
             etat.AjouterColonne("N° Fact.", 70)
-            etat.AjouterColonne("N° tiers", 110)
-            etat.AjouterColonne("Nom", 130)
+            etat.AjouterColonne("N° tiers", 100)
+            etat.AjouterColonne("Nom", 150)
             etat.AjouterColonne("Commune", 95)
             etat.AjouterColonne("Montant", 90, True)
             etat.AjouterColonne("Payé", 90, True)
             etat.AjouterColonne("Reste", 90, True)
-            etat.AjouterColonne("Titre", 80)
+            etat.AjouterColonne("Titre", 70)
             For Each f As Facture In factures
                 etat.Lignes.Add({f.LibelleNumeroOrdre, f.NumeroTiers, f.NomTiers, f.CommuneTiers, f.MontantTotal.ToString("N2"), f.TotalPaye.ToString("N2"),
                                  f.RestePayer.ToString("N2"), If(f.Annule, "Annulée", f.LibelleNumeroTitre)})
