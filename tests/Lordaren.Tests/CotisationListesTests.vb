@@ -155,6 +155,7 @@ Public Class CotisationListesTests
     <Fact>
     Public Sub CotisationPrintListe_PrintsTheBilledFeesOfTheDepartment()
         Cotisations()
+        Sql("Lordaren", "UPDATE Facture SET MontantTotal = 1234.5 WHERE IdFacture = 61; UPDATE Facture SET MontantTotal = 12345.6 WHERE IdFacture = 62")
         Dim msgs = Messages()
         Dim avant As String() = BordereauAtmTests.PdfAvant()
         Using f = Ecran(Of CotisationPrintListe)("CotisationPrintListe")
@@ -163,27 +164,14 @@ Public Class CotisationListesTests
             Assert.Equal("Cotisation bovine - Liste complète des cotisations facturées", Ctl(Of Label)(f, "lblTypeImpression").Text)
             Cliquer(f, "Btn_Print")
         End Using
-        Dim texte As String = BordereauAtmTests.PdfImprime(avant, "Liste des cotisations factur")
+        Dim texte As String = BordereauAtmTests.PdfImprime(avant, "Liste des cotisations factur").Replace(ChrW(&HA0), " ").Replace(ChrW(&H202F), " ")
         Assert.Contains("GAEC A", texte)
         Assert.Contains("EARL B", texte)
         Assert.DoesNotContain("FERME C", texte)
-        Assert.Contains("110,40", texte.Replace(".", ","))
-        Assert.Empty(msgs)
-    End Sub
-
-    <Fact>
-    Public Sub CotisationPrintListe_PrintsAmountsOfThousandsAndTheHeadingsWhole()
-        Cotisations()
-        Sql("Lordaren", "UPDATE Facture SET MontantTotal = 1234.5 WHERE IdFacture = 61; UPDATE Facture SET MontantTotal = 12345.6 WHERE IdFacture = 62")
-        Dim avant As String() = BordereauAtmTests.PdfAvant()
-        Using f = Ecran(Of CotisationPrintListe)("CotisationPrintListe")
-            Ctl(Of DepartementSelector)(f, "ctlDepartement").SelectedValue = 68
-            Ctl(Of PrinterSelector)(f, "ctlPrinter").SelectedValue = "PDF"
-            Cliquer(f, "Btn_Print")
-        End Using
-        Dim texte As String = BordereauAtmTests.PdfImprime(avant, "Liste des cotisations factur").Replace(ChrW(&HA0), " ").Replace(ChrW(&H202F), " ")
+        ' Amounts of thousands and the headings print whole.
         Dim attendus As String() = {"Montant", "Payé", "Reste", "1 234,50", "12 345,60", "13 580,10", "13 532,10"}
         Assert.Equal(attendus, attendus.Where(Function(t) texte.Contains(t)))
+        Assert.Empty(msgs)
     End Sub
 
     <Fact>
