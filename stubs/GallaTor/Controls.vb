@@ -953,6 +953,47 @@ Namespace GallaTor.Winforms.KryptonToolkit.Controls
             Lier()
         End Sub
 
+        Private _AjustementPrevu As Boolean
+
+        ''' <summary>
+        ''' Sizes the columns to their cells whenever the rows change, when the grid asks AllCells (Mono's grid leaves
+        ''' such a column at its minimum width): each visible column takes its widest formatted cell or its heading.
+        ''' </summary>
+        Protected Overrides Sub OnRowsAdded(e As DataGridViewRowsAddedEventArgs)
+            MyBase.OnRowsAdded(e)
+            PrevoirAjustement()
+        End Sub
+
+        Protected Overrides Sub OnRowsRemoved(e As DataGridViewRowsRemovedEventArgs)
+            MyBase.OnRowsRemoved(e)
+            PrevoirAjustement()
+        End Sub
+
+        Protected Overrides Sub OnHandleCreated(e As EventArgs)
+            MyBase.OnHandleCreated(e)
+            PrevoirAjustement()
+        End Sub
+
+        ''' <summary>Sizes the columns once the rows being added or removed are all there.</summary>
+        Private Sub PrevoirAjustement()
+            If AutoSizeColumnsMode <> DataGridViewAutoSizeColumnsMode.AllCells OrElse _AjustementPrevu OrElse Not IsHandleCreated Then Return
+            _AjustementPrevu = True
+            BeginInvoke(New Action(AddressOf AjusterColonnes))
+        End Sub
+
+        Private Sub AjusterColonnes()
+            _AjustementPrevu = False
+            For Each col As DataGridViewColumn In Columns
+                If Not col.Visible OrElse col.InheritedAutoSizeMode <> DataGridViewAutoSizeColumnMode.AllCells Then Continue For
+                Dim largeur As Integer = TextRenderer.MeasureText(col.HeaderText, If(ColumnHeadersDefaultCellStyle.Font, Font)).Width + 20
+                For Each ligne As DataGridViewRow In Rows
+                    Dim texte = TryCast(ligne.Cells(col.Index).FormattedValue, String)
+                    If texte IsNot Nothing Then largeur = Math.Max(largeur, TextRenderer.MeasureText(texte, If(col.InheritedStyle.Font, Font)).Width + 8)
+                Next
+                col.Width = largeur
+            Next
+        End Sub
+
         ''' <summary>
         ''' Binds the column to its new property, as the .NET grid does: Mono's grid keeps a bound column on
         ''' the property it was first bound to, until the grid is bound again.

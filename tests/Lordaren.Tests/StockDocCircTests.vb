@@ -38,12 +38,20 @@ Public Class StockDocCircTests
         Ctl(Of Control)(f, "txtNbDocuments").Focus()
     End Sub
 
+    ''' <summary>The cells and headings of the grid that their column's width cuts.</summary>
+    Private Shared Function Coupees(grille As DataGridView) As String()
+        Application.DoEvents()
+        Return grille.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).SelectMany(Function(c) grille.Rows.Cast(Of DataGridViewRow).Select(Function(r) TryCast(r.Cells(c.Index).FormattedValue, String)).Append(c.HeaderText).
+            Where(Function(t) t IsNot Nothing AndAlso TextRenderer.MeasureText(t, grille.Font).Width > c.Width)).ToArray()
+    End Function
+
     <Fact>
     Public Sub Movements_AreListedAddedEditedDeletedAndFiltered_WithTheStock()
         Donnees()
         Using f = Ouvrir(Of StockDocCirc)("StockDocCirc")
             Dim grille = Ctl(Of DataGridView)(f, "dGridInventaire")
             Assert.Equal(2, grille.Rows.Count)
+            Assert.Empty(Coupees(grille))
             Assert.Equal("872", Ctl(Of Label)(f, "lblNbStockDocRestant").Text.Replace(" ", ""))
             Assert.Equal((872D / 875D).ToString("N1"), Ctl(Of Label)(f, "lblStockCartons").Text)
             Assert.Equal((872D / 125D).ToString("N1"), Ctl(Of Label)(f, "lblStockRamettes").Text)
@@ -77,6 +85,7 @@ Public Class StockDocCircTests
             Ctl(Of TiersSelector)(f, "ctlTiersFilter").NumeroTiers = New NumeroTiers("FR68001001", Core.Entities.TypeTiersEnum.Cheptel)
             Ctl(Of Button)(f, "btnFilterExploitation").PerformClick()
             Assert.Equal(1, grille.Rows.Count)
+            Assert.Empty(Coupees(grille))
             Ctl(Of Button)(f, "btnFilterRaz").PerformClick()
             Assert.Equal(3, grille.Rows.Count)
 

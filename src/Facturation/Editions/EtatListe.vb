@@ -45,16 +45,18 @@ Namespace Facturation.Editions
             g.PageUnit = GraphicsUnit.Point
             Dim m As Rectangle = e.MarginBounds
             Dim zone As New Rectangle(CInt(m.X * 0.72), CInt(m.Y * 0.72), CInt(m.Width * 0.72), CInt(m.Height * 0.72))
-            Using fTitre As New Font("Arial", 12, FontStyle.Bold), fTexte As New Font("Arial", 7), fGras As New Font("Arial", 7, FontStyle.Bold)
+            ' The fonts are sized in page units (points here): Mono prints a font sized in points 4/3 larger than it measures it.
+            Using fTitre As New Font("Arial", 12, FontStyle.Bold, GraphicsUnit.World), fTexte As New Font("Arial", 7, FontStyle.Regular, GraphicsUnit.World),
+                  fGras As New Font("Arial", 7, FontStyle.Bold, GraphicsUnit.World)
                 Dim y As Single = zone.Top
                 g.DrawString(Titre, fTitre, Brushes.Black, zone.Left, y)
-                y += fTitre.GetHeight(g) + 6
+                y += fTitre.GetHeight(72) + 6
                 For Each ligne As String In Entetes
                     g.DrawString(ligne, fTexte, Brushes.Black, zone.Left, y)
-                    y += fTexte.GetHeight(g)
+                    y += fTexte.GetHeight(72)
                 Next
                 y += 8
-                Dim h As Single = fTexte.GetHeight(g) + 2
+                Dim h As Single = fTexte.GetHeight(72) + 2
                 DessinerLigne(g, Colonnes.Select(Function(c) c.Libelle).ToArray(), fGras, zone.Left, y, zone.Width)
                 y += h
                 g.DrawLine(Pens.Black, zone.Left, y, zone.Right, y)
@@ -74,13 +76,20 @@ Namespace Facturation.Editions
             End Using
         End Function
 
-        ''' <summary>Draws one row; the columns share the width of the page in proportion to their widths.</summary>
+        ''' <summary>
+        ''' Draws one row; the columns share the width of the page in proportion to their widths. Each cell is clipped to its
+        ''' column's width only: Mono's DrawString lays the text's ink at the top of its rectangle and clips it there, accents cut.
+        ''' </summary>
         Private Sub DessinerLigne(g As Graphics, valeurs As String(), police As Font, x As Single, y As Single, largeurPage As Single)
             Dim echelle As Single = largeurPage / Colonnes.Sum(Function(c) c.Largeur)
             For c As Integer = 0 To Math.Min(valeurs.Length, Colonnes.Count) - 1
                 Dim col = Colonnes(c)
-                Dim format As New StringFormat With {.Alignment = If(col.ADroite, StringAlignment.Far, StringAlignment.Near), .Trimming = StringTrimming.None, .FormatFlags = StringFormatFlags.NoWrap}
-                g.DrawString(valeurs(c), police, Brushes.Black, New RectangleF(x, y, col.Largeur * echelle - 4, 2 * police.GetHeight(g)), format)
+                Dim format As New StringFormat With {.Alignment = If(col.ADroite, StringAlignment.Far, StringAlignment.Near), .Trimming = StringTrimming.None, .FormatFlags = StringFormatFlags.NoWrap Or StringFormatFlags.NoClip}
+                Dim cellule As New RectangleF(x, y, col.Largeur * echelle - 4, 2 * police.GetHeight(72))
+                Dim etat As Drawing2D.GraphicsState = g.Save()
+                g.SetClip(New RectangleF(cellule.X, y - cellule.Height, cellule.Width, 3 * cellule.Height))
+                g.DrawString(valeurs(c), police, Brushes.Black, cellule, format)
+                g.Restore(etat)
                 x += col.Largeur * echelle
             Next
         End Sub
