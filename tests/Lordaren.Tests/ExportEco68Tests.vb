@@ -7,10 +7,11 @@ Public Class ExportEco68Tests
     <Fact>
     Public Sub Extract_WritesOneMergedLinePerHerdAndAnimal()
         Dim sortieFuture As String = Date.Today.AddYears(1).ToString("yyyy-MM-dd")
+        ' EARL B closes on 29 February: in a year without one, on the 28th.
         Sql("Ede", "DELETE FROM Presence; DELETE FROM Adhesion; DELETE FROM Bovin; DELETE FROM Cheptel;
             INSERT INTO Cheptel VALUES ('FR68001001', 'GAEC A'), ('FR68002002', 'EARL B'), ('FR68003003', 'EARL C');
             INSERT INTO Adhesion (NumCheptel, DateDebut, DateFin, DateCloture) VALUES
-              ('FR68001001', '2010-01-01', NULL, '2000-01-01'), ('FR68002002', '2010-01-01', NULL, '2000-01-01'),
+              ('FR68001001', '2010-01-01', NULL, '2000-01-01'), ('FR68002002', '2010-01-01', NULL, '2024-02-29'),
               ('FR68003003', '2010-01-01', '2012-12-31', '2000-01-01');
             INSERT INTO Bovin VALUES ('FR6800100101', 'F', '56', '2016-02-10', ' MARGUERITE ', 'FR6800100001', '2018-03-01'),
               ('FR6800100102', 'M', '56', '2017-05-03', NULL, NULL, NULL), ('FR6800200201', 'F', '66', '2018-09-15', NULL, NULL, NULL);

@@ -156,6 +156,7 @@ Public NotInheritable Class ExportEco68
 
         ' This counts distinct keys, and it is the merged total reported at the end.
         Dim nDoublons As Integer = 0
+        Dim nLus As Integer = 0
         For Each col In result
             Dim rec As BovinRecord = BuildRecord(col)
 
@@ -200,7 +201,8 @@ Public NotInheritable Class ExportEco68
                 d.Add(key, rec)
             End If
 
-            ProgressBarSetValue(nDoublons)
+            nLus += 1
+            ProgressBarSetValue(nLus)
 
         Next
 
@@ -229,12 +231,12 @@ Public NotInheritable Class ExportEco68
         ' year's date is returned. With a 31/03 closing, a run on 15/06 gives 31/03 of this year,
         ' and a run on 10/02 gives 31/03 of last year.
         Dim dt As Date = Date.Now
-        Dim dtC As New Date(dt.Year, dtCloture.Month, dtCloture.Day)
+        Dim dtC As New Date(dt.Year, dtCloture.Month, Math.Min(dtCloture.Day, Date.DaysInMonth(dt.Year, dtCloture.Month)))
 
         If dtC <= dt Then
             Return dtC
         Else
-            Return New Date(dt.Year - 1, dtCloture.Month, dtCloture.Day)
+            Return New Date(dt.Year - 1, dtCloture.Month, Math.Min(dtCloture.Day, Date.DaysInMonth(dt.Year - 1, dtCloture.Month)))
         End If
 
     End Function
