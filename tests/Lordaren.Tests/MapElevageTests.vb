@@ -13,10 +13,11 @@ Public Class MapElevageTests
     <Fact>
     Public Sub Herds_AreMarkedAtTheirCoordinates_ListedAndRemoved()
         Sql("Ede", "DELETE FROM Presence; DELETE FROM Adhesion; DELETE FROM Cheptel; DELETE FROM InfoCheptel;
-            INSERT INTO Cheptel VALUES ('FR68001001', 'GAEC A'), ('FR68002002', 'EARL B'), ('FR68003003', 'EARL C');
+            INSERT INTO Cheptel VALUES ('FR68001001', 'GAEC A'), ('FR68002002', 'EARL B'), ('FR68003003', 'EARL C'), ('FR68004004', 'EARL D'), ('FR68005005', 'EARL E');
             INSERT INTO InfoCheptel VALUES ('FR68001001', '68224', 'MULHOUSE', 68, 'Bâtiment', '7.3359', '47.7508'),
               ('FR68002002', '68066', 'COLMAR', 68, 'Entrée', '7.3585', '48.0794'),
-              ('FR68003003', '68066', 'COLMAR', 68, NULL, NULL, NULL);")
+              ('FR68003003', '68066', 'COLMAR', 68, NULL, NULL, NULL),
+              ('FR68004004', '68066', 'COLMAR', 68, 'Pré', '7,3601', '48,0812'), ('FR68005005', '68066', 'COLMAR', 68, 'Cour', NULL, '48.08');")
         Using f = Ouvrir(Of MapElevage)("MapElevage")
             Dim map = Ctl(Of GMapControl)(f, "MapCtl")
             Dim liste = Ctl(Of ListBox)(f, "lboxMarks")
@@ -42,6 +43,12 @@ Public Class MapElevageTests
             Assert.Equal("Non disponible", Ctl(Of LabeledTextBox)(f, "txtLatitude").Text)
             Assert.Equal(2, map.Overlays(0).Markers.Count)
             Assert.False(map.MarkersEnabled)
+            ' Coordinates written with a comma are marked; a herd missing one adds no marker.
+            Chercher(f, "68004")
+            Assert.Equal(48.0812, map.Position.Lat)
+            Chercher(f, "68005")
+            Assert.Equal("Non disponible", Ctl(Of LabeledTextBox)(f, "txtLatitude").Text)
+            Assert.Equal(3, map.Overlays(0).Markers.Count)
 
             Ctl(Of LabeledComboBox)(f, "cmbTypeCarte").SelectedValue = 3
             Assert.Same(GoogleSatelliteMapProvider.Instance, map.MapProvider)

@@ -75,14 +75,16 @@ Public NotInheritable Class MapElevage
             Not String.IsNullOrEmpty(_cheptel.InfoCheptel.CoordoneesLambertReference)) Then
 
             With _cheptel.InfoCheptel
+                ' X and Y are read with either a dot or a comma as decimal separator; if either
+                ' cannot be read, the fields stay reset and no marker is added.
+                If Not Double.TryParse(If(.CoordoneesLambertX, String.Empty).Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture, _lon) OrElse
+                    Not Double.TryParse(If(.CoordoneesLambertY, String.Empty).Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture, _lat) Then
+                    Return
+                End If
+
                 txtPrecision.Text = .CoordoneesLambertReference
                 txtLongitude.Text = .CoordoneesLambertX
                 txtLatitude.Text = .CoordoneesLambertY
-
-                ' X and Y must be invariant-culture numbers; only the reference is checked for
-                ' emptiness, so a bad value throws after the text boxes are already filled.
-                _lon = Double.Parse(.CoordoneesLambertX, CultureInfo.InvariantCulture)
-                _lat = Double.Parse(.CoordoneesLambertY, CultureInfo.InvariantCulture)
             End With
 
             ' PointLatLng takes latitude first; X is used as longitude and Y as latitude.
