@@ -357,6 +357,9 @@ Public NotInheritable Class OpComVersVse
     End Sub
 
     Private Sub dGridFichiers_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dGridFichiers.CellClick
+        If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then
+            Return
+        End If
         Dim colType As String = Me.dGridFichiers.Columns(e.ColumnIndex).Name
 
         ' The row comes from the binding source's current item, which FullRowSelect moves to the
@@ -527,6 +530,9 @@ Public NotInheritable Class OpComVersVse
                         FileOut.Flush()
                     End Using
 
+                Catch ex As UnauthorizedAccessException
+                    UserMessage.MessageException(ex)
+                    Return
                 Catch ex As IO.IOException
                     UserMessage.MessageException(ex)
                     ' On a write error the method returns before archiving and before clearing, so
