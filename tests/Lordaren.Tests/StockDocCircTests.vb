@@ -70,10 +70,13 @@ Public Class StockDocCircTests
             Assert.Equal("FR68002002|D|1|10", Valeur("SELECT CONCAT(NumeroTiers, '|', CodeTypeOperation, '|', ModeRetrait, '|', NombreDocuments) FROM MvtDocCirc WHERE IdMvt > 2"))
             Assert.Equal("862", Ctl(Of Label)(f, "lblNbStockDocRestant").Text.Replace(" ", ""))
 
-            ' Edited: a delivery (received, no herd) of 20 sheets.
+            ' Edited: a delivery (received, no herd) of 20 sheets, once the type was cleared.
             Editer(f, 0)
             Assert.True(Ctl(Of Control)(f, "panMajMvt").Visible)
+            Ctl(Of LabeledComboBox)(f, "cmbTypeOperation").SelectedValue = Nothing
+            Assert.False(Ctl(Of Control)(f, "txtNbDocuments").Visible)
             Ctl(Of LabeledComboBox)(f, "cmbTypeOperation").SelectedValue = "L"
+            Assert.True(Ctl(Of Control)(f, "txtNbDocuments").Visible)
             Assert.False(Ctl(Of Control)(f, "panTiers").Visible)
             Ctl(Of DecimalTextBox)(f, "txtNbDocuments").Value = 20
             Ctl(Of Button)(f, "btnModifier").PerformClick()

@@ -226,6 +226,11 @@ Public NotInheritable Class StockDocCirc
             ' The operation code decides the direction. "A" allows both directions, "D" and "E"
             ' force a withdrawal, and "L" and "R" force an addition. Only "D" and "R" show the
             ' tiers.
+            Me.txtDtOperation.Visible = True
+            Me.radAjouter.Visible = True
+            Me.radRetirer.Visible = True
+            Me.txtNbDocuments.Visible = True
+            Me.txtCommentaire.Visible = True
             Select Case currentMvt.TypeOperation?.ValRef
                 Case Nothing
                     Me.txtDtOperation.Visible = False
