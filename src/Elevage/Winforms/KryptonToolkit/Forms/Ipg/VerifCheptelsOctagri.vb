@@ -245,8 +245,8 @@ Public NotInheritable Class VerifCheptelsOctagri
     Protected Overrides Sub OnCompteElements(e As EventArgs)
         MyBase.OnCompteElements(e)
 
-        ' _Cheptels must be set here, because Count is read without a Nothing check.
-        If _Cheptels.Count = 0 Then
+        ' When _Cheptels is Nothing, the count shown is 0.
+        If _Cheptels Is Nothing OrElse _Cheptels.Count = 0 Then
             StatusSetInfo(FormIcons.Information, "Nb cheptels : {0}", 0)
         Else
             StatusSetInfo(FormIcons.Information, "Nb cheptels : {0}", _Cheptels.Count)
