@@ -561,10 +561,11 @@ Public NotInheritable Class CtlMajBordereauTransDetteAtm
                 Dim dette As New BordereauTransDetteAtmEnvoi(_BordTransDetteAtm, DateTime.Now.Date, settings.User.Nom)
                 dette.SaveToDatabase()
                 ' Reloading makes HasEnvois reflect the new dispatch; ResetBindings refreshes the
-                ' bound fields but does not recompute the button states.
+                ' bound fields and MajCtl the button states.
                 _BordTransDetteAtm.Reload()
                 'Update the dataBinding if necessary
                 dBindBordereauATM.ResetBindings(False)
+                MajCtl()
             End If
         End If
         ParentCursorSetDefaut()
