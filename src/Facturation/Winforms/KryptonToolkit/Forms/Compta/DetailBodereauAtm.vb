@@ -301,11 +301,11 @@ Public NotInheritable Class DetailBodereauAtm
         If _Bord IsNot Nothing AndAlso Not _Bord.HasValidation Then
             Dim elt As BaseBilanCvoElementAtm = DirectCast(Me.dBindElementsDispo.Current, BaseBilanCvoElementAtm)
             If elt IsNot Nothing Then
-                _ElementsSelect.Add(elt)
                 ' EstReverseAtm is tested first, so ReverserAtm is called only for elements not
                 ' yet remitted. The element leaves the available list only if one of the two is
                 ' true.
                 If elt.EstReverseAtm OrElse elt.ReverserAtm(_Bord) Then
+                    _ElementsSelect.Add(elt)
                     Call AddToDirtyElements(elt)
 
                     ' Matches on ObjectId rather than on the reference, to find the entry to
