@@ -349,7 +349,10 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.Compta
             Me.CursorSetHourglass()
 
             Dim cot As BilanCvoCotisation = dBindElementsDispo.Current
-            If cot Is Nothing Then Exit Sub
+            If cot Is Nothing Then
+                Me.CursorSetDefaut()
+                Exit Sub
+            End If
 
             ' The lists change only when MajElement accepts the change. On False both lists stay
             ' as they were.
@@ -396,7 +399,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.Compta
                     ' A removed contribution goes back to the available list only if it fits the
                     ' current filters. Otherwise it leaves both lists and reappears on a later
                     ' load that matches it.
-                    If critere.Contains(cot.Tag.ToString) Then _ElementsDispo.Add(cot)
+                    If ("¤" & critere).Contains("¤" & cot.Tag.ToString & "¤") Then _ElementsDispo.Add(cot)
 
                     For lCpt As Integer = 0 To _ElementsSelect.Count - 1
                         If _ElementsSelect(lCpt).ObjectId = cot.ObjectId Then
@@ -455,7 +458,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.Compta
                 ' RetirerElement.
                 If _Bord.MajElement(_ElementsSelect, ActionTransfertAtm.Retirer) Then
                     For Each cot As BilanCvoCotisation In _ElementsSelect
-                        If critere.Contains(cot.Tag.ToString) Then _ElementsDispo.Add(cot)
+                        If ("¤" & critere).Contains("¤" & cot.Tag.ToString & "¤") Then _ElementsDispo.Add(cot)
                     Next
 
                     ' Focus moves to Enregistrer because the attached list is about to be emptied.
