@@ -254,6 +254,7 @@ Public NotInheritable Class DetailImpayeTiers
                 ' Set before ShowDialog so the form opens read-only.
                 fCotisBase.LectureSeule = True
                 fCotisBase.ShowDialog(InitialFormPosition.Default, Me)
+                TryCast(fCotisBase, IDisposable)?.Dispose()
             ElseIf fact.HasCommande Then
                 'C'est un compte rendu de commande.
                 Dim cmd As Commande = fact.Commande.Copy
@@ -268,6 +269,7 @@ Public NotInheritable Class DetailImpayeTiers
                 End If
                 fCommande.LectureSeule = True
                 fCommande.ShowDialog(InitialFormPosition.Default, Me)
+                TryCast(fCommande, IDisposable)?.Dispose()
             Else
                 'C'est une facture.
                 'Charger la fenêtre des factures en modalité.
