@@ -67,6 +67,10 @@ Public Class SuiviImpayeTiersTests
         Throw New TimeoutException("no PDF printed")
     End Function
 
+    Private Shared Sub Activer(f As Form)
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+    End Sub
+
     <Fact>
     Public Sub IpgFlagPasseport_SearchesFiltersAndPrintsTheTickedHoldersStatement()
         Donnees()
@@ -74,6 +78,8 @@ Public Class SuiviImpayeTiersTests
         Using f = Ouvert("SuiviImpayeTiersIpg")
             Assert.Equal("IPG/CPB - Suivi des impayés pour flag passeports", f.Text)
             Ctl(Of LabeledDateSelector)(f, "txtDtMaxRech").Value = New Date(2026, 6, 30)
+            ' Back from another window, the date chosen stays.
+            Activer(f)
             Ctl(Of Button)(f, "btnRechercher").PerformClick()
             Assert.Equal({"FR67001001", "FR67002002"}, Cheptels(f))
             Dim noms = {"ckBovins", "ckOvins", "ckCaprins", "ckPorcins", "ckVolaille", "ckFlagPasseport"}
@@ -123,7 +129,9 @@ Public Class SuiviImpayeTiersTests
         Dim msgs = Messages()
         Using f = Ouvert("SuiviImpayeTiersCL")
             Assert.Equal("Contrôle laitier - Suivi des impayés", f.Text)
-            Assert.StartsWith("ATTENTION !|A partir du 01/01/2019", msgs.First())
+            ' Shown once, not again each time the window comes back to the front.
+            Activer(f)
+            Assert.StartsWith("ATTENTION !|A partir du 01/01/2019", msgs.Single())
             Ctl(Of LabeledDecimalTextBox)(f, "txtNbMoisRech").Value = 4
             Ctl(Of Button)(f, "btnRechercher").PerformClick()
             ' Holder 2 has no CL agent; holder 1's invoice of today is too recent; the CL invoices of 2025, cancelled and paid ones are left out.

@@ -35,6 +35,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
         ''' </summary>
         Private ReadOnly _FMajLoader As BaseMajFormLoader
         Private _Mode As ModeSuiviImpayeTiers
+        Private _PremiereActivation As Boolean = True
 
 #End Region 'Attributes
 
@@ -72,7 +73,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
 
         ''' <summary>
         ''' Runs on every activation, not just the first one. The mode's labels and visibility are
-        ''' reapplied each time, and in CL mode the warning is shown again.
+        ''' reapplied each time; the CL warning and the IPG default date apply on the first one only.
         ''' </summary>
         Private Sub SuiviImpayeTiers_Activated(sender As Object, e As EventArgs) Handles Me.Activated
             btnRechercher.Focus()
@@ -104,7 +105,8 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
 
                     txtNbMoisRech.Visible = True
 
-                    If Date.Now.Year >= 2019 Then
+                    If _PremiereActivation AndAlso Date.Now.Year >= 2019 Then
+                        _PremiereActivation = False
                         UserMessage.MessageWarning(
                             "ATTENTION !",
                             "A partir du 01/01/2019, les factures du contrôle laitier ne sont plus gérées pour cet outil." & Environment.NewLine &
@@ -139,7 +141,7 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
                     colNomAgentCL.Visible = False
 
                     txtDtMaxRech.Visible = True
-                    txtDtMaxRech.Value = premierJanvier.PremierJanvier
+                    If _PremiereActivation Then txtDtMaxRech.Value = premierJanvier.PremierJanvier
 
                     txtNbMoisRech.Visible = False
 
@@ -152,6 +154,8 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.CompteTiers
             ' The print button autosizes to its mode text, so it is moved to sit 6 px left of
             ' Fermer on the same row.
             btnPrintListeFactImpaye.Location = New Point(btnFermer.Location.X - btnPrintListeFactImpaye.Size.Width - 6, btnFermer.Location.Y)
+
+            _PremiereActivation = False
         End Sub
 
         ''' <summary>
