@@ -120,21 +120,22 @@ Partial Public NotInheritable Class ExtrListBouclesBovElec
 
         ' Suivre l'impression de chaque enregistrement
         AddHandler _UIWorker.Publipostage.RecordPrinted, AddressOf HandleRecordPrinted
+        Try
+            ' Only ticked rows go to the worker. HandleRecordPrinted unticks each printed record, so
+            ' afterwards the count shows only what was not printed.
+            For Each BoucleElec In _Resultats
+                If BoucleElec.Selected Then _UIWorker.Ajouter(BoucleElec)
+            Next
 
-        ' Only ticked rows go to the worker. HandleRecordPrinted unticks each printed record, so
-        ' afterwards the count shows only what was not printed.
-        For Each BoucleElec In _Resultats
-            If BoucleElec.Selected Then _UIWorker.Ajouter(BoucleElec)
-        Next
-
-        ' Lancer le publipostage
-        _UIWorker.Publipostage.Print(False)
-
-        ' Supprimer les connections � la fin de l'impression de la liasse
-        DisconnectBaseFormEvents(_UIWorker.Publipostage)
-        ' Detach after every print. Otherwise each click adds one more handler, and
-        ' HandleRecordPrinted runs several times per record.
-        RemoveHandler _UIWorker.Publipostage.RecordPrinted, AddressOf HandleRecordPrinted
+            ' Lancer le publipostage
+            _UIWorker.Publipostage.Print(False)
+        Finally
+            ' Supprimer les connections � la fin de l'impression de la liasse
+            DisconnectBaseFormEvents(_UIWorker.Publipostage)
+            ' Detach after every print. Otherwise each click adds one more handler, and
+            ' HandleRecordPrinted runs several times per record.
+            RemoveHandler _UIWorker.Publipostage.RecordPrinted, AddressOf HandleRecordPrinted
+        End Try
 
         CursorSetDefaut()
         CompteElements()
