@@ -207,8 +207,9 @@ Public NotInheritable Class GestBordereaux
         Me._Bordereaux(idxBordereau).Reload()
         Me.dBindBordereaux.ResetBindings(False)
         Me.CompteElements()
-        Me.CursorSetDefaut()
       End If
+
+      Me.CursorSetDefaut()
     End If
   End Sub
 
