@@ -359,8 +359,10 @@ Partial Public NotInheritable Class MajCotisation
         ' must not be touched.
         If disposing Then
             ' These handlers are detached before the components are disposed.
-            RemoveHandler Me._Cotisation.DataStateChanged, AddressOf _Cotisation_DataStateChanged
-            RemoveHandler Me._Cotisation.PropertyChanged, AddressOf _Cotisation_PropertyChanged
+            If Me._Cotisation IsNot Nothing Then
+                RemoveHandler Me._Cotisation.DataStateChanged, AddressOf _Cotisation_DataStateChanged
+                RemoveHandler Me._Cotisation.PropertyChanged, AddressOf _Cotisation_PropertyChanged
+            End If
 
             components?.Dispose()
         End If
