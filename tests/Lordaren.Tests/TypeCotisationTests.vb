@@ -181,10 +181,15 @@ Public Class TypeCotisationTests
             Assert.Equal({"Type A modifié", "Type B"}, Libelles(f))
             Assert.Equal(3D, CDec(Valeur("Lordaren", "SELECT QuantiteFixe FROM TypeCotisationArticle WHERE IdTypeCotisation = 1")))
 
-            UserMessage.ReponseEnregistree = UserMessageResponse.No
+            UserMessage.ReponseEnregistree = UserMessageResponse.Cancel
             Try
                 OuvrirFiche(f, 0, Sub(d)
                                  Saisir(d, "txtLibelle", "Type A abandonné")
+                                 ' Cancel keeps the window open with its edits.
+                                 Cliquer(d, "btnFermer")
+                                 Assert.True(d.Visible)
+                                 Assert.Equal("Type A abandonné", Ctl(Of LabeledTextBox)(d, "txtLibelle").Text)
+                                 UserMessage.ReponseEnregistree = UserMessageResponse.No
                                  Cliquer(d, "btnFermer")
                              End Sub)
             Finally
@@ -193,7 +198,7 @@ Public Class TypeCotisationTests
             Assert.Equal({"Type A modifié", "Type B"}, Libelles(f))
         End Using
         Assert.Equal("Type A modifié", Valeur("Lordaren", "SELECT Libelle FROM TypeCotisation WHERE IdTypeCotisation = 1"))
-        Assert.Equal(2, msgs.Count)
+        Assert.Equal(3, msgs.Count)
         Assert.StartsWith("Valider les modifications ?|", msgs(0))
     End Sub
 

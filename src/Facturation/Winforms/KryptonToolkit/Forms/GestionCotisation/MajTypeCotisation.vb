@@ -127,11 +127,25 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 
         Private Sub btnFermer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFermer.Click
 
-            ' Only a Yes answer saves. Any other answer reloads the stored state, discarding the
-            ' edits, and the form closes in every case.
-            If CheckSaveState() = UserMessageResponse.Yes Then
+            ' A Yes answer saves, and No reloads the stored state, discarding the edits. Cancel,
+            ' or a save that fails, keeps the form open.
+            Dim reponse As UserMessageResponse = CheckSaveState()
+
+            If reponse = UserMessageResponse.Cancel Then
+
+                Return
+
+            End If
+
+            If reponse = UserMessageResponse.Yes Then
 
                 Save()
+
+                If _TypeCotisation IsNot Nothing AndAlso _TypeCotisation.IsDirty Then
+
+                    Return
+
+                End If
 
             Else
 
@@ -776,9 +790,10 @@ Namespace Facturation.Winforms.KryptonToolkit.Forms.GestionCotisation
 
                 CursorSetHourglass()
 
-                ' The article row being edited is committed before the parent, so pending grid
-                ' input is part of the save.
+                ' The article and coup dur rows being edited are committed before the parent, so
+                ' pending grid input is part of the save.
                 dBindTypeCotisArticle.EndEdit()
+                dBindDetailsCoupDurVolailles.EndEdit()
                 dBindTypeCotisation.EndEdit()
 
                 ' If the save fails, the edits stay in the form, the mode is unchanged and no
