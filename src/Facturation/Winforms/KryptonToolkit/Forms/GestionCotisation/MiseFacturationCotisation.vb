@@ -268,6 +268,7 @@ Public NotInheritable Class MiseFacturationCotisation
         ResetAllStatusInfo()
         ' The grid is refreshed after the rows are reloaded.
         dBindFactures.ResetBindings(False)
+        CompteElements()
     End Sub
 
     Protected Overrides Sub BeginExecQueryAction(ByVal e As BeginExecQueryEventArgs)
