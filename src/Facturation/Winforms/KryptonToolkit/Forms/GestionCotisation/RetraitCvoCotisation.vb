@@ -99,6 +99,10 @@ Public NotInheritable Class RetraitCvoCotisation
 
   Private Sub dGridFactures_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles dGridFactures.CellFormatting
     ' Rows with no bound item keep their default formatting.
+    If e.RowIndex < 0 Then
+      Exit Sub
+    End If
+
     Dim Item As Objets.Cotisation = DirectCast(Me.dGridFactures.Rows(e.RowIndex).DataBoundItem, Objets.Cotisation)
 
     If Item Is Nothing Then
@@ -256,7 +260,7 @@ Public NotInheritable Class RetraitCvoCotisation
   ' Remise à zéro de l'affichage.
   Private Sub ResetDataSource()
     Me._Cotisations = Nothing
-    Me.dBindCotisations.DataSource = GetType(Lordaren.Facturation.Objets.Facture)
+    Me.dBindCotisations.DataSource = GetType(Lordaren.Facturation.Objets.Cotisation)
     Me.CompteElements()
   End Sub
 
