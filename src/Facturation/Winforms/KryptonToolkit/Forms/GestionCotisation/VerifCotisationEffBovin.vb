@@ -237,11 +237,9 @@ Public NotInheritable Class VerifCotisationEffBovin
     ' Throws ArgumentNullException when no command is given.
     If command Is Nothing Then Throw New ArgumentNullException(NameOf(command))
 
-    Using item = New KryptonContextMenuItem(command.Text) With {
+    Return New KryptonContextMenuItem(command.Text) With {
             .KryptonCommand = command
             }
-      Return item
-    End Using
   End Function
 
   ''' <summary>
@@ -255,32 +253,28 @@ Public NotInheritable Class VerifCotisationEffBovin
 
     'section annulation
     If rd_CheptVide.Checked Then
-      Using items As New KryptonContextMenuItems
-        Using itemAnnuleCot As KryptonContextMenuItem = CreateMenuItem(cdAnnuleCotis),
-              itemOteAnnulationCot As KryptonContextMenuItem = CreateMenuItem(cdOteAnnulationCotis)
+      Dim items As New KryptonContextMenuItems
+      Dim itemAnnuleCot As KryptonContextMenuItem = CreateMenuItem(cdAnnuleCotis),
+          itemOteAnnulationCot As KryptonContextMenuItem = CreateMenuItem(cdOteAnnulationCotis)
 
-          items.Items.Add(itemAnnuleCot)
-          items.Items.Add(itemOteAnnulationCot)
+      items.Items.Add(itemAnnuleCot)
+      items.Items.Add(itemOteAnnulationCot)
 
-          dGridCotisations.ContextAddHeading("Annulation")
-          dGridCotisations.ContextAddMenuItems(items)
-        End Using
-      End Using
+      dGridCotisations.ContextAddHeading("Annulation")
+      dGridCotisations.ContextAddMenuItems(items)
     End If
 
     If rd_TxNotifElecNotEnough.Checked Then
-      Using items As New KryptonContextMenuItems
-        Using itemRemise As KryptonContextMenuItem = CreateMenuItem(cdRemise),
-              itemNoRemise As KryptonContextMenuItem = CreateMenuItem(cdNoRemise)
+      Dim items As New KryptonContextMenuItems
+      Dim itemRemise As KryptonContextMenuItem = CreateMenuItem(cdRemise),
+          itemNoRemise As KryptonContextMenuItem = CreateMenuItem(cdNoRemise)
 
-          items.Items.Add(itemRemise)
-          items.Items.Add(itemNoRemise)
+      items.Items.Add(itemRemise)
+      items.Items.Add(itemNoRemise)
 
-          dGridCotisations.ContextAddHeading("Remise Notification Electronique")
-          dGridCotisations.ContextAddMenuItems(items)
-          Return
-        End Using
-      End Using
+      dGridCotisations.ContextAddHeading("Remise Notification Electronique")
+      dGridCotisations.ContextAddMenuItems(items)
+      Return
     End If
 
   End Sub
