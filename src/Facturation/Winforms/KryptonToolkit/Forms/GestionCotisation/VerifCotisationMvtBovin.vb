@@ -221,10 +221,9 @@ Public NotInheritable Class VerifCotisationMvtBovin
     Private Shared Function CreateMenuItem(command As KryptonCommand) As KryptonContextMenuItem
         If command Is Nothing Then Throw New ArgumentNullException(NameOf(command))
 
-        Using itm As New KryptonContextMenuItem(command.Text)
-            itm.KryptonCommand = command
-            Return itm
-        End Using
+        Dim itm As New KryptonContextMenuItem(command.Text)
+        itm.KryptonCommand = command
+        Return itm
     End Function
 
     ''' <summary>
@@ -234,17 +233,14 @@ Public NotInheritable Class VerifCotisationMvtBovin
     Private Sub ResetMenuContextuel()
         dGridCotisations.ResetMenuContextuel()
 
-        Using lst As New KryptonContextMenuItems
-            Using itm1 As KryptonContextMenuItem = CreateMenuItem(cdFactMvt)
-                Using itm2 As KryptonContextMenuItem = CreateMenuItem(cdNoFactMvt)
-                    lst.Items.Add(itm1)
-                    lst.Items.Add(itm2)
+        Dim lst As New KryptonContextMenuItems
+        Dim itm1 As KryptonContextMenuItem = CreateMenuItem(cdFactMvt)
+        Dim itm2 As KryptonContextMenuItem = CreateMenuItem(cdNoFactMvt)
+        lst.Items.Add(itm1)
+        lst.Items.Add(itm2)
 
-                    dGridCotisations.ContextAddHeading("Facturation des mouvements")
-                    dGridCotisations.ContextAddMenuItems(lst)
-                End Using
-            End Using
-        End Using
+        dGridCotisations.ContextAddHeading("Facturation des mouvements")
+        dGridCotisations.ContextAddMenuItems(lst)
     End Sub
 
     Private Sub MajMenuContextuel()
