@@ -61,6 +61,14 @@ Public Class ExtractCotisationTests
 
             Sql("Lordaren", "INSERT INTO EditionFacture (IdFacture, CodeModele, Rang, DateHeureEdition) SELECT IdFacture, 'BONC', 1, NOW() FROM Facture WHERE IdCotisation IS NOT NULL")
 
+            ' Rows ticked, then a species with no type: the grid empties and nothing can be deleted.
+            Ctl(Of MultiSelect)(f, "MultiSelectCheptels").PerformSelectAll()
+            Ctl(Of LabeledComboBox)(f, "cmbEspece").SelectedValue = "OC"
+            Assert.Empty(Lignes(f))
+            Assert.False(Ctl(Of KryptonButton)(f, "btnSupprimer").Enabled)
+            Ctl(Of LabeledComboBox)(f, "cmbEspece").SelectedValue = "BO"
+            Assert.Equal(2, Lignes(f).Length)
+
             Ctl(Of MultiSelect)(f, "MultiSelectCheptels").PerformSelectAll()
             Ctl(Of KryptonButton)(f, "btnSupprimer").PerformClick()
             Assert.Empty(Lignes(f))

@@ -356,8 +356,10 @@ Public NotInheritable Class ExtractCotisation
 
         btnVisualiser.Enabled = dBindCotisations.Current IsNot Nothing
 
-        ' When the grid is empty, zeros are shown directly instead of reading _CotExtraites.
+        ' When the grid is empty, zeros are shown directly instead of reading _CotExtraites, and
+        ' nothing is left to delete.
         If dBindCotisations.Count = 0 Then
+            btnSupprimer.Enabled = False
             StatusSetInfo(FormIcons.Information, "Nb cotisations : {0}  -  Nb cotisations s�lect. : {1}", 0, 0)
         Else
             StatusSetInfo(FormIcons.Information, "Nb cotisations : {0}  -  Nb cotisations s�lect. : {1}", _CotExtraites.Count, _CotExtraites.NombreTotalSelectionne)
