@@ -452,9 +452,9 @@ Partial Public NotInheritable Class MajCotisation
         If _Cotisation.HasDetteCvoTransfereAtm Then
             ' Cancellation is allowed when the invoice has no payments other than reductions, or
             ' when it has a payment incident.
-            allowCancel = (Not _Cotisation.Facture.HasPaiementsWithoutDiminutions() Or _Cotisation.Facture.HasIncidentPaiement) And Not _Cotisation.BordereauTransDetteAtm.HasEnvois
+            allowCancel = (_Cotisation.Facture Is Nothing OrElse (Not _Cotisation.Facture.HasPaiementsWithoutDiminutions() Or _Cotisation.Facture.HasIncidentPaiement)) And Not _Cotisation.BordereauTransDetteAtm.HasEnvois
         Else
-            allowCancel = Not _Cotisation.Facture.HasPaiementsWithoutDiminutions() Or _Cotisation.Facture.HasIncidentPaiement
+            allowCancel = _Cotisation.Facture Is Nothing OrElse (Not _Cotisation.Facture.HasPaiementsWithoutDiminutions() Or _Cotisation.Facture.HasIncidentPaiement)
         End If
         Me.Ck_Annule.Enabled = allowCancel
 
@@ -619,9 +619,8 @@ Partial Public NotInheritable Class MajCotisation
 
         Dim oFacture As Facture = _Cotisation.Facture
 
-        ' Only a Cancel answer stops the action. Any other answer prints a new letter even though
-        ' one already exists.
-        If oFacture.EditionLettreAnomalie IsNot Nothing AndAlso UserMessage.MessageQuestion(MessageQuestionType.Warning, "ATTENTION", "Une lettre d'anomalie ch�que a d�j� �t� �dit�e le {0}. Etes-vous s�r de vouloir �diter une nouvelle lettre d'anomalie ch�que ?", _Cotisation.Facture.EditionLettreAnomalie.DernierSuivi.DateHeureEdition.ToShortDateString()) = UserMessageResponse.Cancel Then Exit Sub
+        ' When a letter already exists, only a Yes answer prints a new one.
+        If oFacture.EditionLettreAnomalie IsNot Nothing AndAlso UserMessage.MessageQuestion(MessageQuestionType.Warning, "ATTENTION", "Une lettre d'anomalie ch�que a d�j� �t� �dit�e le {0}. Etes-vous s�r de vouloir �diter une nouvelle lettre d'anomalie ch�que ?", _Cotisation.Facture.EditionLettreAnomalie.DernierSuivi.DateHeureEdition.ToShortDateString()) <> UserMessageResponse.Yes Then Exit Sub
 
         Dim oPubli As PublipostageBonCotisation = CType(_Cotisation.ModeleBonCotisation, PublipostageBonCotisation)
 

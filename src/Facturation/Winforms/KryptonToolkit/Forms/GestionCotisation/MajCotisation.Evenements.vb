@@ -217,11 +217,13 @@ Partial Public NotInheritable Class MajCotisation
 
         ' Gestion des modifications
         Dim _reponse As UserMessageResponse = Me.CheckSaveState()
-        If _reponse = UserMessageResponse.Yes Then
+        ' Cancel keeps the window open with its edits pending.
+        If _reponse = UserMessageResponse.Cancel Then
+            Return
+        ElseIf _reponse = UserMessageResponse.Yes Then
             Me.Save()
         Else
-            ' Any answer other than Yes, including Cancel, reloads and so discards pending edits.
-            ' The window closes in every case.
+            ' Any other answer reloads and so discards pending edits before the window closes.
             Me.Reload()
         End If
 
@@ -308,15 +310,13 @@ Partial Public NotInheritable Class MajCotisation
             ' Transfert de la cotisation vers le N1 de l'�n�vole
             If Me._Cotisation.ScinderCvo() Then
                 UserMessage.MessageInformation("Transfert effectu�", "Le transfert de la C.V.O s'est d�roul� correctement.")
+                ' Only a transfer done takes the fee out of the lists.
+                Me.OnCotisationUpdated(New CotisationUpdatedEventArgs(Me._Cotisation, ActionRealiseSurObjet.Deleted))
             Else
                 UserMessage.MessageCritical("Op�ration non effectu�e", "Le transfert de la C.V.O n'a pas �t� effectu� correctement.")
             End If
 
         End If
-
-        ' Raised as Deleted in every branch, even when the transfer was refused or failed. The
-        ' window then closes.
-        Me.OnCotisationUpdated(New CotisationUpdatedEventArgs(Me._Cotisation, ActionRealiseSurObjet.Deleted))
 
         ' Fermeture du form
         Me.Close()
